@@ -1,0 +1,7 @@
+''' <summary>
+''' Adds no members; everything it has comes from MLClassInherit.
+''' </summary>
+Public Class FilesMgtBinary
+    Inherits ZENVETRO.CALRATRO.MLClassInherit
+
+End Class

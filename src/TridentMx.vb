@@ -1,0 +1,4 @@
+Public Class TridentMx
+    Inherits MLClassInherit
+
+End Class
