@@ -242,7 +242,7 @@ Partial Public Class DataSync
             sCS = SOLLEZA.CS
         End If
         Dim columnList As String = String.Join(", ", columns)
-        Dim valueList As String = String.Join(", ", values.Select(Function(v) GetProperValue(v)))
+        Dim valueList As String = String.Join(", ", values.Select(Function(v) FormatValue(v)))
 
         Using sqlConnection1 As New SqlClient.SqlConnection(sCS)
             Using cmd As New SqlClient.SqlCommand("ExecuteDynamicInsert", sqlConnection1)

@@ -1,7 +1,6 @@
 Imports System.Net.Http
 
-Public Class HttpHelper
-    Private Shared ReadOnly client As HttpClient = New HttpClient()
+Partial Public Class HttpHelper
 
     '=========================================================================================================================================
     Public Shared Async Function PostDataAsync(requestUriString As String, postData As Dictionary(Of String, String)) As Task(Of String)

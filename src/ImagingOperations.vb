@@ -19,7 +19,6 @@ Public Class ImagingOperations
     Public Shared Function ImageToBase64(ByVal SourceImage As Image, ByVal ImageFormat As System.Drawing.Imaging.ImageFormat) As String
 
         Try
-            Dim MS As MemoryStream
             Using MS = New MemoryStream
                 SourceImage.Save(MS, ImageFormat)
                 ' The whole encoded image is held in memory. The string has 4 characters per 3
@@ -197,7 +196,7 @@ Public Class ImagingOperations
     ''' <remarks></remarks>
     Public Shared Function BinToString(ByVal BytesData() As Byte) As String
         Try
-            Dim result As New Text.StringBuilder()
+            Dim result As New System.Text.StringBuilder()
             For Each b As Byte In BytesData
                 ' Each byte becomes eight zero-padded bits plus a space, 9 characters per byte.
                 ' For example, 5 gives "00000101 ". BinToStr depends on this separator.

@@ -69,9 +69,9 @@ Public Class MLCryptography
             '
             Case MLCryptographicMethConstEnum.StandardEncDec
                 If CryptographicType = MLCryptographicTypeConstEnum.CRYPTO_ENCRYPTION Then
-                    sReturn = CryptoAmitChawlaEncDec.EncryptStringAmitChawla1(sSourceString)
+                    sReturn = MLCryptographyURL.Encrypt(sSourceString)
                 ElseIf CryptographicType = MLCryptographicTypeConstEnum.CRYPTO_DECRYPTION Then
-                    sReturn = CryptoAmitChawlaEncDec.DecryptStringAmitChawla1(sSourceString)
+                    sReturn = MLCryptographyURL.Decrypt(sSourceString)
                 End If
                 '
             Case MLCryptographicMethConstEnum.CeaserA

@@ -283,7 +283,7 @@ Public Class FilesMgtCSV
             sep = ""
             ' The separator starts empty and is set after the first item, so there is no leading
             ' separator. Values are written as they are, without quoting.
-            Dim s As New Text.StringBuilder()
+            Dim s As New System.Text.StringBuilder()
             For Each col As DataColumn In DTable.Columns
                 s.Append(sep).Append(col.ColumnName)
                 sep = sep_char
@@ -291,7 +291,7 @@ Public Class FilesMgtCSV
             sw.WriteLine(s.ToString())
             For Each Rows As DataRow In DTable.Rows
                 sep = ""
-                s = New Text.StringBuilder()
+                s = New System.Text.StringBuilder()
                 For Each col As DataColumn In DTable.Columns
                     s.Append(sep).Append(Rows(col.ColumnName))
                     sep = sep_char

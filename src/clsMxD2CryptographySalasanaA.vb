@@ -10,7 +10,7 @@ Public Class clsMxD2CryptographySalasanaA
   Private Shared G As Integer
   Private Shared sana
 
-  Public Shared Function Crypt(ByVal Texti As String, ByVal Salasana) As String
+  Public Shared Function Crypt(ByVal Texti As String, ByVal Salasana As Object) As String
     x1 = 0
     Crypted = ""
     For i As Integer = 1 To Len(Salasana)
@@ -37,7 +37,7 @@ Public Class clsMxD2CryptographySalasanaA
     Return Crypted
   End Function
 
-  Public Shared Function Decrypt(ByVal Texti As String, ByVal Salasana) As String
+  Public Shared Function Decrypt(ByVal Texti As String, ByVal Salasana As Object) As String
     x1 = 0
     DeCrypted = ""
     For i As Integer = 1 To Len(Salasana)

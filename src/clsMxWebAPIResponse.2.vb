@@ -2,7 +2,7 @@ Imports System.Net
 Imports System.Text
 Imports System.Globalization
 Imports System.Web
-Public Class clsMxWebAPIResponse
+Partial Public Class clsMxWebAPIResponse
 
 
     ''' <summary>
@@ -62,6 +62,17 @@ Public Class clsMxWebAPIResponse
         Catch ex As WebException
             Throw ex
         End Try
+    End Function
+
+    ''' <summary>
+    ''' Posts the same form as MxWebAPI_Request_ldxlde to saf.aspx, with the culture as its text
+    ''' without the sign (such as enUS).
+    ''' </summary>
+    Public Shared Async Function wel_SerialsActiveFeatures(sauCustomisation As Boolean, ConnectPro As String, MxPP As String, SPN As String, PlanName As String, MxAU_Category As String, SerialClient As String, Culture_WithoutSign As String, OptionalCommands As String) As Task(Of DataTable)
+        Dim postData As String = String.Format("sauCustomisation={0}&ConnectPro={1}&MxPP={2}&SPN={3}&PlanName={4}&MxAU_Category={5}&SerialClient={6}&Culture_WithoutSign={7}&OptionalCommands={8}",
+                                               sauCustomisation, ConnectPro, MxPP, SPN, PlanName, MxAU_Category, SerialClient, Culture_WithoutSign, OptionalCommands)
+        Dim mxresponse As String = Await Task.Run(Function() WebAPIResponse.GetResponseFromRequest(SOLLEZA.RASOnBoard.RASAPISSerial & "saf.aspx", postData))
+        Return WebAPIResponse.XmlString2DataSet(mxresponse).Tables(0)
     End Function
 
 End Class

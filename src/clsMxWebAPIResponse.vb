@@ -5,7 +5,7 @@ Imports ZENVETRO.CALRATRO.WebAPIResponse
 ''' SOLLEZA.RASOnBoard. It turns the reply into a DataTable, a DataRow or a raw string. Only
 ''' WebException is caught, and it is rethrown, so every failure still reaches the caller.
 ''' </summary>
-Public Class clsMxWebAPIResponse
+Partial Public Class clsMxWebAPIResponse
     ''' <summary>
     ''' Each value is trimmed before encoding, so a Nothing argument throws NullReferenceException
     ''' before any request is sent.

@@ -7,7 +7,7 @@ Imports System.Data
 Imports System.Data.SqlClient
 
 
-Public Class clsPQRSQLServerData
+Partial Public Class clsPQRSQLServerData
     Inherits ZENVETRO.CALRATRO.MLClassInherit
 
     ''' <summary>

@@ -4,7 +4,7 @@ Imports Newtonsoft.Json.Linq
 Imports System.Web.Script.Serialization
 Imports Newtonsoft.Json
 Imports System.Xml.Serialization
-Public Class clsPQRSQLServerData
+Partial Public Class clsPQRSQLServerData
     Inherits MLClassInherit
 #Region "Avancerad"
     Public Async Function prs_aipsPQRRegisters_Select(PQR As String, Optional connectionString As String = Nothing) As Task(Of System.Data.DataSet)

@@ -89,7 +89,7 @@ Public Class clsRASSerial
 #End Region
     Public Function SerialTest() As String
         Try
-            Return RASSerial.drSI1("Email") & "-" & RASSerial.drSI1("Serial")
+            Return modSOLLEZA.SOLLEZA.RASSerial.drSI1("Email") & "-" & modSOLLEZA.SOLLEZA.RASSerial.drSI1("Serial")
 
         Catch ex As Exception
             Throw ex
@@ -103,42 +103,42 @@ Public Class clsRASSerial
     Public Function SetSerialVariablesFromDatarow()
         Try
             ' Text columns use ToString, so a null value becomes an empty string.
-            RASSerial.Serial = RASSerial.drSI1("Serial").ToString()
-            RASSerial.Email = RASSerial.drSI1("Email").ToString()
-            RASSerial.Phone = RASSerial.drSI1("Phone").ToString()
-            RASSerial.CloudID = RASSerial.drSI1("CloudID").ToString()
-            RASSerial.PIN = RASSerial.drSI1("PIN").ToString()
+            modSOLLEZA.SOLLEZA.RASSerial.Serial = modSOLLEZA.SOLLEZA.RASSerial.drSI1("Serial").ToString()
+            modSOLLEZA.SOLLEZA.RASSerial.Email = modSOLLEZA.SOLLEZA.RASSerial.drSI1("Email").ToString()
+            modSOLLEZA.SOLLEZA.RASSerial.Phone = modSOLLEZA.SOLLEZA.RASSerial.drSI1("Phone").ToString()
+            modSOLLEZA.SOLLEZA.RASSerial.CloudID = modSOLLEZA.SOLLEZA.RASSerial.drSI1("CloudID").ToString()
+            modSOLLEZA.SOLLEZA.RASSerial.PIN = modSOLLEZA.SOLLEZA.RASSerial.drSI1("PIN").ToString()
             ' A null IsEntity becomes an empty string, which CBool cannot convert, so it throws.
             ' The Convert.ToBoolean lines below also throw on null.
-            RASSerial.IsEntity = CBool(RASSerial.drSI1("IsEntity").ToString())
-            RASSerial.EntityID = RASSerial.drSI1("EntityID").ToString()
+            modSOLLEZA.SOLLEZA.RASSerial.IsEntity = CBool(modSOLLEZA.SOLLEZA.RASSerial.drSI1("IsEntity").ToString())
+            modSOLLEZA.SOLLEZA.RASSerial.EntityID = modSOLLEZA.SOLLEZA.RASSerial.drSI1("EntityID").ToString()
 
-            RASSerial.FeatureLanguage = Convert.ToBoolean(RASSerial.drSI1("FeatureLanguage"))
-            RASSerial.FeatureTouch = Convert.ToBoolean(RASSerial.drSI1("FeatureTouch"))
-            RASSerial.FeatureLogs = Convert.ToBoolean(RASSerial.drSI1("FeatureLogs"))
-            RASSerial.FeatureBarcoding = Convert.ToBoolean(RASSerial.drSI1("FeatureBarcoding"))
-            RASSerial.FeatureSpeech = Convert.ToBoolean(RASSerial.drSI1("FeatureSpeech"))
-            RASSerial.FeatureWeb = Convert.ToBoolean(RASSerial.drSI1("FeatureWeb"))
-            RASSerial.FeatureMobile = Convert.ToBoolean(RASSerial.drSI1("FeatureMobile"))
-            RASSerial.FeatureStylishOffice = Convert.ToBoolean(RASSerial.drSI1("FeatureStylishOffice"))
+            modSOLLEZA.SOLLEZA.RASSerial.FeatureLanguage = Convert.ToBoolean(modSOLLEZA.SOLLEZA.RASSerial.drSI1("FeatureLanguage"))
+            modSOLLEZA.SOLLEZA.RASSerial.FeatureTouch = Convert.ToBoolean(modSOLLEZA.SOLLEZA.RASSerial.drSI1("FeatureTouch"))
+            modSOLLEZA.SOLLEZA.RASSerial.FeatureLogs = Convert.ToBoolean(modSOLLEZA.SOLLEZA.RASSerial.drSI1("FeatureLogs"))
+            modSOLLEZA.SOLLEZA.RASSerial.FeatureBarcoding = Convert.ToBoolean(modSOLLEZA.SOLLEZA.RASSerial.drSI1("FeatureBarcoding"))
+            modSOLLEZA.SOLLEZA.RASSerial.FeatureSpeech = Convert.ToBoolean(modSOLLEZA.SOLLEZA.RASSerial.drSI1("FeatureSpeech"))
+            modSOLLEZA.SOLLEZA.RASSerial.FeatureWeb = Convert.ToBoolean(modSOLLEZA.SOLLEZA.RASSerial.drSI1("FeatureWeb"))
+            modSOLLEZA.SOLLEZA.RASSerial.FeatureMobile = Convert.ToBoolean(modSOLLEZA.SOLLEZA.RASSerial.drSI1("FeatureMobile"))
+            modSOLLEZA.SOLLEZA.RASSerial.FeatureStylishOffice = Convert.ToBoolean(modSOLLEZA.SOLLEZA.RASSerial.drSI1("FeatureStylishOffice"))
 
-            RASSerial.AppTitle = My.Application.Info.Title
+            modSOLLEZA.SOLLEZA.RASSerial.AppTitle = My.Application.Info.Title
             ' ServerName takes the initial catalog from the connection string.
-            ServerName = CSB.InitialCatalog
+            modSOLLEZA.SOLLEZA.ServerName = modSOLLEZA.SOLLEZA.CSB.InitialCatalog
             Dim B0 As New Text.StringBuilder
             With B0
-                .AppendLine("Server : " & CSB.InitialCatalog.ToString)
+                .AppendLine("Server : " & modSOLLEZA.SOLLEZA.CSB.InitialCatalog.ToString)
             End With
             ' AppendLine leaves a trailing line break in ConnectedToQuery.
-            ConnectedToQuery = B0.ToString
+            modSOLLEZA.SOLLEZA.ConnectedToQuery = B0.ToString
 
             ' Each name extends the one before, so keep this order. With ProductName "P", SPN "S",
             ' Edition "E" and PlanName "L": PS is "P.S", PSP "P.S.L", PSE "P.S.E" and PSEP
             ' "P.S.E.L".
-            RASSerial.PS = RASSerial.drSI1("ProductName") & "." & RASSerial.drSI1("SPN")
-            RASSerial.PSP = RASSerial.PS & "." & RASSerial.drSI1("PlanName")
-            RASSerial.PSE = RASSerial.PS & "." & RASSerial.drSI1("Edition")
-            RASSerial.PSEP = RASSerial.PSE & "." & RASSerial.drSI1("PlanName")
+            modSOLLEZA.SOLLEZA.RASSerial.PS = modSOLLEZA.SOLLEZA.RASSerial.drSI1("ProductName") & "." & modSOLLEZA.SOLLEZA.RASSerial.drSI1("SPN")
+            modSOLLEZA.SOLLEZA.RASSerial.PSP = modSOLLEZA.SOLLEZA.RASSerial.PS & "." & modSOLLEZA.SOLLEZA.RASSerial.drSI1("PlanName")
+            modSOLLEZA.SOLLEZA.RASSerial.PSE = modSOLLEZA.SOLLEZA.RASSerial.PS & "." & modSOLLEZA.SOLLEZA.RASSerial.drSI1("Edition")
+            modSOLLEZA.SOLLEZA.RASSerial.PSEP = modSOLLEZA.SOLLEZA.RASSerial.PSE & "." & modSOLLEZA.SOLLEZA.RASSerial.drSI1("PlanName")
         Catch ex As Exception
             Throw ex
         End Try

@@ -8,7 +8,7 @@ Imports System.Data.SqlClient
 ''' <summary>
 ''' This class declares no members of its own; everything comes from MLClassInherit.
 ''' </summary>
-Public Class clsTridentSQLServerData
+Partial Public Class clsTridentSQLServerData
     Inherits ZENVETRO.CALRATRO.MLClassInherit
 
 End Class

@@ -13,7 +13,7 @@ Imports ZENVETRO.PN.clsSMS
 ''' Each public method runs one stored procedure. Only SqlException is caught, and it is rethrown,
 ''' so every other exception also reaches the caller directly.
 ''' </summary>
-Public Class clsTridentSQLServerData : Inherits MLClassInherit
+Partial Public Class clsTridentSQLServerData : Inherits MLClassInherit
 
 #Region "Classes"
 

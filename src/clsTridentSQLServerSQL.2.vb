@@ -7,7 +7,7 @@ Imports Newtonsoft.Json
 Imports System.Data.SqlClient
 Imports System.Runtime.CompilerServices
 
-Public Class clsTridentSQLServerSQL
+Partial Public Class clsTridentSQLServerSQL
 
     ''' <summary>
     ''' Get Profile Records

@@ -1,6 +1,6 @@
 Imports System.Data
 Imports System.Data.SqlClient
-Public Class clsTridentSQLServerSQL
+Partial Public Class clsTridentSQLServerSQL
 
 
 #Region "Select"
@@ -16,6 +16,13 @@ Public Class clsTridentSQLServerSQL
         ' Doubling single quotes keeps the value inside the SQL literal, so O'Neil becomes
         ' O''Neil. A Nothing type becomes an empty string and matches only empty ProfileType rows.
         Return Await ERP_dtw(MxCmp, String.Format("SELECT [ProfileCode]	[Profile] FROM C_Profile WHERE ProfileType = '{0}' ORDER BY ProfileCode", If(ProfileType, "").Replace("'", "''")), APIResponse)
+    End Function
+
+    ''' <summary>
+    ''' Runs the company's query on the default connection (SOLLEZA.CS) and returns its first result set.
+    ''' </summary>
+    Private Shared Function ERP_dtw(ByVal MxCmp As String, ByVal SQL As String, ByVal APIResponse As WebAPIResponse.MLWebAPIResponseConstEnum) As Task(Of DataTable)
+        Return DataSync.GetDataTableAsync(SQL)
     End Function
 #End Region
 

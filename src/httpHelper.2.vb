@@ -1,6 +1,6 @@
 Imports System.Net.Http
 
-Public Class HttpHelper
+Partial Public Class HttpHelper
 
     ''' <summary>
     ''' A single client is shared by all instances and calls.
