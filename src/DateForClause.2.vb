@@ -1,13 +1,9 @@
 Partial Public Class DateForClause
     Inherits MLClassInherit
 
-    ''' <summary>
-    ''' These fields stay Nothing until a caller assigns them through the matching properties, so
-    ''' read them only after they have been set.
-    ''' </summary>
-    Private _ThisYearWeekFirstAndLastDates As DateForClauseWeekFirstAndLastDates
-    Private _LastYearWeekFirstAndLastDates As DateForClauseWeekFirstAndLastDates
-    Private _NextYearWeekFirstAndLastDates As DateForClauseWeekFirstAndLastDates
+    Private _ThisYearWeekFirstAndLastDates As New DateForClauseWeekFirstAndLastDates
+    Private _LastYearWeekFirstAndLastDates As New DateForClauseWeekFirstAndLastDates
+    Private _NextYearWeekFirstAndLastDates As New DateForClauseWeekFirstAndLastDates
 
 #Region "Financial Years Variables "
 

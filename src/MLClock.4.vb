@@ -76,7 +76,7 @@ Partial Public Class MLClock
     ''' </summary>
     Public Shared Function China_UtcNow_Date(Optional DaylightSaving As Boolean = False) As DateTime
         Dim DateTimeUtcNow As DateTime
-        If DaylightSaving = True Then
+        If DaylightSaving = False Then
             DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(China_UtcDifference))
         Else
             DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(China_UtcDifference) + 1)

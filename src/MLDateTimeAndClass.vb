@@ -70,9 +70,9 @@ Public Class MLDateTimeAndClass
     End Function
     Public Function GetLastQuarterEnd() As Date
         Dim ldt As Date = CDate(DateAdd(DateInterval.Quarter, -1, ActiveDate).ToString("MM/01/yyyy"))
-        Dim mo As String = ldt.Month
+        Dim mo As String = ldt.AddMonths(2).ToString("MM")
         Dim mowd As Integer = 0 'The day of the last day of the selected month
-        Dim ye As String = ldt.Year
+        Dim ye As String = ldt.AddMonths(2).Year
         Select Case mo
             Case "01", "03", "05", "07", "08", "10", "12" : mowd = 31
             Case "02"
@@ -110,7 +110,7 @@ Public Class MLDateTimeAndClass
             dt.Columns.Add(dc2)
             dt.Columns.Add(dc3)
             dt.Columns.Add(dc4)
-            AddRowInDateDTForClause(dt, "All", MLv.Date200011, MLv.Date197511)
+            AddRowInDateDTForClause(dt, "All", MLv.Date200011, MLv.Date20991231)
             AddRowInDateDTForClause(dt, "Today", MLv.TodayDate0, MLv.TodayDate59)
             Return dt
         Catch ex As Exception
@@ -143,13 +143,10 @@ Public Class MLDateTimeAndClass
         While curDay <= EndDateAndTime
             Dim dr As DataRow = dt.NewRow
             i += 1
-            ' The step runs before the row is filled, so the first row is one day after
-            ' StartDateAndTime, and the last can be one day past EndDateAndTime because the check
-            ' runs before the step.
-            curDay = curDay.AddDays(1)
             dr("ID") = i
             dr("Date_FS") = curDay
             dt.Rows.Add(dr)
+            curDay = curDay.AddDays(1)
         End While
         Return dt
     End Function
@@ -166,7 +163,6 @@ Public Class MLDateTimeAndClass
             ' The counter rises for every day, including days that are filtered out, so IDs in the
             ' result have gaps.
             i += 1
-            curDay = curDay.AddDays(1)
 
             ' A weekday listed twice makes the same row be added a second time, which DataTable
             ' rejects with an exception. An empty list gives an empty table.
@@ -177,6 +173,7 @@ Public Class MLDateTimeAndClass
                     dt.Rows.Add(dr)
                 End If
             Next
+            curDay = curDay.AddDays(1)
         End While
         Return dt
     End Function
@@ -191,7 +188,6 @@ Public Class MLDateTimeAndClass
         While curDay <= EndDateAndTime
             Dim dr As DataRow = dt.NewRow
             i += 1
-            curDay = curDay.AddDays(1)
 
             ' A month listed twice adds the same row twice, which throws. Values outside 1-12
             ' never match.
@@ -202,6 +198,7 @@ Public Class MLDateTimeAndClass
                     dt.Rows.Add(dr)
                 End If
             Next
+            curDay = curDay.AddDays(1)
         End While
         Return dt
     End Function
@@ -219,7 +216,6 @@ Public Class MLDateTimeAndClass
         While curDay <= EndDateAndTime
             Dim dr As DataRow = dt.NewRow
             i += 1
-            curDay = curDay.AddDays(1)
             Dim yy, mm, dd As Integer
             yy = curDay.Year
             mm = curDay.Month
@@ -238,6 +234,7 @@ Public Class MLDateTimeAndClass
                     dt.Rows.Add(dr)
                 End If
             Next
+            curDay = curDay.AddDays(1)
         End While
         Return dt
     End Function
@@ -252,12 +249,12 @@ Public Class MLDateTimeAndClass
         While curDay <= EndDateAndTime
             Dim dr As DataRow = dt.NewRow
             i += 1
-            curDay = curDay.AddDays(1)
             If curDay.Month = Month Then
                 dr("ID") = i
                 dr("Date_FS") = curDay
                 dt.Rows.Add(dr)
             End If
+            curDay = curDay.AddDays(1)
         End While
         Return dt
     End Function
