@@ -225,6 +225,7 @@ Public Class BitBytes
     Public Shared Function GetByteMultiplierFactor(ByVal ByteMultiplier As ByteMultiplierConstants) As Decimal
         Select Case ByteMultiplier
             Case ByteMultiplierConstants.Bit
+                Return 0.125D ' 8 bits make a byte
             Case ByteMultiplierConstants.Byte
                 Return 2 ^ 0
             Case ByteMultiplierConstants.Kilobyte
@@ -248,6 +249,8 @@ Public Class BitBytes
             Case ByteMultiplierConstants.Brontobyte
                 Return 1237940039285380274899124224D ' 2 ^ 90
             Case ByteMultiplierConstants.Geopbyte
+                ' 2 ^ 100 is past Decimal.MaxValue, so this throws OverflowException.
+                Return Math.Pow(2, 100)
         End Select
     End Function
 

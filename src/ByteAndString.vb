@@ -5,10 +5,12 @@ Public Class ByteAndString
     Inherits ZENVETRO.CALRATRO.MLClassInherit
 
     Public Shared Function ConvertByteToString(ByVal oBytes As Byte) As Object
+        Return Convert.ToString(oBytes, Globalization.CultureInfo.InvariantCulture)
 
     End Function
 
     Public Shared Function ConvertStringByte(ByVal sString As String) As Byte
+        Return Convert.ToByte(sString, Globalization.CultureInfo.InvariantCulture)
 
     End Function
 

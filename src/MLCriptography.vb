@@ -88,9 +88,9 @@ Public Class MLCryptography
                 Dim oCryptography As New clsMxD2CryptographySalasanaA
                 '
                 If CryptographicType = MLCryptographicTypeConstEnum.CRYPTO_ENCRYPTION Then
-                    sReturn = clsMxD2CryptographySalasanaA.Crypt(sSourceString, 1)
+                    sReturn = clsMxD2CryptographySalasanaA.Crypt(sSourceString, sPassword)
                 ElseIf CryptographicType = MLCryptographicTypeConstEnum.CRYPTO_DECRYPTION Then
-                    sReturn = clsMxD2CryptographySalasanaA.Decrypt(sSourceString, 1)
+                    sReturn = clsMxD2CryptographySalasanaA.Decrypt(sSourceString, sPassword)
                 End If
                 '
                 oCryptography.Dispose()

@@ -707,16 +707,16 @@ Public Class RunTimeClass
                 '
                 If _
                     mPropertyInfo.CanRead = True And _
-                    (mPropertyInfo.PropertyType.ToString = "String" Or _
-                    mPropertyInfo.PropertyType.ToString = "Int16" Or _
-                    mPropertyInfo.PropertyType.ToString = "Int32" Or _
-                    mPropertyInfo.PropertyType.ToString = "Int64" Or _
-                    mPropertyInfo.PropertyType.ToString = "Integer" Or _
-                    mPropertyInfo.PropertyType.ToString = "Decimal" Or _
-                    mPropertyInfo.PropertyType.ToString = "Long" Or _
-                    mPropertyInfo.PropertyType.ToString = "Boolean" Or _
-                    mPropertyInfo.PropertyType.ToString = "Date" Or _
-                    mPropertyInfo.PropertyType.ToString = "DateTime") _
+                    (mPropertyInfo.PropertyType.Name = "String" Or _
+                    mPropertyInfo.PropertyType.Name = "Int16" Or _
+                    mPropertyInfo.PropertyType.Name = "Int32" Or _
+                    mPropertyInfo.PropertyType.Name = "Int64" Or _
+                    mPropertyInfo.PropertyType.Name = "Integer" Or _
+                    mPropertyInfo.PropertyType.Name = "Decimal" Or _
+                    mPropertyInfo.PropertyType.Name = "Long" Or _
+                    mPropertyInfo.PropertyType.Name = "Boolean" Or _
+                    mPropertyInfo.PropertyType.Name = "Date" Or _
+                    mPropertyInfo.PropertyType.Name = "DateTime") _
                 Then
 
                     sb = New StringBuilder
@@ -819,6 +819,7 @@ Public Class RunTimeClass
 
                 .Append(Environment.NewLine)
             End With
+            Return sb.ToString
 
         Catch ex
             Throw ex

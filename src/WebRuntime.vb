@@ -469,7 +469,7 @@ Public Class WebRuntime
     Public Shared Function GetStreamAsByteArray(ByVal stream As System.IO.Stream) As Byte()
         Dim streamLength As Integer = Convert.ToInt32(stream.Length)
         Dim fileData() As Byte
-        fileData = New [Byte](streamLength) {}
+        fileData = New [Byte](streamLength - 1) {}
         ' Read the file into a Byte array 
         stream.Read(fileData, 0, streamLength)
         stream.Close()
@@ -646,15 +646,15 @@ Public Class WebRuntime
         NumIP(16) = "Sixteen "
         NumIP(17) = "Seventeen "
         NumIP(18) = "Eighteen "
-        NumIP(19) = "Ninteen "
+        NumIP(19) = "Nineteen "
         NumIP(20) = "Twenty "
         NumIP(30) = "Thirty "
-        NumIP(40) = "Fourty "
+        NumIP(40) = "Forty "
         NumIP(50) = "Fifty "
         NumIP(60) = "Sixty "
         NumIP(70) = "Seventy "
         NumIP(80) = "Eighty "
-        NumIP(90) = "Ninty "
+        NumIP(90) = "Ninety "
         NumIP(100) = "Hundred "
 
         Place(2) = "Thousand "
