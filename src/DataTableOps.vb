@@ -443,7 +443,7 @@ Public Class DataTableOps
             Next
 
             Dim filestr As String = sr.ReadToEnd
-            Dim rows As String() = filestr.Split(vbCr.ToCharArray)
+            Dim rows As String() = filestr.Split({vbCrLf, vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
 
             For Each r As String In rows
                 ' Every double quote is removed before splitting, so a delimiter inside a quoted
@@ -597,7 +597,7 @@ Public Class DataTableOps
             Next
 
             Dim filestr As String = sr.ReadToEnd
-            Dim rows As String() = filestr.Split(vbCr + vbLf.ToCharArray)
+            Dim rows As String() = filestr.Split({vbCrLf, vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
 
             For Each r As String In rows
                 Dim items As String() = r.Split(delimiter.ToCharArray())

@@ -61,7 +61,7 @@ Public Class ImagingOperations
             Dim BytesArray1() As Byte
 
             Dim Fs1 As Stream = Fib.OpenRead
-            ReDim BytesArray1(Fs1.Length)
+            ReDim BytesArray1(Fs1.Length - 1)
 
             Fs1.Read(BytesArray1, 0, Fib.Length)
             Return BytesArray1
@@ -470,7 +470,7 @@ Public Class ImagingOperations
         SrcBMP.Save(MyMemoryStream, ImageFormat.Jpeg)
         ' Save leaves the position at the end. Without rewinding, Read would copy nothing.
         MyMemoryStream.Position = 0
-        Dim SourceToByte(MyMemoryStream.Length) As Byte
+        Dim SourceToByte(MyMemoryStream.Length - 1) As Byte
         ' Allocate managed memory for result
         MyMemoryStream.Read(SourceToByte, 0, SourceToByte.Length)
         Return SourceToByte

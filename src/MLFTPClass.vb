@@ -72,7 +72,10 @@ Public Class MLFTPClass : Inherits MLClassInherit
     End Sub
     Public Sub GotoPreviousFolder()
         Try
-            GotoSelectedFolder(PreviousFolder)
+            Dim sPreviousFolder As String = PreviousFolder
+            PreviousFolder = SelectedFolder
+            SelectedFolder = sPreviousFolder
+            GetFileList(SelectedFolder)
         Catch ex As Exception
             Throw ex
         End Try

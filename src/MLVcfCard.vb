@@ -178,7 +178,7 @@ Public Class MLVcfCard
             .Append(Environment.NewLine)
             .Append("TEL;HOME;VOICE:" + TEL_HOME_VOICE.ToString)
             .Append(Environment.NewLine)
-            .Append("TEL;WORK;VOICE:" + TEL_WORK_VOICE_2.ToString)
+            .Append("TEL;HOME;VOICE:" + TEL_HOME_VOICE_2.ToString)
             .Append(Environment.NewLine)
             .Append("TEL;CELL;VOICE:" + TEL_CELL_VOICE.ToString)
             .Append(Environment.NewLine)
@@ -441,7 +441,7 @@ Public Class MLVcfCard
                     ElseIf S.StartsWith("X-MS-MANAGER:") Then
                         Me.X_MS_MANAGER = T + S.Remove(0, 13)
                     ElseIf S.StartsWith("X-MS-ASSISTANT:") Then
-                        Me.X_MS_ASSISTANT = T + S.Remove(0, 14)
+                        Me.X_MS_ASSISTANT = T + S.Remove(0, 15)
                     ElseIf S.StartsWith("X-MS-SPOUSE:") Then
                         Me.X_MS_SPOUSE = T + S.Remove(0, 12)
                     ElseIf S.StartsWith("X-MS-ANNIVERSARY:") Then

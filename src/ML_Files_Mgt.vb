@@ -197,9 +197,8 @@ Public Class FilesMgtCSV
             Loop
         Next
 
-        ' The remaining text is split on CR only. With CRLF endings, the first cell of each later
-        ' row starts with the LF.
-        arr = reader.ReadToEnd.Split(vbCr.ToCharArray)
+        ' The remaining lines may end in CR, LF or CRLF; blank lines are skipped.
+        arr = reader.ReadToEnd.Split({vbCrLf, vbCr, vbLf}, StringSplitOptions.RemoveEmptyEntries)
 
         Dim sT As String
         Dim str As String
