@@ -137,7 +137,7 @@ Public Class DataTableOps
                         result += ControlChars.Tab
                     End If
 
-                    result += row(column.ColumnName)
+                    result &= row(column.ColumnName)
                 Next
                 result2 = result2 + result + ControlChars.Cr + ControlChars.Lf
             Next
@@ -1068,7 +1068,7 @@ Public Class DataTableOps
     ''' </summary>
     Shared Function SelectedColumnsByDataview(ByVal mdt As DataTable, ByVal DelimetedColumnNameSQL As String) As DataTable
         Try
-            Dim ConColSA As String = DelimetedColumnNameSQL.Replace(" ", String.Empty).Replace("", "").Replace(vbCrLf, "")
+            Dim ConColSA As String = DelimetedColumnNameSQL.Replace(" ", String.Empty).Replace(vbCrLf, "")
             Dim ConColSArray As String() = ConColSA.Split(New [Char]() {","c})
 
             ConColSA = ConColSA.Replace(" ", String.Empty)

@@ -56,7 +56,7 @@ Public Class MLXMLFilesWeb
 
                 DTMapData = Me.FetchXMLDT.Select(myselectstr.ToString).CopyToDataTable
 
-                If DTMapData.Rows.Count > 1 Then
+                If DTMapData.Rows.Count >= 1 Then
                     Return DTMapData
                 Else
                     Return Nothing
