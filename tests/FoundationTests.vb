@@ -15,6 +15,18 @@ Public Class FoundationTests
     End Sub
 
     <Fact>
+    Public Sub A3_UIStringsAndPlaceholders()
+        Assert.Equal("About", ResXUI.About)
+        Assert.Equal("<p>Your message has been sent you shortly.</p>", ResXUI.easm_messagesentsuccessfully)
+        Assert.Null(ResXUI.easm_lickey)
+        Assert.Equal(1, ResXUI.Indian_Flag.Width)
+        Assert.Equal(1, ResXUI.applications_72.Width)
+        Assert.Equal(0, ResXUI.Alert.Length)
+        Dim all As Dictionary(Of String, Object) = Resource_Handler.GetResourceDictSO("ZENVETRO.CALRATRO", "ResXUI", "en-US", GetType(ResXUI).Assembly)
+        Assert.Equal("Add New", all("AddNew"))
+    End Sub
+
+    <Fact>
     Public Sub B2_TypedTextBecomesARangeBound()
         Assert.Equal(New Date(2024, 2, 29), DateUtility.GetDate("2024-02-29"))
         Assert.Equal(New Date(2024, 2, 29, 23, 59, 59, 999), DateUtility.GetDate("2024-02-29", DateUtility.DateRange.MaxDate))
