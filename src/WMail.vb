@@ -268,6 +268,7 @@ Public Class WMail
 
             client = New System.Net.Mail.SmtpClient(sServer, iPortOutgoing)
             client.Send(mail)
+            sResult = ResXUI.easm_messagesentsuccessfully
 
         Catch ex As Exception
             ' Any exception here becomes the returned text.
@@ -290,7 +291,7 @@ Public Class WMail
         Try
             ' Exceptions from SendMail_easm are mostly turned into text inside it, so this catch
             ' only sees what escapes that method.
-            SendMail_easm(sFrom, sTo, sCc, sBcc, sServer, sUserName, sPassword, sSubject, sBodyText, bBodyHTML, bSSLConnection, Attachments, iPortOutgoing)
+            sResult = SendMail_easm(sFrom, sTo, sCc, sBcc, sServer, sUserName, sPassword, sSubject, sBodyText, bBodyHTML, bSSLConnection, Attachments, iPortOutgoing)
         Catch ex As Exception
             sResult = ex.Message
         End Try

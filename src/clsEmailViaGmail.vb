@@ -140,7 +140,7 @@ Public Class clsEmailViaGmail
         client.Port = 587
         client.EnableSsl = True
 
-        client.Credentials = New NetworkCredential("mailer@mail.example", "YOUR_SMTP_PASSWORD")
+        client.Credentials = New NetworkCredential(UserName, Password)
         Try
             client.Send(msg)
             eMsg = "Success"
