@@ -1,0 +1,359 @@
+' One client connection of the SQL Server stand-in: reads TDS messages, runs them on its own
+' MariaDB connection and answers with TDS tokens.
+Imports System.Data
+Imports System.Net.Sockets
+Imports System.Text.RegularExpressions
+
+Public Class TdsSession
+    Private Class RpcParameter
+        Public Name As String
+        Public IsOutput As Boolean
+        Public Type As TdsType
+        Public Value As Object
+    End Class
+
+    Private ReadOnly client As TcpClient
+    Private ReadOnly stream As NetworkStream
+    Private db As MySqlConnection
+    Private transaction As MySqlTransaction
+    Private transactionId As Long
+    Private loginDatabase As String
+    Private packetSize As Integer = 4096
+
+    Public Sub New(tcpClient As TcpClient)
+        client = tcpClient
+        stream = tcpClient.GetStream()
+    End Sub
+
+    Public Sub Run()
+        Try
+            Do
+                Dim type, status As Byte
+                Dim message As Byte() = ReadMessage(type, status)
+                If message Is Nothing Then Exit Do
+                ' Status bits 0x08 and 0x10 ask for a reset of a pooled connection.
+                If (status And &H18) <> 0 AndAlso db IsNot Nothing Then ResetConnection()
+                Dim tokens As New BinaryWriter(New MemoryStream(), Encoding.Unicode)
+                Select Case type
+                    Case &H12 : SendMessage(Prelogin()) : Continue Do
+                    Case &H10 : Login(message, tokens)
+                    Case &H1 : Batch(message, tokens)
+                    Case &H3 : Rpc(message, tokens)
+                    Case &HE : TransactionRequest(message, tokens)
+                    Case &H6 : WriteDone(tokens, &HFD, &H20, 0, 0)
+                    Case Else : WriteError(tokens, 50000, "The stand-in does not handle TDS message type " & type & ".") : WriteDone(tokens, &HFD, 2, 0, 0)
+                End Select
+                SendMessage(CType(tokens.BaseStream, MemoryStream).ToArray())
+            Loop
+        Catch ex As IOException
+        Catch ex As ObjectDisposedException
+        Finally
+            If db IsNot Nothing Then db.Dispose()
+            client.Close()
+        End Try
+    End Sub
+
+#Region "Packets"
+    Private Function ReadExactly(count As Integer) As Byte()
+        Dim buffer(count - 1) As Byte
+        Dim read As Integer = 0
+        While read < count
+            Dim n As Integer = stream.Read(buffer, read, count - read)
+            If n = 0 Then Return Nothing
+            read += n
+        End While
+        Return buffer
+    End Function
+
+    ''' <summary>Reads the packets of one message and returns their joined payload.</summary>
+    Private Function ReadMessage(ByRef type As Byte, ByRef status As Byte) As Byte()
+        Dim payload As New MemoryStream()
+        Dim first As Boolean = True
+        Do
+            Dim header As Byte() = ReadExactly(8)
+            If header Is Nothing Then Return Nothing
+            If first Then type = header(0) : status = header(1) : first = False
+            Dim length As Integer = (CInt(header(2)) << 8) Or header(3)
+            Dim body As Byte() = ReadExactly(length - 8)
+            If body Is Nothing Then Return Nothing
+            payload.Write(body, 0, body.Length)
+            If (header(1) And 1) = 1 Then Return payload.ToArray()
+        Loop
+    End Function
+
+    ''' <summary>Sends a tabular-result message in packets of the negotiated size.</summary>
+    Private Sub SendMessage(payload As Byte())
+        Dim room As Integer = packetSize - 8
+        Dim offset As Integer = 0
+        Dim packetId As Byte = 1
+        Do
+            Dim count As Integer = Math.Min(room, payload.Length - offset)
+            Dim last As Boolean = offset + count >= payload.Length
+            Dim header As Byte() = {4, CByte(If(last, 1, 0)), CByte((count + 8) >> 8), CByte((count + 8) And &HFF), 0, 0, packetId, 0}
+            stream.Write(header, 0, 8)
+            stream.Write(payload, offset, count)
+            offset += count
+            packetId = CByte((packetId + 1) And &HFF)
+            If last Then Exit Do
+        Loop
+    End Sub
+#End Region
+
+#Region "Login"
+    ''' <summary>Answers PRELOGIN: version 15.0, encryption not supported, no MARS.</summary>
+    Private Shared Function Prelogin() As Byte()
+        Dim data As Byte() = {&HF, 0, 7, &HD0, 0, 0, 2, 0, 0, 0, 0, 0, 0}
+        Dim options As New MemoryStream()
+        Dim offset As Integer = 26
+        For Each item In {(0, 6), (1, 1), (2, 1), (3, 4), (4, 1)}
+            options.Write({CByte(item.Item1), CByte(offset >> 8), CByte(offset And &HFF), 0, CByte(item.Item2)}, 0, 5)
+            offset += item.Item2
+        Next
+        options.WriteByte(&HFF)
+        options.Write(data, 0, data.Length)
+        Return options.ToArray()
+    End Function
+
+    Private Shared Function LoginText(message As Byte(), at As Integer) As String
+        Dim offset As Integer = BitConverter.ToUInt16(message, at)
+        Dim length As Integer = BitConverter.ToUInt16(message, at + 2)
+        Return Encoding.Unicode.GetString(message, offset, length * 2)
+    End Function
+
+    Private Sub Login(message As Byte(), tokens As BinaryWriter)
+        packetSize = Math.Max(512, Math.Min(32767, BitConverter.ToInt32(message, 8)))
+        loginDatabase = LoginText(message, 68)
+        db = New MySqlConnection(Program.MariaDbConnectionString)
+        Try
+            db.Open()
+            RunPlain("SET SESSION sql_mode = 'MSSQL'")
+            If loginDatabase.Length > 0 Then RunPlain("USE " & Quote(loginDatabase))
+        Catch ex As MySqlException
+            WriteError(tokens, 4060, "Cannot open database """ & loginDatabase & """ requested by the login. " & ex.Message)
+            WriteDone(tokens, &HFD, 2, 0, 0)
+            Return
+        End Try
+        WriteEnvChange(tokens, 1, If(loginDatabase.Length > 0, loginDatabase, "master"), "master")
+        tokens.Write(CByte(&HE3)) : tokens.Write(CUShort(8)) : tokens.Write(CByte(7)) : tokens.Write(CByte(5)) : tokens.Write(TdsType.DefaultCollation) : tokens.Write(CByte(0))
+        WriteEnvChange(tokens, 4, packetSize.ToString(), "4096")
+        Dim progName As String = "Microsoft SQL Server"
+        tokens.Write(CByte(&HAD)) : tokens.Write(CUShort(10 + progName.Length * 2))
+        tokens.Write(CByte(1)) : tokens.Write({CByte(&H74), CByte(0), CByte(0), CByte(4)})
+        WriteBVarChar(tokens, progName)
+        tokens.Write({CByte(15), CByte(0), CByte(7), CByte(&HD0)})
+        WriteDone(tokens, &HFD, 0, 0, 0)
+    End Sub
+
+    Private Sub ResetConnection()
+        If transaction IsNot Nothing Then transaction.Rollback() : transaction = Nothing
+        If loginDatabase.Length > 0 Then RunPlain("USE " & Quote(loginDatabase))
+    End Sub
+
+    Private Sub RunPlain(sql As String)
+        Using command As New MySqlCommand(sql, db, transaction)
+            command.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Private Shared Function Quote(name As String) As String
+        Return "`" & name.Replace("`", "``") & "`"
+    End Function
+#End Region
+
+#Region "Requests"
+    ''' <summary>Skips ALL_HEADERS, whose first four bytes give its length.</summary>
+    Private Shared Function SkipHeaders(message As Byte()) As Integer
+        Return BitConverter.ToInt32(message, 0)
+    End Function
+
+    Private Sub Batch(message As Byte(), tokens As BinaryWriter)
+        Dim start As Integer = SkipHeaders(message)
+        Dim sql As String = Encoding.Unicode.GetString(message, start, message.Length - start)
+        Execute(Rewrite(sql), New List(Of RpcParameter), False, tokens)
+    End Sub
+
+    Private Sub Rpc(message As Byte(), tokens As BinaryWriter)
+        Dim r As New BinaryReader(New MemoryStream(message), Encoding.Unicode)
+        r.BaseStream.Position = SkipHeaders(message)
+        Dim nameLength As Integer = r.ReadUInt16()
+        Dim procedure As String
+        If nameLength = &HFFFF Then
+            Dim procId As Integer = r.ReadUInt16()
+            If procId <> 10 Then
+                WriteError(tokens, 50000, "The stand-in runs sp_executesql (10) only, not procedure id " & procId & ".")
+                WriteDone(tokens, &HFD, 2, 0, 0)
+                Return
+            End If
+            procedure = Nothing
+        Else
+            procedure = Encoding.Unicode.GetString(r.ReadBytes(nameLength * 2))
+        End If
+        r.ReadUInt16()
+        Dim parameters As New List(Of RpcParameter)
+        Try
+            While r.BaseStream.Position < r.BaseStream.Length
+                Dim p As New RpcParameter With {.Name = Encoding.Unicode.GetString(r.ReadBytes(r.ReadByte() * 2))}
+                p.IsOutput = (r.ReadByte() And 1) = 1
+                p.Type = TdsType.ReadInfo(r)
+                p.Value = p.Type.ReadValue(r)
+                parameters.Add(p)
+            End While
+        Catch ex As NotSupportedException
+            WriteError(tokens, 50000, ex.Message)
+            WriteDone(tokens, &HFE, 2, 0, 0)
+            Return
+        End Try
+        If procedure Is Nothing Then
+            ' sp_executesql: the statement, the parameter declarations, then the values.
+            Dim statement As String = Convert.ToString(parameters(0).Value)
+            Execute(Rewrite(statement), parameters.Skip(2).ToList(), True, tokens, False)
+        Else
+            Dim name As String = Rewrite(procedure).Replace("[", "").Replace("]", "")
+            Execute(name.Substring(name.LastIndexOf("."c) + 1), parameters, True, tokens, True)
+        End If
+    End Sub
+
+    Private Sub TransactionRequest(message As Byte(), tokens As BinaryWriter)
+        Dim request As Integer = BitConverter.ToUInt16(message, SkipHeaders(message))
+        Try
+            Select Case request
+                Case 5
+                    transaction = db.BeginTransaction()
+                    transactionId += 1
+                    tokens.Write(CByte(&HE3)) : tokens.Write(CUShort(11)) : tokens.Write(CByte(8)) : tokens.Write(CByte(8)) : tokens.Write(transactionId) : tokens.Write(CByte(0))
+                Case 7, 8
+                    If request = 7 Then transaction.Commit() Else transaction.Rollback()
+                    transaction = Nothing
+                    tokens.Write(CByte(&HE3)) : tokens.Write(CUShort(11)) : tokens.Write(CByte(If(request = 7, 9, 10))) : tokens.Write(CByte(0)) : tokens.Write(CByte(8)) : tokens.Write(transactionId)
+            End Select
+            WriteDone(tokens, &HFD, 0, 0, 0)
+        Catch ex As MySqlException
+            WriteError(tokens, ex.Number, ex.Message)
+            WriteDone(tokens, &HFD, 2, 0, 0)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Runs text or a stored procedure on MariaDB and writes each result set, the output values
+    ''' of a procedure and the closing DONE; a MariaDB error becomes an ERROR token.
+    ''' </summary>
+    Private Sub Execute(sql As String, parameters As List(Of RpcParameter), isRpc As Boolean, tokens As BinaryWriter, Optional isProcedure As Boolean = False)
+        Dim closing As Byte = If(isRpc, CByte(&HFE), CByte(&HFD))
+        Dim inner As Byte = If(isRpc, CByte(&HFF), CByte(&HFD))
+        Try
+            Using command As New MySqlCommand(sql, db, transaction)
+                command.CommandTimeout = 0
+                If isProcedure Then command.CommandType = CommandType.StoredProcedure
+                For Each p As RpcParameter In parameters
+                    command.Parameters.Add(New MySqlParameter(p.Name, p.Value) With {.Direction = If(p.IsOutput, ParameterDirection.InputOutput, ParameterDirection.Input)})
+                Next
+                Dim affected As Integer
+                Using reader As MySqlDataReader = command.ExecuteReader()
+                    Do
+                        If reader.FieldCount > 0 Then WriteResultSet(reader, tokens, inner)
+                    Loop While reader.NextResult()
+                    affected = reader.RecordsAffected
+                End Using
+                If isProcedure Then
+                    tokens.Write(CByte(&H79)) : tokens.Write(0)
+                    Dim ordinal As Integer = 0
+                    For Each p As RpcParameter In parameters
+                        If p.IsOutput Then
+                            tokens.Write(CByte(&HAC)) : tokens.Write(CUShort(ordinal))
+                            WriteBVarChar(tokens, p.Name)
+                            tokens.Write(CByte(1)) : tokens.Write(0) : tokens.Write(CUShort(1))
+                            p.Type.WriteInfo(tokens)
+                            p.Type.WriteValue(tokens, command.Parameters(ordinal).Value)
+                        End If
+                        ordinal += 1
+                    Next
+                End If
+                WriteDone(tokens, closing, If(affected >= 0, &H10, 0), &HC3, Math.Max(affected, 0))
+            End Using
+        Catch ex As MySqlException
+            WriteError(tokens, ex.Number, ex.Message)
+            WriteDone(tokens, closing, 2, 0, 0)
+        Catch ex As Exception When TypeOf ex Is NotSupportedException OrElse TypeOf ex Is InvalidOperationException OrElse TypeOf ex Is FormatException
+            WriteError(tokens, 50000, ex.Message)
+            WriteDone(tokens, closing, 2, 0, 0)
+        End Try
+    End Sub
+
+    Private Shared Sub WriteResultSet(reader As MySqlDataReader, tokens As BinaryWriter, doneToken As Byte)
+        Dim rows As New List(Of Object())
+        While reader.Read()
+            Dim values(reader.FieldCount - 1) As Object
+            reader.GetValues(values)
+            rows.Add(values)
+        End While
+        Dim types As New List(Of TdsType)
+        tokens.Write(CByte(&H81)) : tokens.Write(CUShort(reader.FieldCount))
+        For i As Integer = 0 To reader.FieldCount - 1
+            Dim column As Integer = i
+            Dim type As TdsType = TdsType.ForColumn(reader.GetFieldType(i), rows.Select(Function(row) row(column)))
+            types.Add(type)
+            tokens.Write(0) : tokens.Write(CUShort(&H9))
+            type.WriteInfo(tokens)
+            WriteBVarChar(tokens, reader.GetName(i))
+        Next
+        For Each row As Object() In rows
+            tokens.Write(CByte(&HD1))
+            For i As Integer = 0 To row.Length - 1
+                types(i).WriteValue(tokens, row(i))
+            Next
+        Next
+        WriteDone(tokens, doneToken, &H11, &HC1, rows.Count)
+    End Sub
+#End Region
+
+#Region "SQL rewriting"
+    ''' <summary>
+    ''' Rewrites, outside string literals, what MariaDB cannot read as SQL Server text: the dbo
+    ''' schema, SET NOCOUNT, a USE ended by a line break, two-argument ISNULL, GETDATE, the catalog functions and the @@
+    ''' variables that have a MariaDB counterpart under another name.
+    ''' </summary>
+    Public Shared Function Rewrite(sql As String) As String
+        Dim parts As String() = Regex.Split(sql, "('(?:[^']|'')*')")
+        For i As Integer = 0 To parts.Length - 1 Step 2
+            Dim s As String = parts(i)
+            s = Regex.Replace(s, "\bSET\s+NOCOUNT\s+(ON|OFF)\s*;?", "", RegexOptions.IgnoreCase)
+            ' T-SQL ends "USE [db]" with a line break; MariaDB needs a semicolon.
+            s = Regex.Replace(s, "\bUSE\s+(\[[^\]]+\]|\w+)[ \t]*\r?\n", "USE $1;" & vbLf, RegexOptions.IgnoreCase)
+            s = Regex.Replace(s, "(\[dbo\]|\bdbo)\s*\.\s*", "", RegexOptions.IgnoreCase)
+            s = Regex.Replace(s, "\bISNULL\s*\(", "IFNULL(", RegexOptions.IgnoreCase)
+            s = Regex.Replace(s, "\bGETDATE\s*\(\s*\)", "NOW()", RegexOptions.IgnoreCase)
+            s = Regex.Replace(s, "(?<![.\w])OBJECT_ID\s*\(", "sys.OBJECT_ID(DATABASE(), ", RegexOptions.IgnoreCase)
+            s = Regex.Replace(s, "(?<![.\w])SERVERPROPERTY\s*\(", "sys.SERVERPROPERTY(", RegexOptions.IgnoreCase)
+            s = Regex.Replace(s, "@@(servername|spid|rowcount|trancount|language)\b",
+                              Function(m) New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase) From {
+                                  {"servername", "@@hostname"}, {"spid", "CONNECTION_ID()"}, {"rowcount", "ROW_COUNT()"},
+                                  {"trancount", "@@in_transaction"}, {"language", "@@lc_messages"}}(m.Groups(1).Value), RegexOptions.IgnoreCase)
+            parts(i) = s
+        Next
+        Return String.Concat(parts)
+    End Function
+#End Region
+
+#Region "Tokens"
+    Private Shared Sub WriteBVarChar(w As BinaryWriter, text As String)
+        w.Write(CByte(text.Length)) : w.Write(Encoding.Unicode.GetBytes(text))
+    End Sub
+
+    Private Shared Sub WriteEnvChange(w As BinaryWriter, type As Byte, newValue As String, oldValue As String)
+        w.Write(CByte(&HE3)) : w.Write(CUShort(3 + 2 * (newValue.Length + oldValue.Length)))
+        w.Write(type) : WriteBVarChar(w, newValue) : WriteBVarChar(w, oldValue)
+    End Sub
+
+    Private Shared Sub WriteDone(w As BinaryWriter, token As Byte, status As Integer, command As Integer, count As Long)
+        w.Write(token) : w.Write(CUShort(status)) : w.Write(CUShort(command)) : w.Write(count)
+    End Sub
+
+    Private Shared Sub WriteError(w As BinaryWriter, number As Integer, text As String)
+        Dim server As String = "StandIn"
+        w.Write(CByte(&HAA)) : w.Write(CUShort(4 + 1 + 1 + 2 + text.Length * 2 + 1 + server.Length * 2 + 1 + 4))
+        w.Write(number) : w.Write(CByte(1)) : w.Write(CByte(16))
+        w.Write(CUShort(text.Length)) : w.Write(Encoding.Unicode.GetBytes(text))
+        WriteBVarChar(w, server) : w.Write(CByte(0)) : w.Write(0)
+    End Sub
+#End Region
+End Class
