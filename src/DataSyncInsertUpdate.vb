@@ -94,7 +94,17 @@ Public Class DataSyncInsertUpdate
     End Function
 
 
+    ''' <summary>
+    ''' Runs the command on its own connection, opened here and closed afterwards; True when it
+    ''' reports more than zero affected rows.
+    ''' </summary>
     Public Async Function Execute() As Task(Of Boolean)
+        Try
+            If _SqlConnection.State = ConnectionState.Closed Then Await _SqlConnection.OpenAsync()
+            Return Await Cmd.ExecuteNonQueryAsync() > 0
+        Finally
+            If _SqlConnection.State = ConnectionState.Open Then _SqlConnection.Close()
+        End Try
     End Function
 
 

@@ -803,6 +803,7 @@ Public Class MxSql
                 .Parameters.Add("@ppSchema", SqlDbType.VarChar, 100).Value = Schema
                 .Parameters.Add("@ppDatabase", SqlDbType.VarChar, 100).Value = Database
             End With
+            sconnection.Open()
             Return CType(sCommand.ExecuteScalar(), String)
         Catch exSql As SqlClient.SqlException
             Throw exSql
@@ -859,7 +860,7 @@ Public Class MxSql
                                                Optional ppDatabase As String = Nothing) As String
         Try
             ' Same pattern as the method above. The value is Long, so it is sent as BigInt.
-            Dim sqlName As String = "[dbo].[spx__SQLP__DelColumnValueUniqueIdentifier]"
+            Dim sqlName As String = "[dbo].[spx__SQLP__DelColumnValueInteger]"
             Using sqlConnection As New SqlClient.SqlConnection(ConStr)
                 sqlConnection.Open()
                 Using trans As SqlClient.SqlTransaction = sqlConnection.BeginTransaction

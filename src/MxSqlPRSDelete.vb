@@ -28,7 +28,7 @@ Public Class MxSqlPRSDelete
             ' Set Connection
             _SqlConnection = New SqlConnection(_sqlcs)
             ' Open Connection
-            _SqlConnection.OpenAsync()
+            _SqlConnection.Open()
             ' Intialize Command
             Cmd = New SqlCommand(_sqlCmdTxt, _SqlConnection)
             'Set Command type
@@ -42,7 +42,7 @@ Public Class MxSqlPRSDelete
     End Sub
     Public Function Delete() As String
         Try
-            Cmd.ExecuteNonQueryAsync()
+            Cmd.ExecuteNonQuery()
             _SqlConnection.Close()
         Catch ex As SqlException
             Throw ex

@@ -51,7 +51,7 @@ Public Class MxSqlPRSInsert
             ' Set Connection
             _SqlConnection = New SqlConnection(_sqlcs)
             ' Open Connection
-            _SqlConnection.OpenAsync()
+            _SqlConnection.Open()
             ' Intialize Command
             Cmd = New SqlCommand(_sqlCmdTxt, _SqlConnection)
             'Set Command type

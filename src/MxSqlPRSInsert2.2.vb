@@ -31,7 +31,7 @@ Partial Public Class MxSqlPRSInsert2
 
             Else
                 'declare command
-                Cmd.ExecuteNonQueryAsync()
+                Await Cmd.ExecuteNonQueryAsync()
 
             End If
 

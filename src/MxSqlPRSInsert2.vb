@@ -60,7 +60,7 @@ Public Class MxSqlPRSInsert2
     End Sub
     Public Function Open(Optional GetOutputParam As Boolean = True) As String
         Try ' Open Connection
-            _SqlConnection.OpenAsync()
+            _SqlConnection.Open()
         Catch ex As SqlException
             Throw ex
         End Try

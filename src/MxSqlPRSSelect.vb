@@ -122,7 +122,7 @@ Public Class MxSqlPRSSelect
             ' Set Connection
             _SqlConnection = New SqlConnection(_sqlcs)
             ' Open Connection
-            _SqlConnection.OpenAsync()
+            _SqlConnection.Open()
             ' Intialize Command
             ' Create the SqlCommand object
             Cmd = New SqlCommand(_sqlCmdTxt, _SqlConnection)
@@ -138,7 +138,6 @@ Public Class MxSqlPRSSelect
         Try
             Using da As New SqlDataAdapter(Cmd)
                 Using ds As New DataSet
-                    _SqlConnection.OpenAsync()
                     da.Fill(ds)
                     SelectDS = ds
                     _SqlConnection.Close()
@@ -152,7 +151,6 @@ Public Class MxSqlPRSSelect
         Try
             Using da As New SqlDataAdapter(Cmd)
                 Dim dt As New DataTable
-                _SqlConnection.OpenAsync()
                 da.Fill(dt)
                 SelectDT = dt
                 _SqlConnection.Close()

@@ -54,7 +54,7 @@ Public Class SqlTests
         Dim mx As New MxSql()
         Assert.True(mx.ExistsAnyTable(sql.ConnectionString))
         Assert.True(mx.ExistsAnyProcedure(sql.ConnectionString))
-        Assert.False(mx.ExistsAnyFunction(sql.ConnectionString))
+        Assert.True(mx.ExistsAnyFunction(sql.ConnectionString))
         mx.ThisConnection = New SqlConnection(sql.ConnectionString)
         mx.ThisConnection.Open()
         Assert.True(mx.IfExistObjectSchemaTable("Customers"))

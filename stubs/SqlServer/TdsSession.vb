@@ -243,10 +243,20 @@ Public Class TdsSession
         Try
             Using command As New MySqlCommand(sql, db, transaction)
                 command.CommandTimeout = 0
-                If isProcedure Then command.CommandType = CommandType.StoredProcedure
                 For Each p As RpcParameter In parameters
                     command.Parameters.Add(New MySqlParameter(p.Name, p.Value) With {.Direction = If(p.IsOutput, ParameterDirection.InputOutput, ParameterDirection.Input)})
                 Next
+                If isProcedure Then
+                    command.CommandType = CommandType.StoredProcedure
+                    ' SQL Server lets a call leave out parameters that have defaults; MariaDB has
+                    ' no defaults, so those arrive as NULL.
+                    For Each declared As KeyValuePair(Of String, String) In ProcedureParameters(sql)
+                        If Not parameters.Any(Function(p) String.Equals(p.Name.TrimStart("@"c), declared.Key, StringComparison.OrdinalIgnoreCase)) Then
+                            command.Parameters.Add(New MySqlParameter("@" & declared.Key, DBNull.Value) With {
+                                .Direction = If(declared.Value = "IN", ParameterDirection.Input, If(declared.Value = "OUT", ParameterDirection.Output, ParameterDirection.InputOutput))})
+                        End If
+                    Next
+                End If
                 Dim affected As Integer
                 Using reader As MySqlDataReader = command.ExecuteReader()
                     Do
@@ -273,11 +283,25 @@ Public Class TdsSession
         Catch ex As MySqlException
             WriteError(tokens, ex.Number, ex.Message)
             WriteDone(tokens, closing, 2, 0, 0)
-        Catch ex As Exception When TypeOf ex Is NotSupportedException OrElse TypeOf ex Is InvalidOperationException OrElse TypeOf ex Is FormatException
+        Catch ex As Exception When Not TypeOf ex Is IOException
             WriteError(tokens, 50000, ex.Message)
             WriteDone(tokens, closing, 2, 0, 0)
         End Try
     End Sub
+
+    ''' <summary>The procedure's parameters with their modes (IN, OUT, INOUT).</summary>
+    Private Function ProcedureParameters(procedure As String) As List(Of KeyValuePair(Of String, String))
+        Dim declared As New List(Of KeyValuePair(Of String, String))
+        Using command As New MySqlCommand("SELECT PARAMETER_NAME, PARAMETER_MODE FROM information_schema.PARAMETERS WHERE SPECIFIC_SCHEMA = DATABASE() AND SPECIFIC_NAME = @name AND ORDINAL_POSITION > 0", db, transaction)
+            command.Parameters.AddWithValue("@name", procedure)
+            Using reader As MySqlDataReader = command.ExecuteReader()
+                While reader.Read()
+                    declared.Add(New KeyValuePair(Of String, String)(reader.GetString(0), reader.GetString(1)))
+                End While
+            End Using
+        End Using
+        Return declared
+    End Function
 
     Private Shared Sub WriteResultSet(reader As MySqlDataReader, tokens As BinaryWriter, doneToken As Byte)
         Dim rows As New List(Of Object())
@@ -316,7 +340,7 @@ Public Class TdsSession
         Dim parts As String() = Regex.Split(sql, "('(?:[^']|'')*')")
         For i As Integer = 0 To parts.Length - 1 Step 2
             Dim s As String = parts(i)
-            s = Regex.Replace(s, "\bSET\s+NOCOUNT\s+(ON|OFF)\s*;?", "", RegexOptions.IgnoreCase)
+            s = Regex.Replace(s, "\bSET\s+(NOCOUNT|FMTONLY|NO_BROWSETABLE)\s+(ON|OFF)\s*;?", "", RegexOptions.IgnoreCase)
             ' T-SQL ends "USE [db]" with a line break; MariaDB needs a semicolon.
             s = Regex.Replace(s, "\bUSE\s+(\[[^\]]+\]|\w+)[ \t]*\r?\n", "USE $1;" & vbLf, RegexOptions.IgnoreCase)
             s = Regex.Replace(s, "(\[dbo\]|\bdbo)\s*\.\s*", "", RegexOptions.IgnoreCase)
