@@ -3,7 +3,8 @@ Imports System.Net
 Imports System.Net.Sockets
 
 ''' <summary>
-''' MariaDB in a private data folder, the SQL Server stand-in (stubs/SqlServer) in front of it and
+''' MariaDB in a private data folder, the SQL Server stand-in (stubs/SqlServer) in front of it on
+''' port 14333 (App.config's MLDNDat points there), the reference database MLDNDat (src/Database/Reference) and
 ''' database CalratroTest with the library's scripts (src/Database) loaded.
 ''' </summary>
 Public Class SqlServerFixture
@@ -20,23 +21,28 @@ Public Class SqlServerFixture
         Dim dbPort As Integer = FreePort()
         mariadb = Start("mariadbd", $"--no-defaults --datadir={folder}/data --socket={folder}/sock --port={dbPort} --bind-address=127.0.0.1 --user=root --skip-grant-tables --sql-mode=MSSQL --log-error={folder}/error.log")
         WaitFor(dbPort)
-        Dim tdsPort As Integer = FreePort()
+        Const tdsPort As Integer = 14333
         standIn = Start("mono", $"{RepoRoot}/stubs/SqlServer/bin/Debug/net48/SqlServerStandIn.exe {tdsPort} ""Server=127.0.0.1;Port={dbPort};User ID=root""")
         WaitFor(tdsPort)
         MasterConnectionString = $"Data Source=127.0.0.1,{tdsPort};User ID=sa;Password=standin;Pooling=false"
         Using connection As New SqlConnection(MasterConnectionString)
             connection.Open()
-            Call New SqlCommand("CREATE DATABASE CalratroTest", connection).ExecuteNonQuery()
+            Call New SqlCommand("CREATE DATABASE CalratroTest; CREATE DATABASE MLDNDat", connection).ExecuteNonQuery()
         End Using
-        For Each script As String In Directory.GetFiles(Path.Combine(RepoRoot, "src", "Database"), "*.sql").OrderBy(Function(f) f)
-            Run("bash", $"-c ""mariadb --no-defaults -S {folder}/sock CalratroTest < '{script}'""")
-        Next
+        Load("CalratroTest", Path.Combine(RepoRoot, "src", "Database"))
+        Load("MLDNDat", Path.Combine(RepoRoot, "src", "Database", "Reference"))
         ConnectionString = MasterConnectionString & ";Initial Catalog=CalratroTest"
     End Sub
 
-    ''' <summary>Runs SQL on CalratroTest, straight through the stand-in.</summary>
-    Public Sub Exec(sql As String)
-        Using connection As New SqlConnection(ConnectionString)
+    Private Sub Load(database As String, scripts As String)
+        For Each script As String In Directory.GetFiles(scripts, "*.sql").OrderBy(Function(f) f)
+            Run("bash", $"-c ""mariadb --no-defaults -S {folder}/sock {database} < '{script}'""")
+        Next
+    End Sub
+
+    ''' <summary>Runs SQL on CalratroTest (or another database), straight through the stand-in.</summary>
+    Public Sub Exec(sql As String, Optional database As String = "CalratroTest")
+        Using connection As New SqlConnection(MasterConnectionString & ";Initial Catalog=" & database)
             connection.Open()
             Call New SqlCommand(sql, connection).ExecuteNonQuery()
         End Using
