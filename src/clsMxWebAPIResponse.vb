@@ -20,7 +20,7 @@ Partial Public Class clsMxWebAPIResponse
                 .Append("&")
                 .Append("AG=" & System.Web.HttpUtility.UrlEncode(AG.ToString.Trim))
                 .Append("&")
-                .Append("S = " & System.Web.HttpUtility.UrlEncode(S.ToString.Trim))
+                .Append("S=" & System.Web.HttpUtility.UrlEncode(S.ToString.Trim))
                 .Append("&")
                 .Append("K=" & System.Web.HttpUtility.UrlEncode(K.ToString.Trim))
                 .Append("&")
@@ -51,7 +51,7 @@ Partial Public Class clsMxWebAPIResponse
         Try
             Dim _info As New System.Text.StringBuilder
             With _info
-                .Append("BoundByUserID = " & System.Web.HttpUtility.UrlEncode(BoundByUserID.ToString.Trim))
+                .Append("BoundByUserID=" & System.Web.HttpUtility.UrlEncode(BoundByUserID.ToString.Trim))
                 .Append("&")
                 .Append("APIResponse=" & APIResponse.ToString.Trim)
             End With
@@ -73,7 +73,7 @@ Partial Public Class clsMxWebAPIResponse
         Try
             Dim _info As New System.Text.StringBuilder
             With _info
-                .Append("S = " & System.Web.HttpUtility.UrlEncode(S.ToString.Trim))
+                .Append("S=" & System.Web.HttpUtility.UrlEncode(S.ToString.Trim))
                 .Append("&")
                 .Append("APIResponse=" & APIResponse.ToString.Trim)
             End With

@@ -13,7 +13,7 @@ Public Class CompanyDataTests
             sql.Exec("DELETE FROM " & table)
         Next
         sql.Exec($"INSERT INTO aipsSerialsActiveCompany (PK_aipsSerialsActiveCompany, MxCmp, CompanyCode, Title) VALUES (UUID(), '{Company}', 'C1', 'Lima Traders')")
-        sql.Exec($"INSERT INTO aipsSerialsActiveLocations VALUES ('10000000-0000-0000-0000-000000000001', '{Company}', 'HQ', 'Head office')")
+        sql.Exec($"INSERT INTO aipsSerialsActiveLocations (PK_aipsSerialsActiveLocations, MxCmp, LocationCode, Title) VALUES ('10000000-0000-0000-0000-000000000001', '{Company}', 'HQ', 'Head office')")
         sql.Exec($"INSERT INTO aipsSerialsActiveDepartments VALUES (UUID(), '{Company}', 'D1', 'Stores')")
         sql.Exec($"INSERT INTO aipsSerialsActiveCustomers VALUES (UUID(), '{Company}', 'CU1', 'Bo Chen'), (UUID(), 'another-company', 'CU2', 'Cy Diaz')")
         sql.Exec($"INSERT INTO aipsSerialsActiveSuppliers VALUES (UUID(), '{Company}', 'S1', 'Ink Works')")
@@ -92,6 +92,7 @@ Public Class CompanyDataTests
         sql.Exec("INSERT INTO aipsSerials12 (PK_aipsSerials12, Culture, Category, SPN, Code, Title) VALUES (UUID(), 'enUS', 'Books', 'P1', 'B1', 'Novel'), (UUID(), 'enUS', 'Books', 'P2', 'B2', 'Atlas'), (UUID(), 'frFR', 'Books', 'P1', 'B1', 'Roman'), (UUID(), 'enUS', 'Toys', 'P1', 'T1', 'Kite')", "MLDNDat")
         sql.Exec("INSERT INTO WorldCities (PK_WorldCities, Country, State, City, Locality) VALUES (UUID(), 'India', 'Goa', 'Panaji', 'Miramar'), (UUID(), 'India', 'Goa', 'Margao', 'Fatorda'), (UUID(), 'Chile', 'RM', 'Santiago', 'Providencia')", "MLDNDat")
         sql.Exec("INSERT INTO VehiclesMake (PK_VehiclesMake, Make) VALUES (UUID(), 'Tata'); INSERT INTO VehiclesModel (PK_VehiclesModel, Make, Model) VALUES (UUID(), 'Tata', 'Nano')", "MLDNDat")
+        SqlServerFixture.KeepAppConfigConnectionStrings()
         Dim ref As New clsMLDATSQLServerData()
         Assert.Equal({"Atlas", "Novel"}, ref.prs_aipsSerials12_Category_SelectRecords(" Books ").Tables(0).AsEnumerable().Select(Function(r) r("Title").ToString()))
         Assert.Equal("Roman", ref.prs_aipsSerials12_Category_SelectRecords("Books", "P1", "fr-FR").Tables(0).Rows.Cast(Of DataRow).Single()("Title"))

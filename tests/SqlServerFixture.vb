@@ -5,7 +5,7 @@ Imports System.Net.Sockets
 ''' <summary>
 ''' MariaDB in a private data folder, the SQL Server stand-in (stubs/SqlServer) in front of it on
 ''' port 14333 (App.config's MLDNDat points there), the reference database MLDNDat (src/Database/Reference) and
-''' database CalratroTest with the library's scripts (src/Database) loaded.
+''' database CalratroTest with the library's scripts (src/Database) loaded, and the cloud stand-in.
 ''' </summary>
 Public Class SqlServerFixture
     Implements IDisposable
@@ -13,7 +13,9 @@ Public Class SqlServerFixture
     Public ReadOnly MasterConnectionString As String
     Public ReadOnly ConnectionString As String
     Private ReadOnly folder As String = Path.Combine(Path.GetTempPath(), "calratro-sql-" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly mariadb, standIn As Process
+    ''' <summary>The cloud stand-in (stubs/Cloud), storing into CalratroTest and reading MLDNDat.</summary>
+    Public ReadOnly CloudUrl As String
+    Private ReadOnly mariadb, standIn, cloud As Process
 
     Public Sub New()
         Directory.CreateDirectory(folder)
@@ -32,6 +34,25 @@ Public Class SqlServerFixture
         Load("CalratroTest", Path.Combine(RepoRoot, "src", "Database"))
         Load("MLDNDat", Path.Combine(RepoRoot, "src", "Database", "Reference"))
         ConnectionString = MasterConnectionString & ";Initial Catalog=CalratroTest"
+        Dim cloudPort As Integer = FreePort()
+        cloud = Start("mono", $"{RepoRoot}/stubs/Cloud/bin/Debug/net48/CloudStandIn.exe {cloudPort} ""{ConnectionString}"" ""{MasterConnectionString};Initial Catalog=MLDNDat""")
+        WaitFor(cloudPort)
+        CloudUrl = $"http://127.0.0.1:{cloudPort}/"
+    End Sub
+
+    ''' <summary>
+    ''' Under Mono the first use of System.Web's HttpUtility puts System.Web's configuration system
+    ''' in place, which does not read the test assembly's App.config; this carries App.config's
+    ''' MLDNDat entry over when it is missing.
+    ''' </summary>
+    Public Shared Sub KeepAppConfigConnectionStrings()
+        If System.Configuration.ConfigurationManager.ConnectionStrings("MLDNDat") IsNot Nothing Then Return
+        Dim appConfig = XDocument.Load(AppDomain.CurrentDomain.SetupInformation.ConfigurationFile)
+        Dim entry = appConfig.Descendants("add").First(Function(e) e.Attribute("name").Value = "MLDNDat")
+        Dim settings = System.Configuration.ConfigurationManager.ConnectionStrings
+        Dim readOnlyFlag = GetType(System.Configuration.ConfigurationElement).GetField("readOnly", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        readOnlyFlag.SetValue(settings, False)
+        settings.Add(New System.Configuration.ConnectionStringSettings("MLDNDat", entry.Attribute("connectionString").Value))
     End Sub
 
     Private Sub Load(database As String, scripts As String)
@@ -89,6 +110,7 @@ Public Class SqlServerFixture
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        cloud.Kill()
         standIn.Kill()
         mariadb.Kill()
     End Sub

@@ -1,13 +1,21 @@
 -- The company database's tables that the library's procedures and SQL read, in their plainest
 -- form (MariaDB, sql_mode MSSQL). Keys are uniqueidentifiers held as CHAR(36); MxCmp is the company.
 
+-- The company row also holds what clsRASSas.SetCompanyVariablesFromDatarow reads.
 CREATE TABLE IF NOT EXISTS aipsSerialsActiveCompany (
-  PK_aipsSerialsActiveCompany CHAR(36) NOT NULL PRIMARY KEY, MxCmp CHAR(36) NOT NULL,
-  CompanyCode NVARCHAR(50), Title NVARCHAR(250), CreatedOn DATETIME DEFAULT CURRENT_TIMESTAMP);
+  PK_aipsSerialsActiveCompany CHAR(36) NOT NULL PRIMARY KEY, MxCmp CHAR(36) NOT NULL, EntityID NVARCHAR(50),
+  CompanyCode NVARCHAR(50), Title NVARCHAR(250), Category NVARCHAR(250), SubCategory NVARCHAR(250), Status NVARCHAR(10) DEFAULT 'a',
+  CompanyType NVARCHAR(50), IndustryType NVARCHAR(50), TAXType NVARCHAR(50), GSTRegistration NVARCHAR(50), GSTIN NVARCHAR(20),
+  GSTSTATE NVARCHAR(50), PAN NVARCHAR(20), TAN NVARCHAR(20), CIN NVARCHAR(30), SHOPACTNO NVARCHAR(50), UDYAMNO NVARCHAR(50),
+  FSSAI NVARCHAR(50), IEC NVARCHAR(50), DRUGLICENSE NVARCHAR(50), fyBegin DATETIME, boBegin DATETIME,
+  QTY1Enabled BIT NOT NULL DEFAULT 1, QTY1FORMAT NVARCHAR(10) DEFAULT '0.00', QTY2Enabled BIT NOT NULL DEFAULT 0,
+  QTY2FORMAT NVARCHAR(10) DEFAULT '0.00', QTY3Enabled BIT NOT NULL DEFAULT 0, QTY3FORMAT NVARCHAR(10) DEFAULT '0.00',
+  AMTMASK NVARCHAR(10) DEFAULT 'n2', TSPREFIX NVARCHAR(10), CreatedOn DATETIME DEFAULT CURRENT_TIMESTAMP);
 
+-- Locations; MxLOC, Category, SubCategory and Status are read by SetLocationVariablesFromDatarow.
 CREATE TABLE IF NOT EXISTS aipsSerialsActiveLocations (
   PK_aipsSerialsActiveLocations CHAR(36) NOT NULL PRIMARY KEY, MxCmp CHAR(36) NOT NULL,
-  LocationCode NVARCHAR(50), Title NVARCHAR(250));
+  LocationCode NVARCHAR(50), Title NVARCHAR(250), MxLOC CHAR(36), Category NVARCHAR(250), SubCategory NVARCHAR(250), Status NVARCHAR(10) DEFAULT 'a');
 
 CREATE TABLE IF NOT EXISTS aipsSerialsActiveDepartments (
   PK_aipsSerialsActiveDepartments CHAR(36) NOT NULL PRIMARY KEY, MxCmp CHAR(36) NOT NULL,
