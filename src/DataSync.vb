@@ -214,9 +214,9 @@ Public Class DataSync
                 Dim newRow As DataRow = dt.NewRow()
                 For Each col As DataColumn In dtSource.Columns
                     If row.IsNull(col) Then
-                        newRow(col) = DBNull.Value
+                        newRow(col.ColumnName) = DBNull.Value
                     Else
-                        newRow(col) = row(col)
+                        newRow(col.ColumnName) = row(col)
                     End If
                 Next
                 dt.Rows.Add(newRow)
@@ -252,9 +252,9 @@ Public Class DataSync
                     Dim newRow As DataRow = tableClone.NewRow()
                     For Each col As DataColumn In dt.Columns
                         If row.IsNull(col) Then
-                            newRow(col) = DBNull.Value
+                            newRow(col.ColumnName) = DBNull.Value
                         Else
-                            newRow(col) = row(col)
+                            newRow(col.ColumnName) = row(col)
                         End If
                     Next
                     tableClone.Rows.Add(newRow)

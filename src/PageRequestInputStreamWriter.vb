@@ -46,6 +46,7 @@ Public Class PageRequestInputStreamWriter
         Dim tmpFilePath As String = MapPathInsideRoot($"{FileNameWithoutExtension}.tmp")
         Dim savedFilePath As String = MapPathInsideRoot($"{FileNameWithoutExtension}{FileExtension}")
         System.IO.File.WriteAllBytes(tmpFilePath, pdfImageBytes)
+        System.IO.File.WriteAllBytes(savedFilePath, pdfImageBytes)
 
         Return Nothing
     End Function

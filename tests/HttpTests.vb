@@ -12,6 +12,13 @@ Public Class LocalWebServer
     Private ReadOnly listener As New HttpListener()
     Public Shared ReadOnly Png As Byte() = MakePng()
 
+    ''' <summary>Whether answers carry a Content-Length header; otherwise they are chunked.</summary>
+    Protected Overridable ReadOnly Property SendsLength As Boolean
+        Get
+            Return False
+        End Get
+    End Property
+
     Public Sub New()
         Dim probe As New TcpListener(IPAddress.Loopback, 0)
         probe.Start()
@@ -54,6 +61,7 @@ Public Class LocalWebServer
                 body = System.Text.Encoding.UTF8.GetBytes("missing")
             End If
             ctx.Response.ContentType = type
+            If SendsLength Then ctx.Response.ContentLength64 = body.Length
             ctx.Response.OutputStream.Write(body, 0, body.Length)
             ctx.Response.Close()
         End While
@@ -62,6 +70,17 @@ Public Class LocalWebServer
     Public Sub Dispose() Implements IDisposable.Dispose
         listener.Close()
     End Sub
+End Class
+
+''' <summary>The same server, answering with a Content-Length header.</summary>
+Public Class LengthWebServer
+    Inherits LocalWebServer
+
+    Protected Overrides ReadOnly Property SendsLength As Boolean
+        Get
+            Return True
+        End Get
+    End Property
 End Class
 
 Public Class HttpTests
