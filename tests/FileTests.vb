@@ -1,6 +1,5 @@
 Imports System.Drawing
 Imports System.Drawing.Imaging
-Imports System.Net.Sockets
 
 Public Class FileTests
     Private ReadOnly folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName
@@ -136,10 +135,7 @@ Public Class FileTests
         Dim root As String = Directory.CreateDirectory(Path.Combine(folder, "ftp")).FullName
         Directory.CreateDirectory(Path.Combine(root, "httpdocs"))
         File.WriteAllText(Path.Combine(root, "httpdocs", "hello.txt"), "hello ftp")
-        Dim listener As New TcpListener(Net.IPAddress.Loopback, 0)
-        listener.Start()
-        Dim port As Integer = CType(listener.LocalEndpoint, Net.IPEndPoint).Port
-        listener.Stop()
+        Dim port As Integer = SqlServerFixture.FreePort()
         ' Debian's pyftpdlib, starting sessions in binary mode as most servers do, so SIZE is answered.
         Dim script As String = "import sys;from pyftpdlib.authorizers import DummyAuthorizer;from pyftpdlib.handlers import FTPHandler;from pyftpdlib.servers import FTPServer" & vbLf &
             "class Binary(FTPHandler):" & vbLf & "    def __init__(self, *a, **k): super().__init__(*a, **k); self._current_type = 'i'" & vbLf &
@@ -149,18 +145,7 @@ Public Class FileTests
         start.Arguments = $"-c ""{script}"" {port} {root}"
         Using server As Process = Process.Start(start)
             Try
-                Dim ready As Boolean = False
-                For i As Integer = 1 To 50
-                    Try
-                        Using c As New TcpClient("127.0.0.1", port)
-                            ready = True
-                        End Using
-                        Exit For
-                    Catch ex As SocketException
-                        Threading.Thread.Sleep(100)
-                    End Try
-                Next
-                Assert.True(ready)
+                SqlServerFixture.WaitFor(port)
                 Dim ftp As New MLFTPClass With {.FTPServer = $"127.0.0.1:{port}", .Network_UserID = "ana", .Network_Pwd = "secret", .LocalFolder = folder}
                 ftp.GotoRootFolder()
                 Dim uri As String = $"ftp://127.0.0.1:{port}/httpdocs/"

@@ -1,6 +1,5 @@
 Imports System.Drawing
 Imports System.Net
-Imports System.Net.Sockets
 
 ''' <summary>
 ''' An HTTP server on 127.0.0.1 for the client jobs: text, XML, JSON, a PNG, an echo of POSTs
@@ -20,10 +19,7 @@ Public Class LocalWebServer
     End Property
 
     Public Sub New()
-        Dim probe As New TcpListener(IPAddress.Loopback, 0)
-        probe.Start()
-        Url = $"http://127.0.0.1:{CType(probe.LocalEndpoint, IPEndPoint).Port}/"
-        probe.Stop()
+        Url = $"http://127.0.0.1:{SqlServerFixture.FreePort()}/"
         listener.Prefixes.Add(Url)
         listener.Start()
         Task.Run(AddressOf Serve)

@@ -1,5 +1,3 @@
-Imports System.Net.Sockets
-
 ''' <summary>
 ''' Debian's aiosmtpd on 127.0.0.1:25 (the port several routes fix), keeping each message in a maildir.
 ''' </summary>
@@ -10,15 +8,7 @@ Public Class LocalSmtpServer
 
     Public Sub New()
         server = Process.Start(New ProcessStartInfo("/usr/bin/python3", $"-m aiosmtpd -n -l 127.0.0.1:25 -c aiosmtpd.handlers.Mailbox {MailDir}") With {.UseShellExecute = False})
-        For i As Integer = 1 To 100
-            Try
-                Using c As New TcpClient("127.0.0.1", 25)
-                    Return
-                End Using
-            Catch ex As SocketException
-                Threading.Thread.Sleep(100)
-            End Try
-        Next
+        SqlServerFixture.WaitFor(25)
     End Sub
 
     ''' <summary>The raw text of the message that arrived with this subject.</summary>

@@ -76,7 +76,7 @@ Public Class SqlServerFixture
         End Using
     End Function
 
-    Private Shared Function FreePort() As Integer
+    Public Shared Function FreePort() As Integer
         Dim probe As New TcpListener(IPAddress.Loopback, 0)
         probe.Start()
         Dim port As Integer = CType(probe.LocalEndpoint, IPEndPoint).Port
@@ -96,7 +96,7 @@ Public Class SqlServerFixture
         End Using
     End Sub
 
-    Private Shared Sub WaitFor(port As Integer)
+    Public Shared Sub WaitFor(port As Integer)
         For i As Integer = 1 To 300
             Try
                 Using c As New TcpClient("127.0.0.1", port)

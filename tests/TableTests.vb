@@ -59,5 +59,6 @@ Public Class TableTests
         Assert.Equal("en-US", MLLogMgtInfo.MLLogMgtInfoTable.Rows(MLLogMgtInfo.MLLogMgtInfoTable.Rows.Count - 1)("Info_Value"))
         MLLogMgtInfo.MLInfoLoggerTableCls()
         Assert.Equal(0, MLLogMgtInfo.MLLogMgtInfoTable.Rows.Count)
+        Assert.Null(MLAppSysDebuggerW.IMinMethod(Reflection.MethodBase.GetCurrentMethod()))
     End Sub
 End Class
