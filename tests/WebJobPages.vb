@@ -75,6 +75,11 @@ Public Class JobHandler
             Case "download" : WebRuntime.DownloadFile(context.Request.QueryString("url"), "copy.txt")
             Case "downloadxml" : WebRuntime.DownloadFileXML(context.Request.QueryString("url"), "copy.xml")
             Case "mail" : WebRuntime.PrintResponse_Mail()
+            Case "export"
+                Using connection As New SqlClient.SqlConnection(context.Request.QueryString("cs"))
+                    connection.Open()
+                    DataSetExporter.GetDataSetFromSqlCommand(New SqlClient.SqlCommand("SELECT Body FROM Notes ORDER BY Body", connection), connection)
+                End Using
         End Select
     End Sub
 End Class
