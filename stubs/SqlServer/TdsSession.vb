@@ -331,6 +331,11 @@ Public Class TdsSession
 #End Region
 
 #Region "SQL rewriting"
+    ''' <summary>SQL Server @@ variables and their MariaDB counterparts under another name.</summary>
+    Private Shared ReadOnly VariableCounterparts As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase) From {
+        {"servername", "@@hostname"}, {"spid", "CONNECTION_ID()"}, {"rowcount", "ROW_COUNT()"},
+        {"trancount", "@@in_transaction"}, {"language", "@@lc_messages"}}
+
     ''' <summary>
     ''' Rewrites, outside string literals, what MariaDB cannot read as SQL Server text: the dbo
     ''' schema, SET NOCOUNT, a USE ended by a line break, two-argument ISNULL, GETDATE, the catalog functions and the @@
@@ -349,9 +354,7 @@ Public Class TdsSession
             s = Regex.Replace(s, "(?<![.\w])OBJECT_ID\s*\(", "sys.OBJECT_ID(DATABASE(), ", RegexOptions.IgnoreCase)
             s = Regex.Replace(s, "(?<![.\w])SERVERPROPERTY\s*\(", "sys.SERVERPROPERTY(", RegexOptions.IgnoreCase)
             s = Regex.Replace(s, "@@(servername|spid|rowcount|trancount|language)\b",
-                              Function(m) New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase) From {
-                                  {"servername", "@@hostname"}, {"spid", "CONNECTION_ID()"}, {"rowcount", "ROW_COUNT()"},
-                                  {"trancount", "@@in_transaction"}, {"language", "@@lc_messages"}}(m.Groups(1).Value), RegexOptions.IgnoreCase)
+                              Function(m) VariableCounterparts(m.Groups(1).Value), RegexOptions.IgnoreCase)
             parts(i) = s
         Next
         Return String.Concat(parts)
