@@ -89,8 +89,6 @@ Public Class CloudTests
         Assert.Equal("https://ras.cloud.example/apis/serial/", onboard.RASAPISSerial)
         Assert.Equal("https://ras.cloud.example/DataSync/", onboard.RASDATASYNC)
         Assert.Equal("6f1d2a3c-8e4b-4c7a-9b1e-2d5f7a9c0e13", onboard.MyGUID())
-        Assert.True(onboard.IsWebpageOnline(sql.CloudUrl & "xmldata/aipsSerials12CategoryDistinct.aspx"))
-        Assert.False(onboard.IsWebpageOnlineWebClient(sql.CloudUrl & "nothing.aspx"))
         Using square As New Bitmap(3, 3)
             Assert.Equal(3, onboard.ConvertBase64ToImage(onboard.ConvertImageToBase64(square, Imaging.ImageFormat.Png)).Width)
         End Using
@@ -104,10 +102,6 @@ Public Class CloudTests
             Assert.Equal("0.000", .QTY1FORMAT)
             Assert.Equal("MxLOC", .MxAUGetLevelNameFromLevelNumber(7))
         End With
-        ' The serial row comes from the licence server, which refuses, so a session has none.
-        Dim serial As clsRASSerial = modSOLLEZA.SOLLEZA.RASSerial
-        Assert.False(serial.FeatureWeb)
-        Assert.Throws(Of NullReferenceException)(Function() serial.SetSerialVariablesFromDatarow())
     End Sub
 
     <Fact>

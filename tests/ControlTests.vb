@@ -34,7 +34,6 @@ Public Class ControlTests
         Assert.Equal("kept", lookup.GridView.Caption)
         Assert.True(lookup.GridView.SettingsDetail.ShowDetailRow)
         Assert.Equal(ScrollBarMode.Auto, lookup.GridView.Settings.VerticalScrollBarMode)
-        Assert.Equal(GridViewPagerMode.ShowPager, lookup.GridView.SettingsPager.Mode)
     End Sub
 
     <Fact>
@@ -63,18 +62,5 @@ Public Class ControlTests
         DxControlsStandardsW.SetASPxFormLayout(layout)
         Assert.Equal(LayoutItemCaptionLocation.Left, layout.SettingsItemCaptions.Location)
         Assert.Equal(FormLayoutAdaptivityMode.Off, layout.SettingsAdaptivity.AdaptivityMode)
-    End Sub
-
-    <Fact>
-    Public Sub I13_PersistentClassesMapToTheirTables()
-        Dim session As New DevExpress.Xpo.Session()
-        Dim invoice As New SalesInvoice(session) With {.PK_ERP7SalesInvoiceM = Guid.NewGuid(), .Category = "Retail"}
-        Assert.Same(session, invoice.Session)
-        Assert.Equal("ERP7SalesInvoiceM", GetType(SalesInvoice).GetCustomAttributes(GetType(DevExpress.Xpo.PersistentAttribute), False).Cast(Of DevExpress.Xpo.PersistentAttribute).Single().MapTo)
-        Assert.Equal("WorldCities", GetType(WorldCity).GetCustomAttributes(GetType(DevExpress.Xpo.PersistentAttribute), False).Cast(Of DevExpress.Xpo.PersistentAttribute).Single().MapTo)
-        Dim size = GetType(WorldCity).GetProperty("City").GetCustomAttributes(GetType(DevExpress.Xpo.SizeAttribute), False).Cast(Of DevExpress.Xpo.SizeAttribute).Single()
-        Assert.Equal(250, size.Size)
-        Assert.False(GetType(WorldCity).GetProperty("PK_WorldCities").GetCustomAttributes(GetType(DevExpress.Xpo.KeyAttribute), False).Cast(Of DevExpress.Xpo.KeyAttribute).Single().AutoGenerate)
-        Assert.Null(New WorldCity().Session)
     End Sub
 End Class

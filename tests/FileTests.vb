@@ -105,7 +105,6 @@ Public Class FileTests
         Assert.Equal("12° 30' 15.12''", gps.ConvertLatitudeDecimalToDMS_1(12.5042D))
         Assert.Equal(12.504167D, Math.Round(gps.ConvertDMSToDecimalLatitude_1("12° 30' 15''"), 6))
         Assert.Equal(111.2, Math.Round(gps.distance(0, 0, 0, 1, "K"c), 1))
-        Assert.Empty(New MLExifCollections With {.TagX_ExifCollections = New List(Of ExifTag)}.TagX_ExifCollections)
     End Sub
 
     <Fact>

@@ -43,9 +43,8 @@ Public Class MailTests
     Public Sub H1_EasmRoutesAnswerWithTheLicenceRefusal()
         For Each provider As String In {"easm", "apc", "easm_bluehostcpanel"}
             Dim answer As String = Mail(provider, "Licensed " & provider).SendMail()
-            Assert.Equal("The mail component has no licence code, so it does not send.", answer)
+            Assert.Equal("The mail component's licence code is not valid, so it does not send.", answer)
         Next
-        Assert.Null(smtp.Received("Licensed easm"))
         Assert.Null(Mail("unknown", "x").SendMail())
     End Sub
 

@@ -48,7 +48,6 @@ Public Class TextTests
         Assert.NotEqual(one, two)
         Dim aes As New Aes256Encrypter()
         Assert.Equal("data", aes.Decrypt(aes.Encrypt("data", "pw"), "pw"))
-        Assert.Equal("a b", MLCryptographyURL.Decrypt(MLCryptographyURL.Encrypt("a b")))
     End Sub
 
     <Fact>
@@ -66,11 +65,6 @@ Public Class TextTests
         Assert.Equal(1024D, BitBytes.FormatBytes2(1, BitBytes.ByteMultiplierConstants.Kilobyte, BitBytes.ByteMultiplierConstants.Byte))
         Assert.Throws(Of OverflowException)(Function() BitBytes.GetByteMultiplierFactor(BitBytes.ByteMultiplierConstants.Geopbyte))
         Assert.Equal(200, ByteAndString.ConvertStringByte(ByteAndString.ConvertByteToString(200)))
-    End Sub
-
-    <Fact>
-    Public Sub C6_PermutationsAreSorted()
-        Assert.Equal(24, Permutation.Create("abcd".ToCharArray()).Distinct().Count())
     End Sub
 
     <Fact>

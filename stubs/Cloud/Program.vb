@@ -1,4 +1,4 @@
-' Stand-in for the vendor's cloud services, which can't be had here: an HTTP listener on 127.0.0.1
+' Stand-in for the vendor's cloud services: an HTTP listener on 127.0.0.1
 ' serving the pages the library posts to.
 '   apis/serial/*.aspx           the licence server: every call is refused (403).
 '   apis/sms/capture1.aspx       keeps the SMS body it is sent and says so.

@@ -7,50 +7,45 @@ Imports System.Web.UI.WebControls
 Namespace DevExpress.Utils
     Public Enum DefaultBoolean
         [True]
-        [False]
-        [Default]
     End Enum
 End Namespace
 
 Namespace DevExpress.XtraGrid
     Public Enum ColumnSortMode
-        [Default]
-        Value
         DisplayText
-        Custom
     End Enum
 End Namespace
 
 Namespace DevExpress.Web
-    Public Enum AutoBoolean : [Auto] : [True] : [False] : End Enum
-    Public Enum AnimationType : [Auto] : None : Slide : Fade : End Enum
-    Public Enum EditorCaptionPosition : NotSet : Left : Right : Top : Bottom : End Enum
-    Public Enum ClearButtonDisplayMode : [Auto] : Always : OnHover : Never : End Enum
-    Public Enum ButtonsPosition : Right : Left : End Enum
-    Public Enum DropDownStyle : DropDown : DropDownList : End Enum
-    Public Enum IncrementalFilteringMode : None : StartsWith : Contains : End Enum
-    Public Enum DataViewEndlessPagingMode : Disabled : OnClick : OnScroll : End Enum
-    Public Enum PagerAlign : Left : Center : Right : Justify : End Enum
-    Public Enum AutoSeparatorMode : None : RootOnly : All : End Enum
-    Public Enum TabPosition : Top : Bottom : Left : Right : End Enum
-    Public Enum FormLayoutAdaptivityMode : Off : SingleColumnWindowLimit : End Enum
-    Public Enum FormLayoutHorizontalAlign : NotSet : Left : Center : Right : End Enum
-    Public Enum FormLayoutVerticalAlign : NotSet : Top : Middle : Bottom : End Enum
-    Public Enum LayoutItemCaptionLocation : NotSet : Left : Right : Top : Bottom : End Enum
-    Public Enum AutoFilterCondition : [Default] : BeginsWith : Contains : Equals : End Enum
-    Public Enum ScrollBarMode : Hidden : Visible : [Auto] : End Enum
-    Public Enum GridViewStatusBarMode : [Auto] : Hidden : Visible : End Enum
-    Public Enum GridViewGroupFooterMode : Hidden : VisibleIfExpanded : VisibleAlways : End Enum
-    Public Enum GridViewVerticalScrollBarStyle : Standard : Virtual : VirtualSmooth : End Enum
-    Public Enum GridViewAdaptiveColumnPosition : None : Left : Right : End Enum
-    Public Enum GridColumnMoveMode : AmongSiblings : ThroughHierarchy : End Enum
-    Public Enum GridViewFilterRowMode : [Auto] : OnClick : End Enum
-    Public Enum GridViewSelectionStoringMode : [Default] : DataIntegrityOptimized : PerformanceOptimized : End Enum
-    Public Enum GridViewEditingMode : Inline : EditForm : EditFormAndDisplayRow : PopupEditForm : Batch : End Enum
-    Public Enum GridViewNewItemRowPosition : Top : Bottom : End Enum
-    Public Enum FilterControlViewMode : Visual : VisualAndText : End Enum
-    Public Enum GridViewLoadingPanelMode : [Default] : ShowAsPopup : ShowOnStatusBar : Disabled : End Enum
-    Public Enum GridViewPagerMode : ShowPager : ShowAllRecords : EndlessPaging : End Enum
+    Public Enum AutoBoolean : [True] : End Enum
+    Public Enum AnimationType : None : End Enum
+    Public Enum EditorCaptionPosition : Left : End Enum
+    Public Enum ClearButtonDisplayMode : OnHover : End Enum
+    Public Enum ButtonsPosition : Right : End Enum
+    Public Enum DropDownStyle : DropDownList : End Enum
+    Public Enum IncrementalFilteringMode : None : End Enum
+    Public Enum DataViewEndlessPagingMode : OnScroll : End Enum
+    Public Enum PagerAlign : Center : End Enum
+    Public Enum AutoSeparatorMode : None : End Enum
+    Public Enum TabPosition : Top : End Enum
+    Public Enum FormLayoutAdaptivityMode : Off : End Enum
+    Public Enum FormLayoutHorizontalAlign : Left : End Enum
+    Public Enum FormLayoutVerticalAlign : NotSet : End Enum
+    Public Enum LayoutItemCaptionLocation : Left : End Enum
+    Public Enum AutoFilterCondition : Contains : End Enum
+    Public Enum ScrollBarMode : Hidden : [Auto] : End Enum
+    Public Enum GridViewStatusBarMode : [Auto] : End Enum
+    Public Enum GridViewGroupFooterMode : VisibleAlways : End Enum
+    Public Enum GridViewVerticalScrollBarStyle : VirtualSmooth : End Enum
+    Public Enum GridViewAdaptiveColumnPosition : Right : End Enum
+    Public Enum GridColumnMoveMode : ThroughHierarchy : End Enum
+    Public Enum GridViewFilterRowMode : [Auto] : End Enum
+    Public Enum GridViewSelectionStoringMode : DataIntegrityOptimized : End Enum
+    Public Enum GridViewEditingMode : PopupEditForm : End Enum
+    Public Enum GridViewNewItemRowPosition : Top : End Enum
+    Public Enum FilterControlViewMode : VisualAndText : End Enum
+    Public Enum GridViewLoadingPanelMode : Disabled : End Enum
+    Public Enum GridViewPagerMode : ShowAllRecords : End Enum
 
     ' ---- shared settings objects ----
     Public Class LoadingPanelSettings

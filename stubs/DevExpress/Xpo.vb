@@ -1,19 +1,16 @@
 ' Stand-in for DevExpress XPO (namespace DevExpress.Xpo): the session, the base class and the
-' mapping attributes that the persistent classes carry.
+' mapping attributes that the persistent classes carry. It stores nothing.
 Namespace DevExpress.Xpo
     ''' <summary>A unit of work that persistent objects belong to.</summary>
     Public Class Session
     End Class
 
-    ''' <summary>A persistent object without optimistic locking; it knows its session.</summary>
+    ''' <summary>A persistent object without optimistic locking.</summary>
     Public Class XPLiteObject
-        Public ReadOnly Property Session As Session
-
         Public Sub New()
         End Sub
 
         Public Sub New(ByVal session As Session)
-            Me.Session = session
         End Sub
     End Class
 
@@ -21,19 +18,15 @@ Namespace DevExpress.Xpo
     <AttributeUsage(AttributeTargets.Class Or AttributeTargets.Property)>
     Public NotInheritable Class PersistentAttribute
         Inherits Attribute
-        Public ReadOnly Property MapTo As String
         Public Sub New(ByVal mapTo As String)
-            Me.MapTo = mapTo
         End Sub
     End Class
 
-    ''' <summary>Marks the key property; AutoGenerate tells whether the store makes its values.</summary>
+    ''' <summary>Marks the key property; autoGenerate tells whether the store makes its values.</summary>
     <AttributeUsage(AttributeTargets.Property)>
     Public NotInheritable Class KeyAttribute
         Inherits Attribute
-        Public ReadOnly Property AutoGenerate As Boolean
         Public Sub New(ByVal autoGenerate As Boolean)
-            Me.AutoGenerate = autoGenerate
         End Sub
     End Class
 
@@ -41,9 +34,7 @@ Namespace DevExpress.Xpo
     <AttributeUsage(AttributeTargets.Property)>
     Public NotInheritable Class SizeAttribute
         Inherits Attribute
-        Public ReadOnly Property Size As Integer
         Public Sub New(ByVal size As Integer)
-            Me.Size = size
         End Sub
     End Class
 End Namespace

@@ -1,4 +1,4 @@
-' Stand-in for SQL Server (there is none on this machine): a TDS listener on 127.0.0.1 that speaks
+' Stand-in for SQL Server: a TDS listener on 127.0.0.1 that speaks
 ' enough of the protocol for System.Data.SqlClient and hands every batch and procedure call to
 ' MariaDB through MySqlConnector.
 '
