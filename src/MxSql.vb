@@ -650,7 +650,7 @@ Public Class MxSql
                 .Parameters.Add(New SqlClient.SqlParameter("@ppSQL", SqlDbType.VarChar))
                 .Parameters("@ppSQL").Value = sSQL
             End With
-            cmd.ExecuteNonQuery()
+            Return cmd.ExecuteNonQuery()
         Catch SqlEx As SqlClient.SqlException
             Throw SqlEx
         Finally
@@ -1003,7 +1003,7 @@ Public Class MxSql
                             .Parameters.AddWithValue("@ppTable", ppTable)
                             .Parameters.AddWithValue("@ppSchema", ppSchema)
                             .Parameters.AddWithValue("@ppDatabase", ppDatabase)
-                            sqlCommand.ExecuteNonQuery()
+                            spx__SQLP__SelectColumnValueCharacter = Convert.ToString(sqlCommand.ExecuteScalar())
                             trans.Commit()
                             sqlConnection.Close()
                         End With
@@ -1035,7 +1035,7 @@ Public Class MxSql
                             .Parameters.AddWithValue("@ppTable", ppTable)
                             .Parameters.AddWithValue("@ppSchema", ppSchema)
                             .Parameters.AddWithValue("@ppDatabase", ppDatabase)
-                            sqlCommand.ExecuteNonQuery()
+                            spx__SQLP__SelectColumnValueDateTimeExact = Convert.ToString(sqlCommand.ExecuteScalar())
                             trans.Commit()
                             sqlConnection.Close()
                         End With
@@ -1070,7 +1070,7 @@ Public Class MxSql
                             .Parameters.AddWithValue("@ppTable", ppTable)
                             .Parameters.AddWithValue("@ppSchema", ppSchema)
                             .Parameters.AddWithValue("@ppDatabase", ppDatabase)
-                            sqlCommand.ExecuteNonQuery()
+                            spx__SQLP__SelectColumnValueDateTimePart = Convert.ToString(sqlCommand.ExecuteScalar())
                             trans.Commit()
                             sqlConnection.Close()
                         End With
@@ -1102,7 +1102,7 @@ Public Class MxSql
                             .Parameters.AddWithValue("@ppTable", ppTable)
                             .Parameters.AddWithValue("@ppSchema", ppSchema)
                             .Parameters.AddWithValue("@ppDatabase", ppDatabase)
-                            sqlCommand.ExecuteNonQuery()
+                            spx__SQLP__SelectColumnValueInteger = Convert.ToString(sqlCommand.ExecuteScalar())
                             trans.Commit()
                             sqlConnection.Close()
                         End With
@@ -1135,7 +1135,7 @@ Public Class MxSql
                             .Parameters.AddWithValue("@ppTable", ppTable)
                             .Parameters.AddWithValue("@ppSchema", ppSchema)
                             .Parameters.AddWithValue("@ppDatabase", ppDatabase)
-                            sqlCommand.ExecuteNonQuery()
+                            spx__SQLP__SelectColumnValueUniqueIdentifier = Convert.ToString(sqlCommand.ExecuteScalar())
                             trans.Commit()
                             sqlConnection.Close()
                         End With

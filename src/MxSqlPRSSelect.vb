@@ -45,8 +45,7 @@ Public Class DataSetExporter
     End Sub
     ''' <summary>
     ''' Must run inside an ASP.NET request, because the results are written as XML with schema to
-    ''' HttpContext.Current.Response. The DataSet returned is the empty ds created on the first
-    ''' line, not the filled one.
+    ''' HttpContext.Current.Response. The filled DataSet is returned.
     ''' </summary>
     Public Shared Function GetDataSetFromSqlCommand(ByVal Cmd As SqlCommand, ByVal _SqlConnection As SqlConnection) As DataSet
         Dim ds As New DataSet()
@@ -81,6 +80,7 @@ Public Class DataSetExporter
 
                 ' Write the DataSet as usual
                 dsData.WriteXml(HttpContext.Current.Response.OutputStream, XmlWriteMode.WriteSchema)
+                ds = dsData
 
                 ' Close SqlConnection safely
                 If _SqlConnection.State = ConnectionState.Open Then
@@ -202,7 +202,7 @@ Public Class MxSqlPRSSelect
             Throw ex
         End Try
     End Function
-    Public Function SelectScalarInt32() As Short
+    Public Function SelectScalarInt32() As Integer
         Try
             SelectScalarInt32 = Convert.ToInt32(Cmd.ExecuteScalar())
             _SqlConnection.Close()
@@ -210,7 +210,7 @@ Public Class MxSqlPRSSelect
             Throw ex
         End Try
     End Function
-    Public Function SelectScalarInt64() As Short
+    Public Function SelectScalarInt64() As Long
         Try
             SelectScalarInt64 = Convert.ToInt64(Cmd.ExecuteScalar())
             _SqlConnection.Close()

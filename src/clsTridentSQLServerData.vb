@@ -614,6 +614,7 @@ Partial Public Class clsTridentSQLServerData : Inherits MLClassInherit
                     cmd.Parameters.Add("@PK_aipsSerials12Rep", SqlDbType.UniqueIdentifier)
                     cmd.Parameters("@PK_aipsSerials12Rep").Direction = ParameterDirection.Output
                     cmd.ExecuteNonQuery()
+                    Return cmd.Parameters("@PK_aipsSerials12Rep").Value.ToString()
                 End Using
             End Using
         Catch ex As SqlClient.SqlException
@@ -643,6 +644,7 @@ Partial Public Class clsTridentSQLServerData : Inherits MLClassInherit
                     cmd.Parameters.Add("@PK_aipsSerials12Rep", SqlDbType.UniqueIdentifier)
                     cmd.Parameters("@PK_aipsSerials12Rep").Direction = ParameterDirection.Output
                     cmd.ExecuteNonQuery()
+                    Return cmd.Parameters("@PK_aipsSerials12Rep").Value.ToString()
                 End Using
             End Using
         Catch ex As SqlClient.SqlException

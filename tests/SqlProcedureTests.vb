@@ -24,6 +24,8 @@ Public Class SqlProcedureTests
         Assert.Equal(3, mx.SP_SQLExecute_Dataset_T("Stock").Tables("Stock").Rows.Count)
         Assert.Equal("ink", mx.SP_SQLExecute_Dataset("SELECT Item FROM [dbo].[Stock] WHERE Qty > 6").Tables("DefaultTableName").Rows(0)("Item"))
         Assert.Equal(1, mx.SP_SQLExecute_Command("UPDATE [dbo].[Stock] SET Qty = 6 WHERE Item = 'pad'"))
+        Assert.Equal(2, mx.SP_SQLExecute_Command_NoTrans("UPDATE Stock SET Qty = Qty + 1 WHERE Qty < 7"))
+        Assert.Equal(2, mx.SP_SQLExecute_Command_NoTrans("UPDATE Stock SET Qty = Qty - 1 WHERE Item <> 'ink'"))
         Assert.Equal("20", mx.SP_SQLExecute_Scalar("SELECT SUM(Qty) FROM Stock"))
         mx.ThisConnection.Close()
         Assert.Equal(20L, sql.Scalar("SELECT SUM(Qty) FROM Stock"))
@@ -43,10 +45,10 @@ Public Class SqlProcedureTests
         MxSql.spx__SQLP__DelColumnValueDateTimePart(cs, "Counted", "=", 20240229, "Stock")
         Assert.Equal(0L, sql.Scalar("SELECT COUNT(*) FROM Stock"))
         sql.Exec("INSERT INTO Stock VALUES ('44444444-4444-4444-4444-444444444444', N'cap', 1, '2025-01-01 00:00:00'), ('55555555-5555-5555-5555-555555555555', N'cup', 1, '2025-01-02 00:00:00')")
+        Assert.Equal("44444444-4444-4444-4444-444444444444", MxSql.spx__SQLP__SelectColumnValueDateTimePart(cs, "year", "Counted", "=", 2025, "Stock"))
         MxSql.spx__SQLP__DelColumnValueDateTimeExact(cs, "Counted", "=", New Date(2025, 1, 1), "Stock")
         MxSql.spx__SQLP__DelColumnValueUniqueIdentifier(cs, "PK_Stock", "=", "55555555-5555-5555-5555-555555555555", "Stock")
         Assert.Equal(0L, sql.Scalar("SELECT COUNT(*) FROM Stock"))
-        MxSql.spx__SQLP__SelectColumnValueDateTimePart(cs, "year", "Counted", "=", 2025, "Stock")
         Assert.Throws(Of SqlException)(Function() MxSql.spx__SQLP__SelectColumnValueInteger(cs, "Qty", "; DROP TABLE Stock; --", 1, "Stock"))
         Dim mxOpen As MxSql = OpenMx()
         Assert.Equal("Shelf stock", mxOpen.ListTableProperty("Stock", "dbo", "MS_Description"))
@@ -108,6 +110,7 @@ Public Class SqlProcedureTests
         Dim listing As New MxSqlPRSSelect("Stock_List")
         listing.Cmd.Parameters.AddWithValue("@MinQty", 5)
         Assert.Equal({"cap", "ink", "pen"}, listing.SelectDT().AsEnumerable().Select(Function(r) r("Item").ToString()))
+        Assert.Equal(123456, New MxSqlPRSSelect("SELECT 123456", CommandType.Text).SelectScalarInt32())
         Assert.Equal(50, CInt(sql.Scalar("SELECT Qty FROM Stock WHERE Item = 'pen'")))
     End Function
 

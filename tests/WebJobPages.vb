@@ -78,7 +78,8 @@ Public Class JobHandler
             Case "export"
                 Using connection As New SqlClient.SqlConnection(context.Request.QueryString("cs"))
                     connection.Open()
-                    DataSetExporter.GetDataSetFromSqlCommand(New SqlClient.SqlCommand("SELECT Body FROM Notes ORDER BY Body", connection), connection)
+                    Dim ds As DataSet = DataSetExporter.GetDataSetFromSqlCommand(New SqlClient.SqlCommand("SELECT Body FROM Notes ORDER BY Body", connection), connection)
+                    r.Write("<!-- rows " & ds.Tables(0).Rows.Count & " -->")
                 End Using
         End Select
     End Sub

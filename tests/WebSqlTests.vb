@@ -18,5 +18,6 @@ Public Class WebSqlTests
         back.ReadXml(New StringReader(xml))
         Assert.Equal({"first", "second"}, back.Tables(0).AsEnumerable().Select(Function(r) r("Body").ToString()))
         Assert.EndsWith("_Alias0_0", back.Tables(0).TableName)
+        Assert.EndsWith("<!-- rows 2 -->", xml)
     End Sub
 End Class
