@@ -999,7 +999,7 @@ Partial Public Class DateForClause
 
         '------------
 
-        dtNewYear = New DateTime(iYear, 1, 1)
+        dtNewYear = New DateTime(iYear, 1, 4)
         iWeekNumberInDate = GetWeekPart(dtNewYear)
 
         While GetWeekPart(dtNewYear) <> 52

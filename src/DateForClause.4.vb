@@ -917,7 +917,7 @@ Partial Public Class DateForClause
         ThisYearWeekFirstAndLastDates.W51_First_Date = dtNewDate51_Start
         ThisYearWeekFirstAndLastDates.W51_Last_Date = dtNewDate51_End
 
-        Dim dtNewDate52 As New DateTime(iYear, 1, 1)
+        Dim dtNewDate52 As New DateTime(iYear, 1, 4)
         Dim NoOfWeek52 = GetWeekPart(dtNewDate52)
 
         ' Late weeks need the most forward steps, about 52 here. The stored dates can reach the

@@ -1030,12 +1030,12 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
         NextYearWeekFirstAndLastDates.W51_First_Date = W51_First_Date
         NextYearWeekFirstAndLastDates.W51_Last_Date = W51_Last_Date
         '-------------------WEEK 52
-        Dim NextYearWeekDate53 = New DateTime(iYear, 1, 1)
+        Dim NextYearWeekDate53 = New DateTime(iYear, 1, 4)
         Dim L_I_First_Week_Number_52 = GetWeekPart(NextYearWeekDate53)
 
 
         ' Like every forward search, this only ends once GetWeekPart reports the target week, here
-        ' 52, for one of the dates reached in whole-week steps from 1 January.
+        ' 52, for one of the dates reached in whole-week steps from 4 January, a day of week 1.
         While GetWeekPart(NextYearWeekDate53) <> 52
             NextYearWeekDate53 = NextYearWeekDate53.AddDays(7)
         End While

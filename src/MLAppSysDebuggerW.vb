@@ -26,6 +26,7 @@ Public Class MLAppSysDebuggerW
                 .Append("MethodName :" & methodName)
                 .Append(" | ")
             End With
+            Return sb.ToString
 
         Catch ex As Exception
             Dim errorBuilder As StringBuilder = New StringBuilder

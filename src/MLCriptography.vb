@@ -274,12 +274,12 @@ Public Class TripleDESCrypto
             oTripleDES.IV = dk.GetBytes(8)
             Dim cs As New System.Security.Cryptography.CryptoStream(ms, oTripleDES.CreateDecryptor(), System.Security.Cryptography.CryptoStreamMode.Read)
             Dim writer As New System.IO.StreamWriter(FutureString)
-            Dim myreader As New System.IO.StreamReader(cs)
+            Dim myreader As New System.IO.StreamReader(cs, UE)
             writer.Write(myreader.ReadToEnd())
             writer.Flush()
             cs.Clear()
             oTripleDES.Clear()
-            Return UE.GetString(FutureString.ToArray())
+            Return System.Text.Encoding.UTF8.GetString(FutureString.ToArray())
         Catch e As Exception
             Throw New Exception("invalid Triple password!")
         End Try

@@ -228,6 +228,7 @@ Public Class MLFTPClass : Inherits MLClassInherit
             Me.FileDT = FileDT
             Me.FileStrArr = result.ToString().Split(vbLf)
             FileDT.Dispose()
+            Return Me.FileStrArr
 
 
         Catch e As Exception
@@ -279,6 +280,7 @@ Public Class MLFTPClass : Inherits MLClassInherit
             ' same text as one LF-separated string.
             Me.FileStrDetailsArr = result.ToString().Split(vbLf)
             FileStrDetails = result.ToString()
+            Return Me.FileStrDetailsArr
 
 
         Catch e As Exception

@@ -83,7 +83,7 @@ Partial Public Class MLUnitConversion
             "W:Dg=0.0001,Cg=0.00001,G=0.001,Dag=0.01,Hg=0.1,Kg=1,Gr=0.00006479891,Kt=0.0002,Mg=0.000001,Mcg=0.000000001,Oz=0.028349523125," &
             "Lb=0.45359237,Tn=907.18474,MT=1000;" &
             "A:SqKM=1000000,HA=10000,Ac=4046.8564224,SqCM=0.0001,SqM=1,SqDM=0.01,SqMM=0.000001,SqIN=0.00064516,SqFt=0.09290304,SqYd=0.83612736," &
-            "SqRd=25.29285264,SqMi=2589988.110336,Daa=1000,Ar=100,Twp=93239571.972096,Hstd=647497.027584,Roo=1011.7141056,Pr=25.29285264;" &
+            "SqMtr=1,SqInh=0.00064516,SqRd=25.29285264,SqMi=2589988.110336,Daa=1000,Ar=100,Twp=93239571.972096,Hstd=647497.027584,Roo=1011.7141056,Pr=25.29285264;" &
             "V:CuIn=0.000016387064,CuFt=0.028316846592,CuYd=0.764554857984,CuCm=0.000001,CuDm=0.001,CuMtr=1,CuMm=0.000000001,CuKm=1000000000," &
             "CuHm=1000000,CuDam=1000,Kl=1,Hl=0.1,Dal=0.01,L=0.001,Dl=0.0001,Cl=0.00001,Ml=0.000001,Bbl=0.158987294928,Gal=0.003785411784," &
             "Cup=0.0002365882365,Imp=0.00454609;T:C=0,K=0,F=0,Ra=0,De=0,N=0,Re=0,Ro=0"
@@ -95,7 +95,7 @@ Partial Public Class MLUnitConversion
         Next
         Dim names As String() = {InputUnit.Trim(), OutputUnit.Trim()}
         For i As Integer = 0 To 1
-            ' "sq.ft." names the member SqFt, "sq.m." SqM.
+            ' "sq.ft." names the member SqFt, "sq.m." SqM; "sq.mtr." and "sq.inh." come from the length names Mtr and Inh.
             If names(i).StartsWith("sq.", StringComparison.OrdinalIgnoreCase) Then names(i) = "Sq" & names(i).Substring(3).TrimEnd("."c)
             If Not units.ContainsKey(names(i)) Then Throw New ArgumentException("Unknown unit: " & names(i))
         Next

@@ -344,10 +344,12 @@ Public Class MLVcfCard
             Dim S As String = String.Empty
             Dim T As String = String.Empty
             Dim X() As String
+            Dim WorkVoiceRead, HomeVoiceRead As Boolean
 
             ' Reads one physical line at a time. A value folded over several lines keeps only its
             ' first line, because the continuation lines match no tag and are skipped. Lines with
-            ' no matching tag are ignored. A tag that appears twice keeps the later value.
+            ' no matching tag are ignored. A tag that appears twice keeps the later value, but the
+            ' second TEL;WORK;VOICE or TEL;HOME;VOICE line reads into the _2 property.
             Do
                 S = VCFFile.ReadLine
                 If S Is Nothing Then
@@ -399,9 +401,11 @@ Public Class MLVcfCard
                         ' colon, so a short tag never takes a longer one: "N:" does not match
                         ' "NICKNAME:", and "TEL;CELL:" does not match "TEL;CELL;VOICE:". For
                         ' example, "TEL;WORK;VOICE:" is 15 characters.
-                        Me.TEL_WORK_VOICE = T + S.Remove(0, 15)
+                        If WorkVoiceRead Then Me.TEL_WORK_VOICE_2 = T + S.Remove(0, 15) Else Me.TEL_WORK_VOICE = T + S.Remove(0, 15)
+                        WorkVoiceRead = True
                     ElseIf S.StartsWith("TEL;HOME;VOICE:") Then
-                        Me.TEL_HOME_VOICE = T + S.Remove(0, 15)
+                        If HomeVoiceRead Then Me.TEL_HOME_VOICE_2 = T + S.Remove(0, 15) Else Me.TEL_HOME_VOICE = T + S.Remove(0, 15)
+                        HomeVoiceRead = True
                     ElseIf S.StartsWith("TEL;CELL;VOICE:") Then
                         Me.TEL_CELL_VOICE = T + S.Remove(0, 15)
                     ElseIf S.StartsWith("TEL;CAR;VOICE:") Then

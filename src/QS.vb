@@ -65,7 +65,7 @@ Public Class ServerVariableClass
         For Each key As String In This_HttpContext.Request.ServerVariables
             ' Key and value are HTML-encoded so the report can be written into a page without its
             ' content becoming markup.
-            strOutput.Append(String.Format("{0}:-{1}<br>", HttpUtility.HtmlEncode(key) + " ", HttpUtility.HtmlEncode(This_HttpContext.Request.Item(key))))
+            strOutput.Append(String.Format("{0}:-{1}<br>", HttpUtility.HtmlEncode(key) + " ", HttpUtility.HtmlEncode(This_HttpContext.Request.ServerVariables(key))))
         Next
         strOutput.Append("<br>")
         strOutput.Append("Request.ServerVariables.End")
@@ -96,7 +96,7 @@ Public Class ServerVariableClass
             index += 1
             dr_SV("ID") = index
             dr_SV("Name") = key
-            dr_SV("Value") = This_HttpContext.Request.Item(key)
+            dr_SV("Value") = This_HttpContext.Request.ServerVariables(key)
 
             dt_ServerVariables.Rows.Add(dr_SV)
         Next

@@ -551,9 +551,9 @@ Public Class WebAPIResponse
                         ' out as Added. A source row marked Deleted cannot be read and makes this
                         ' loop throw.
                         If (dr.IsNull(dc)) Then
-                            newdr(dc) = DBNull.Value
+                            newdr(dc.ColumnName) = DBNull.Value
                         Else
-                            newdr(dc) = dr(dc)
+                            newdr(dc.ColumnName) = dr(dc)
                         End If
                     Next
 
@@ -875,11 +875,12 @@ Public Class WebAPIResponse
             Dim request As System.Net.WebRequest = System.Net.WebRequest.Create(PostURI)
 
             ' Get the response object
-            Dim response As System.Net.WebResponse = request.GetResponse()
+            Using response As System.Net.WebResponse = request.GetResponse()
 
-            ' Get the ResponseStream so we can read it with a StreamReader Object
-            Dim ResponseStream As New IO.StreamReader(response.GetResponseStream())
-            Return ResponseStream.ReadToEnd()
+                ' Get the ResponseStream so we can read it with a StreamReader Object
+                Dim ResponseStream As New IO.StreamReader(response.GetResponseStream())
+                Return ResponseStream.ReadToEnd()
+            End Using
         Catch ex As Exception
             Throw ex
         End Try
@@ -897,15 +898,16 @@ Public Class WebAPIResponse
             Dim request As System.Net.WebRequest = System.Net.WebRequest.Create(PostURI)
 
             ' Get the response object
-            Dim response As System.Net.WebResponse = request.GetResponse()
+            Using response As System.Net.WebResponse = request.GetResponse()
 
-            ' Get the ResponseStream so we can read it with a StreamReader Object
-            Dim ResponseStream As New IO.StreamReader(response.GetResponseStream())
+                ' Get the ResponseStream so we can read it with a StreamReader Object
+                Dim ResponseStream As New IO.StreamReader(response.GetResponseStream())
 
-            ' Return the XmlDocument
-            Dim XmlDoc As New XmlDocument()
-            XmlDoc.LoadXml(ResponseStream.ReadToEnd())
-            Return XmlDoc
+                ' Return the XmlDocument
+                Dim XmlDoc As New XmlDocument()
+                XmlDoc.LoadXml(ResponseStream.ReadToEnd())
+                Return XmlDoc
+            End Using
         Catch ex As Exception
             Throw ex
         End Try
@@ -1074,15 +1076,19 @@ Public Class WebAPIResponse
             ' Create a request for the URL. 
             Dim request As HttpWebRequest = DirectCast(HttpWebRequest.Create(URILoc), HttpWebRequest)
             ' Get the response.
-            Dim response As HttpWebResponse = DirectCast(request.GetResponse(), HttpWebResponse)
+            Using response As HttpWebResponse = DirectCast(request.GetResponse(), HttpWebResponse)
 
-            ' GetResponse follows redirects by default and throws WebException for 4xx and 5xx,
-            ' which the Catch turns into False. A 2xx other than 200, such as 204, skips this
-            ' Return, so the function yields the Boolean default, False.
-            If response.StatusCode = HttpStatusCode.OK Then
-                Return True
-            End If
+                ' GetResponse follows redirects by default and throws WebException for 4xx and 5xx,
+                ' which the Catch turns into False. A 2xx other than 200, such as 204, skips this
+                ' Return, so the function yields the Boolean default, False.
+                If response.StatusCode = HttpStatusCode.OK Then
+                    Return True
+                End If
+            End Using
 
+        Catch ex As WebException
+            If ex.Response IsNot Nothing Then ex.Response.Close()
+            Return False
         Catch
             Return False
         End Try
@@ -1099,18 +1105,18 @@ Public Class WebAPIResponse
         Try
             Dim request As HttpWebRequest = DirectCast(HttpWebRequest.Create(URILoc), HttpWebRequest)
 
-            ' Get the response.
-            Dim response As HttpWebResponse = DirectCast(request.GetResponse(), HttpWebResponse)
-
-            ' HTTP error statuses such as 404 never reach this check, because GetResponse throws
-            ' WebException for them and the Catch below handles it.
-            If response.StatusCode = HttpStatusCode.OK Then
-                Return HttpStatusCode.OK
-            End If
-
-            ' Close the response.
-            response.Close()
+            ' Get the response, and close it once its status is read.
+            Using response As HttpWebResponse = DirectCast(request.GetResponse(), HttpWebResponse)
+                Return response.StatusCode
+            End Using
         Catch ex As WebException
+            ' HTTP error statuses such as 404 come as a WebException that carries the server's
+            ' response; without one (no connection) the WebExceptionStatus is returned.
+            If ex.Response IsNot Nothing Then
+                Using errorResponse As HttpWebResponse = DirectCast(ex.Response, HttpWebResponse)
+                    Return errorResponse.StatusCode
+                End Using
+            End If
             Return CType(ex.Status, HttpStatusCode)
         Catch
         End Try
@@ -1228,6 +1234,8 @@ Public Class WebAPIResponse
 
             ' Read the content into a string variable
             Dim str As String = reader.ReadToEnd()
+            reader.Close()
+            myWebResponse.Close()
 
             ' Response 
             Return str

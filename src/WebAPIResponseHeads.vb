@@ -67,6 +67,7 @@ Public Class WebAPIResponseHeads : Inherits MLClassInherit
             PostWebRsp = PostWebReq.GetResponse() ' do post form
             PostStreamR = New StreamReader(PostWebRsp.GetResponseStream()) 'put response into a string stream
             PageResponses = PostStreamR.ReadToEnd() 'read the stream
+            PostWebRsp.Close()
             ' The files are saved before the reply is parsed, so a reply that is not XML is still
             ' written to disk before the parse throws.
             If ResponseFiles_HTML IsNot Nothing Then MLHttpWebReq_SaveHTMLFile()

@@ -12,6 +12,9 @@ Public Class DateTests
         dc.GetWeekFirstAndLastDates(2023, 1, weekStart, weekEnd)
         Assert.Equal(New Date(2023, 1, 2), weekStart)
         Assert.Equal(9, dc.GetWeekPart(New Date(2024, 2, 29)))
+        dc.Date_NW = New Date(2023, 6, 15)
+        Assert.Equal(New Date(2023, 12, 25), dc.ThisYearWeekFirstAndLastDates.W52_First_Date)
+        Assert.Equal(New Date(2022, 12, 26), dc.LastYearWeekFirstAndLastDates.W52_First_Date)
     End Sub
 
     <Fact>

@@ -110,7 +110,7 @@ Public Class FileTests
     <Fact>
     Public Sub D6_VCardWritesAndReadsBack()
         Dim file As String = Path.Combine(folder, "ana.vcf")
-        Dim card As New MLVcfCard With {.FN = "Ana Lima", .TEL_HOME_VOICE_2 = "555-0102", .TEL_WORK_VOICE_2 = "555-0199", .X_MS_ASSISTANT = "Bea"}
+        Dim card As New MLVcfCard With {.FN = "Ana Lima", .TEL_HOME_VOICE = "555-0101", .TEL_HOME_VOICE_2 = "555-0102", .TEL_WORK_VOICE_2 = "555-0199", .X_MS_ASSISTANT = "Bea"}
         Dim text As String = card.SetCard()
         Assert.Contains("TEL;HOME;VOICE:555-0102", text)
         card.SaveVCFFile(file)
@@ -118,7 +118,9 @@ Public Class FileTests
         back.OpenVCFFile(file)
         Assert.Equal("Ana Lima", back.FN)
         Assert.Equal("Bea", back.X_MS_ASSISTANT)
-        Assert.Equal("555-0102", back.TEL_HOME_VOICE)
+        Assert.Equal("555-0101", back.TEL_HOME_VOICE)
+        Assert.Equal("555-0102", back.TEL_HOME_VOICE_2)
+        Assert.Equal("555-0199", back.TEL_WORK_VOICE_2)
     End Sub
 
     <Fact>
@@ -162,8 +164,7 @@ Public Class FileTests
                 Assert.False(File.Exists(Path.Combine(root, "httpdocs", "moved.txt")))
                 ftp.MakeDirectory("img")
                 Assert.True(Directory.Exists(Path.Combine(root, "httpdocs", "img")))
-                ftp.GetFileListDetails("httpdocs")
-                Assert.Contains(ftp.FileStrDetailsArr, Function(l) l.EndsWith("hello.txt"))
+                Assert.Contains(ftp.GetFileListDetails("httpdocs"), Function(l) l.EndsWith("hello.txt"))
                 ftp.GotoSelectedFolder("img")
                 Assert.Equal("httpdocs/img", ftp.SelectedFolder)
                 ftp.GotoPreviousFolder()

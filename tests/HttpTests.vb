@@ -3,7 +3,7 @@ Imports System.Net
 
 ''' <summary>
 ''' An HTTP server on 127.0.0.1 for the client jobs: text, XML, JSON, a PNG, an echo of POSTs
-''' (body and headers) and 404 for anything else.
+''' (body and headers), 204 for /empty and 404 for anything else.
 ''' </summary>
 Public Class LocalWebServer
     Implements IDisposable
@@ -47,6 +47,7 @@ Public Class LocalWebServer
                 Case "/data.xml" : body = System.Text.Encoding.UTF8.GetBytes("<Items><Item><Name>pen</Name><Qty>2</Qty></Item><Item><Name>ink</Name><Qty>5</Qty></Item></Items>") : type = "text/xml"
                 Case "/data.json" : body = System.Text.Encoding.UTF8.GetBytes("[{""Name"":""pen"",""Qty"":2}]") : type = "application/json"
                 Case "/img.png" : body = Png : type = "image/png"
+                Case "/empty" : body = New Byte() {} : ctx.Response.StatusCode = 204
                 Case "/echo"
                     Dim posted As String = New StreamReader(ctx.Request.InputStream).ReadToEnd()
                     Dim heads As String = String.Join(vbLf, ctx.Request.Headers.AllKeys.Select(Function(k) k & "=" & ctx.Request.Headers(k)))
@@ -57,7 +58,7 @@ Public Class LocalWebServer
                 body = System.Text.Encoding.UTF8.GetBytes("missing")
             End If
             ctx.Response.ContentType = type
-            If SendsLength Then ctx.Response.ContentLength64 = body.Length
+            If SendsLength OrElse body.Length = 0 Then ctx.Response.ContentLength64 = body.Length
             ctx.Response.OutputStream.Write(body, 0, body.Length)
             ctx.Response.Close()
         End While
@@ -96,12 +97,16 @@ Public Class HttpTests
         Assert.StartsWith("POST hello", WebAPIResponse.MLHttpWebReqPostContent(web.Url & "echo", "hello"))
         Assert.Equal("ink", WebAPIResponse.MLHttpWebRequestMethodDataTable(web.Url & "data.xml", "GET", Nothing).Rows(1)("Name"))
         Assert.Equal("ink", WebAPIResponse.ReadFileXMLDataTable(web.Url & "data.xml").Rows(1)("Name"))
-        ' These two leave the response open, so they get a server of their own.
-        Using other As New LocalWebServer()
-            Assert.True(WebAPIResponse.WebURIExist(other.Url & "text"))
-            Assert.False(WebAPIResponse.WebURIExist(other.Url & "nothing"))
-            Assert.Equal(HttpStatusCode.OK, WebAPIResponse.WebURIStatus(other.Url & "text"))
-        End Using
+        ' Each call closes its response: more than two calls to one host would otherwise wait.
+        For i As Integer = 1 To 3
+            Assert.StartsWith("POST n=" & i, WebAPIResponse.MLHttpWebReq(web.Url & "echo", "n=" & i, "POST", "application/x-www-form-urlencoded"))
+            Assert.True(WebAPIResponse.WebURIExist(web.Url & "text"))
+            Assert.False(WebAPIResponse.WebURIExist(web.Url & "nothing"))
+            Assert.Equal("plain text", WebAPIResponse.ReadFileString(web.Url & "text"))
+        Next
+        Assert.Equal(HttpStatusCode.OK, WebAPIResponse.WebURIStatus(web.Url & "text"))
+        Assert.Equal(HttpStatusCode.NotFound, WebAPIResponse.WebURIStatus(web.Url & "nothing"))
+        Assert.Equal(HttpStatusCode.NoContent, WebAPIResponse.WebURIStatus(web.Url & "empty"))
     End Sub
 
     <Fact>

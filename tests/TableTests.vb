@@ -59,6 +59,6 @@ Public Class TableTests
         Assert.Equal("en-US", MLLogMgtInfo.MLLogMgtInfoTable.Rows(MLLogMgtInfo.MLLogMgtInfoTable.Rows.Count - 1)("Info_Value"))
         MLLogMgtInfo.MLInfoLoggerTableCls()
         Assert.Equal(0, MLLogMgtInfo.MLLogMgtInfoTable.Rows.Count)
-        Assert.Null(MLAppSysDebuggerW.IMinMethod(Reflection.MethodBase.GetCurrentMethod()))
+        Assert.Equal("FullName : ZENVETRO.CALRATRO.Tests.TableTests | ModuleName :ZENVETRO.CALRATRO.Tests.dll | MethodName :E4_InMemoryLogs | ", MLAppSysDebuggerW.IMinMethod(Reflection.MethodBase.GetCurrentMethod()))
     End Sub
 End Class

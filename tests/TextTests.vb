@@ -48,6 +48,8 @@ Public Class TextTests
         Assert.NotEqual(one, two)
         Dim aes As New Aes256Encrypter()
         Assert.Equal("data", aes.Decrypt(aes.Encrypt("data", "pw"), "pw"))
+        Dim tripleDes As New TripleDESCrypto()
+        Assert.Equal("Ana Lúcia", tripleDes.Decrypt(tripleDes.Encrypt("Ana Lúcia", "pw"), "pw"))
     End Sub
 
     <Fact>
@@ -79,6 +81,9 @@ Public Class TextTests
         Assert.Equal(100D, shape.Area_SqFt_VS)
         Assert.Equal(9.290304D, shape.Area_SqMtr_VS)
         Assert.Equal(14400D, shape.Area_SqInch_VS)
+        Dim inches As New MLShapeCalculate With {.Length_VS = 12, .Length_US = "Inh", .Width_VS = 12, .Width_US = "Inh"}
+        inches.Calculate_Area_Rectangle()
+        Assert.Equal(1D, inches.Area_SqFt_VS)
     End Sub
 
     <Fact>

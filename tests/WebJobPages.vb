@@ -28,6 +28,7 @@ Public Class JobHandler
         Select Case job
             Case "ds2xml" : WebAPIResponse.DS2XML(Sample())
             Case "dt2xml" : DataSync.DT2XML(Sample().Tables(0))
+            Case "dt2xmlnull" : WebAPIResponse.DT2XMLNULL(Sample().Tables(0))
             Case "dsjson" : DataSync.DS2JSON(Sample())
             Case "dtjson" : DataSync.DT2JSON(Sample().Tables(0))
             Case "csv" : WebAPIResponse.OutputDataSetAsCSV(Sample())
@@ -38,9 +39,10 @@ Public Class JobHandler
                 context.Session("Basket") = context.Request.QueryString("item")
                 context.Application("Visitors") = 7
             Case "dumps"
+                Dim server As DataTable = ServerVariableClass.GetServerVariablesDataTable()
                 r.Write(QueryStringsClass.GetQueryString() & "#" & SessionVariableClass.GetSessionVariablesString() & "#" &
                         ApplicationVariableClass.GetAppSessionVariablesString() & "#" & FormFieldsClass.GetFormFieldsString() & "#" &
-                        ServerVariableClass.GetServerVariablesDataTable().Rows.Count & "#" & SessionVariableClass.GetSessionVariablesDataTable().Rows.Count)
+                        server.Rows.Count & "#" & SessionVariableClass.GetSessionVariablesDataTable().Rows.Count & "#" & server.Select("Name = 'SERVER_PORT'")(0)("Value"))
             Case "request"
                 IO.Directory.CreateDirectory(context.Server.MapPath("~/App_Data/files"))
                 IO.File.WriteAllText(context.Server.MapPath("~/App_Data/files/a.txt"), "abc")
