@@ -130,7 +130,9 @@ Public Class CompanyDataTests
         Dim reference As String = sql.MasterConnectionString & ";Initial Catalog=MLDNDat"
         Assert.NotEmpty(mx.SelectDataTableText(reference, DataSync.sql_Serials12DisCat(WhereLike:="o")).Rows)
         Assert.Contains("O''Neil", DataSync.sql_Serials12("O'Neil"))
-        Assert.Contains("FOR JSON AUTO", DataSync.sql_Serials12("Books", WebAPIResponse.MLWebAPIResponseConstEnum.JSON))
-        Assert.Contains("FOR XML PATH ('Record')", DataSync.sql_LVFromType(WebAPIResponse.MLWebAPIResponseConstEnum.XML))
+        Assert.Equal("<Records xmlns:xsi=""http://www.w3.org/2001/XMLSchema-instance""><Record><SubCategoryTitle>Refills</SubCategoryTitle></Record><Record><SubCategoryTitle>Writing</SubCategoryTitle></Record></Records>",
+                     mx.SelectStringExecuteScalar(sql.ConnectionString, DataSync.sql_Serials12SCS("Stationery", "ST", WebAPIResponse.MLWebAPIResponseConstEnum.XML)))
+        Assert.Equal("[{""SubCategoryTitle"":""Refills""},{""SubCategoryTitle"":""Writing""}]",
+                     mx.SelectStringExecuteScalar(sql.ConnectionString, DataSync.sql_Serials12SCS("Stationery", "ST", WebAPIResponse.MLWebAPIResponseConstEnum.JSON)))
     End Sub
 End Class

@@ -23,11 +23,14 @@ Public Class SqlTests
         Assert.Equal(DBNull.Value, dt.Rows(1)("Joined"))
         Assert.Equal("2", mx.SelectStringExecuteScalar(sql.ConnectionString, "SELECT COUNT(*) FROM Customers"))
         Assert.Equal({"Ana Lima", "Bo Chen"}, mx.SelectListString(sql.ConnectionString, "SELECT Name FROM Customers ORDER BY Name", "Name"))
-        Assert.Equal(2, mx.SelectDataSetStoredProcedure(sql.ConnectionString, "CALL spx__SQLP__IfExistObjectAny('Customers', 'U'); SELECT 1").Tables.Count)
+        Assert.Equal(2, mx.SelectDataSetStoredProcedure(sql.ConnectionString, "EXEC spx__SQLP__IfExistObjectAny 'Customers', 'U'; SELECT 1").Tables.Count)
+        Assert.Equal(1, CInt(mx.SelectDataTableStoredProcedure(sql.ConnectionString, "EXECUTE [dbo].[spx__SQLP__IfExistObjectAny] @ppObjectType = N'U', @ppObjectsName = N'Customers'").Rows(0)(0)))
         mx.ThisConnection = New SqlConnection(sql.ConnectionString)
         mx.CreateCommandExecuteNonQuery("UPDATE Customers SET Credit = Credit + 1")
         mx.ThisConnection.Close()
         Assert.Equal(121.5D, CDec(sql.Scalar("SELECT Credit FROM Customers WHERE Name = 'Ana Lima'")))
+        sql.Exec("UPDATE Customers SET Name = N'अनिता लिमा 😀' WHERE Name = N'Bo Chen'")
+        Assert.Equal("अनिता लिमा 😀", mx.SelectStringExecuteScalar(sql.ConnectionString, "SELECT Name FROM Customers WHERE Credit < 100"))
     End Sub
 
     <Fact>
@@ -67,7 +70,7 @@ Public Class SqlTests
         Assert.StartsWith("10.11", mx.SqlServerPropertyExecute(sql.ConnectionString, MxSql.SqlServerPropertyConstEnum.ProductVersion))
         Assert.Equal("Default", mx.SqlServerPropertyExecute(sql.ConnectionString, MxSql.SqlServerPropertyConstEnum.InstanceName))
         Assert.Throws(Of SqlException)(Function() mx.SqlVariableExecute(sql.ConnectionString, MxSql.SqlVariableConstEnum.cpu_busy))
-        Assert.Throws(Of SqlException)(Function() mx.SqlServerPropertyExecute(sql.ConnectionString, MxSql.SqlServerPropertyConstEnum.LicenseType))
+        Assert.Equal("", mx.SqlServerPropertyExecute(sql.ConnectionString, MxSql.SqlServerPropertyConstEnum.LicenseType))
     End Sub
 
     <Fact>

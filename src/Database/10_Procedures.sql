@@ -134,9 +134,13 @@ CALL spx__SQLP__ColumnValueCommand('SELECT *', spx__SQLP__QuotedName(NULL, Prima
 CREATE OR REPLACE PROCEDURE ExecuteDynamicDelete(IN TableName VARCHAR(300), IN PrimaryKeyColumn VARCHAR(128), IN PrimaryKeyValue VARCHAR(4000))
 CALL spx__SQLP__ColumnValueCommand('DELETE', spx__SQLP__QuotedName(NULL, PrimaryKeyColumn), '=', PrimaryKeyValue, TableName, NULL)$$
 
--- ColumnList is "a, b"; ValueList holds SQL literals such as 'text', 12, NULL.
+-- ColumnList is "a, b"; ValueList holds SQL literals such as 'text', 12, NULL. A date is written
+-- as 'MM/dd/yyyy HH:mm:ss' text (with AM/PM in en-US), which SQL Server (us_english) reads as a
+-- date; MariaDB reads it through STR_TO_DATE.
 CREATE OR REPLACE PROCEDURE ExecuteDynamicInsert(IN TableName VARCHAR(300), IN ColumnList LONGTEXT, IN ValueList LONGTEXT)
 BEGIN
+  SET ValueList = REGEXP_REPLACE(ValueList, '\'(\\d{1,2}/\\d{1,2}/\\d{4} \\d{1,2}:\\d{2}:\\d{2} [AP]M)\'', 'STR_TO_DATE(\'\\1\', \'%m/%d/%Y %h:%i:%s %p\')');
+  SET ValueList = REGEXP_REPLACE(ValueList, '\'(\\d{1,2}/\\d{1,2}/\\d{4} \\d{1,2}:\\d{2}:\\d{2})\'', 'STR_TO_DATE(\'\\1\', \'%m/%d/%Y %H:%i:%s\')');
   SET @spx__SQLP__Text = CONCAT('INSERT INTO ', spx__SQLP__QuotedName(NULL, TableName), ' (', ColumnList, ') VALUES (', ValueList, ')');
   PREPARE spx__SQLP__Statement FROM @spx__SQLP__Text;
   EXECUTE spx__SQLP__Statement;

@@ -169,7 +169,7 @@ Public Class TdsSession
     Private Sub Batch(message As Byte(), tokens As BinaryWriter)
         Dim start As Integer = SkipHeaders(message)
         Dim sql As String = Encoding.Unicode.GetString(message, start, message.Length - start)
-        Execute(Rewrite(sql), New List(Of RpcParameter), False, tokens)
+        Execute(RewriteExec(Rewrite(sql)), New List(Of RpcParameter), False, tokens)
     End Sub
 
     Private Sub Rpc(message As Byte(), tokens As BinaryWriter)
@@ -206,7 +206,7 @@ Public Class TdsSession
         If procedure Is Nothing Then
             ' sp_executesql: the statement, the parameter declarations, then the values.
             Dim statement As String = Convert.ToString(parameters(0).Value)
-            Execute(Rewrite(statement), parameters.Skip(2).ToList(), True, tokens, False)
+            Execute(RewriteExec(Rewrite(statement)), parameters.Skip(2).ToList(), True, tokens, False)
         Else
             Dim name As String = Rewrite(procedure).Replace("[", "").Replace("]", "")
             Execute(name.Substring(name.LastIndexOf("."c) + 1), parameters, True, tokens, True)
@@ -240,6 +240,8 @@ Public Class TdsSession
     Private Sub Execute(sql As String, parameters As List(Of RpcParameter), isRpc As Boolean, tokens As BinaryWriter, Optional isProcedure As Boolean = False)
         Dim closing As Byte = If(isRpc, CByte(&HFE), CByte(&HFD))
         Dim inner As Byte = If(isRpc, CByte(&HFF), CByte(&HFD))
+        Dim forClause As Match = If(isProcedure, Match.Empty, ForXmlOrJson.Match(sql))
+        If forClause.Success Then sql = sql.Substring(0, forClause.Index)
         Try
             Using command As New MySqlCommand(sql, db, transaction)
                 command.CommandTimeout = 0
@@ -260,7 +262,11 @@ Public Class TdsSession
                 Dim affected As Integer
                 Using reader As MySqlDataReader = command.ExecuteReader()
                     Do
-                        If reader.FieldCount > 0 Then WriteResultSet(reader, tokens, inner)
+                        If reader.FieldCount > 0 AndAlso forClause.Success Then
+                            WriteForResult(reader, forClause, tokens, inner)
+                        ElseIf reader.FieldCount > 0 Then
+                            WriteResultSet(reader, tokens, inner)
+                        End If
                     Loop While reader.NextResult()
                     affected = reader.RecordsAffected
                 End Using
@@ -303,22 +309,33 @@ Public Class TdsSession
         Return declared
     End Function
 
-    Private Shared Sub WriteResultSet(reader As MySqlDataReader, tokens As BinaryWriter, doneToken As Byte)
+    Private Shared Function ReadRows(reader As MySqlDataReader) As List(Of Object())
         Dim rows As New List(Of Object())
         While reader.Read()
             Dim values(reader.FieldCount - 1) As Object
             reader.GetValues(values)
             rows.Add(values)
         End While
-        Dim types As New List(Of TdsType)
-        tokens.Write(CByte(&H81)) : tokens.Write(CUShort(reader.FieldCount))
+        Return rows
+    End Function
+
+    Private Shared Sub WriteResultSet(reader As MySqlDataReader, tokens As BinaryWriter, doneToken As Byte)
+        Dim rows As List(Of Object()) = ReadRows(reader)
+        Dim columns As New List(Of KeyValuePair(Of String, TdsType))
         For i As Integer = 0 To reader.FieldCount - 1
             Dim column As Integer = i
-            Dim type As TdsType = TdsType.ForColumn(reader.GetFieldType(i), rows.Select(Function(row) row(column)))
-            types.Add(type)
+            columns.Add(New KeyValuePair(Of String, TdsType)(reader.GetName(i), TdsType.ForColumn(reader.GetFieldType(i), rows.Select(Function(row) row(column)))))
+        Next
+        WriteRows(columns, rows, tokens, doneToken)
+    End Sub
+
+    Private Shared Sub WriteRows(columns As List(Of KeyValuePair(Of String, TdsType)), rows As List(Of Object()), tokens As BinaryWriter, doneToken As Byte)
+        Dim types As List(Of TdsType) = columns.Select(Function(c) c.Value).ToList()
+        tokens.Write(CByte(&H81)) : tokens.Write(CUShort(columns.Count))
+        For Each column As KeyValuePair(Of String, TdsType) In columns
             tokens.Write(0) : tokens.Write(CUShort(&H9))
-            type.WriteInfo(tokens)
-            WriteBVarChar(tokens, reader.GetName(i))
+            column.Value.WriteInfo(tokens)
+            WriteBVarChar(tokens, column.Key)
         Next
         For Each row As Object() In rows
             tokens.Write(CByte(&HD1))
@@ -328,9 +345,125 @@ Public Class TdsSession
         Next
         WriteDone(tokens, doneToken, &H11, &HC1, rows.Count)
     End Sub
+
+    ''' <summary>
+    ''' Answers a query that ended in FOR XML PATH or FOR JSON as SQL Server does: one row and one
+    ''' column holding all rows as XML (an element per row named by PATH, inside ROOT when given,
+    ''' NULLs as xsi:nil with ELEMENTS XSINIL and left out otherwise) or as a JSON array of objects
+    ''' (NULLs kept with INCLUDE_NULL_VALUES); no rows give NULL.
+    ''' </summary>
+    Private Shared Sub WriteForResult(reader As MySqlDataReader, clause As Match, tokens As BinaryWriter, doneToken As Byte)
+        Dim rows As List(Of Object()) = ReadRows(reader)
+        Dim options As String = clause.Groups(2).Value
+        Dim isXml As Boolean = clause.Groups(1).Value.Equals("XML", StringComparison.OrdinalIgnoreCase)
+        Dim keepNulls As Boolean = Regex.IsMatch(options, If(isXml, "\bXSINIL\b", "\bINCLUDE_NULL_VALUES\b"), RegexOptions.IgnoreCase)
+        Dim rowName As String = XmlName(options, "PATH", "row")
+        Dim root As String = XmlName(options, "ROOT", Nothing)
+        Dim xsi As String = If(keepNulls, " xmlns:xsi=""http://www.w3.org/2001/XMLSchema-instance""", "")
+        Dim text As New StringBuilder()
+        For Each row As Object() In rows
+            text.Append(If(isXml, "<" & rowName & If(root Is Nothing, xsi, "") & ">", If(text.Length = 0, "[{", ",{")))
+            Dim first As Boolean = True
+            For i As Integer = 0 To row.Length - 1
+                Dim isNull As Boolean = TypeOf row(i) Is DBNull
+                If isNull AndAlso Not keepNulls Then Continue For
+                If isXml Then
+                    Dim name As String = Xml.XmlConvert.EncodeLocalName(reader.GetName(i))
+                    text.Append(If(isNull, "<" & name & " xsi:nil=""true"" />", "<" & name & ">" & ValueText(row(i), True).Replace("&", "&amp;").Replace("<", "&lt;").Replace(">", "&gt;") & "</" & name & ">"))
+                Else
+                    Dim quoted As Boolean = TypeOf row(i) Is String OrElse TypeOf row(i) Is Date OrElse TypeOf row(i) Is Guid OrElse TypeOf row(i) Is Byte()
+                    text.Append(If(first, "", ",") & JsonText(reader.GetName(i)) & ":")
+                    text.Append(If(isNull, "null", If(quoted, JsonText(ValueText(row(i), False)), ValueText(row(i), False))))
+                End If
+                first = False
+            Next
+            text.Append(If(isXml, "</" & rowName & ">", "}"))
+        Next
+        Dim result As Object = DBNull.Value
+        If rows.Count > 0 Then
+            If Not isXml Then
+                result = text.Append("]").ToString()
+            Else
+                result = If(root Is Nothing, text.ToString(), "<" & root & xsi & ">" & text.ToString() & "</" & root & ">")
+            End If
+        End If
+        Dim column As String = If(isXml, "XML_F52E2B61-18A1-11d1-B105-00805F49916B", "JSON_F52E2B61-18A1-11d1-B105-00805F49916B")
+        WriteRows(New List(Of KeyValuePair(Of String, TdsType)) From {New KeyValuePair(Of String, TdsType)(column, New TdsType With {.Code = &HE7, .Size = &HFFFF})},
+                  New List(Of Object()) From {New Object() {result}}, tokens, doneToken)
+    End Sub
+
+    ''' <summary>The element name that FOR XML's PATH or ROOT option gives: its argument, the default when it has none, Nothing for a ROOT that is absent.</summary>
+    Private Shared Function XmlName(options As String, keyword As String, defaultName As String) As String
+        Dim m As Match = Regex.Match(options, "\b" & keyword & "\b\s*(\(\s*N?'([^']*)'\s*\))?", RegexOptions.IgnoreCase)
+        If Not m.Success Then Return defaultName
+        Return If(m.Groups(2).Success, m.Groups(2).Value, If(defaultName, "root"))
+    End Function
+
+    ''' <summary>A value as FOR XML and FOR JSON write it: ISO 8601 dates, invariant numbers, bits as 1/0 or true/false, Base64 bytes.</summary>
+    Private Shared Function ValueText(value As Object, isXml As Boolean) As String
+        If TypeOf value Is Date Then Return CDate(value).ToString("yyyy-MM-ddTHH:mm:ss.FFFFFFF", Globalization.CultureInfo.InvariantCulture).TrimEnd("."c)
+        If TypeOf value Is Byte() Then Return Convert.ToBase64String(CType(value, Byte()))
+        If TypeOf value Is Boolean Then Return If(isXml, If(CBool(value), "1", "0"), If(CBool(value), "true", "false"))
+        Return Convert.ToString(value, Globalization.CultureInfo.InvariantCulture)
+    End Function
+
+    ''' <summary>A JSON string, escaped as FOR JSON escapes it (the solidus included).</summary>
+    Private Shared Function JsonText(text As String) As String
+        Dim escaped As New StringBuilder("""")
+        For Each c As Char In text
+            Select Case c
+                Case """"c, "\"c, "/"c : escaped.Append("\"c).Append(c)
+                Case ControlChars.Cr : escaped.Append("\r")
+                Case ControlChars.Lf : escaped.Append("\n")
+                Case ControlChars.Tab : escaped.Append("\t")
+                Case Else : escaped.Append(If(AscW(c) < 32, "\u" & AscW(c).ToString("x4"), c.ToString()))
+            End Select
+        Next
+        Return escaped.Append(""""c).ToString()
+    End Function
 #End Region
 
 #Region "SQL rewriting"
+    ''' <summary>A closing FOR XML or FOR JSON clause: its kind and its options.</summary>
+    Private Shared ReadOnly ForXmlOrJson As New Regex("\bFOR\s+(XML|JSON)\b([^;]*);?\s*$", RegexOptions.IgnoreCase)
+
+    ''' <summary>T-SQL's EXEC/EXECUTE of a procedure: its name and its arguments up to the end of the line or statement.</summary>
+    Private Shared ReadOnly ExecStatement As New Regex("^([ \t]*)EXEC(?:UTE)?\s+([\w.\[\]]+)[ \t]*((?:'(?:[^']|'')*'|[^;'\r\n])*)", RegexOptions.IgnoreCase Or RegexOptions.Multiline)
+
+    ''' <summary>One argument of EXEC: an optional @name =, then the value, then an optional OUTPUT.</summary>
+    Private Shared ReadOnly ExecArgument As New Regex("\G\s*(?:@(\w+)\s*=\s*)?((?:N?'(?:[^']|'')*'|[^,'])+?)(?:\s+OUT(?:PUT)?)?\s*(?:,|$)", RegexOptions.IgnoreCase)
+
+    ''' <summary>
+    ''' Writes each EXEC of a procedure as MariaDB's CALL with every declared parameter in order:
+    ''' arguments given by position or by @name, NULL for an input left out, a session variable for
+    ''' an output left out.
+    ''' </summary>
+    Private Function RewriteExec(sql As String) As String
+        Return ExecStatement.Replace(sql,
+            Function(m)
+                Dim name As String = m.Groups(2).Value.Replace("[", "").Replace("]", "")
+                name = name.Substring(name.LastIndexOf("."c) + 1)
+                Dim positional As New List(Of String)
+                Dim named As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
+                For Each argument As Match In ExecArgument.Matches(m.Groups(3).Value.Trim())
+                    If argument.Groups(1).Success Then named(argument.Groups(1).Value) = argument.Groups(2).Value Else positional.Add(argument.Groups(2).Value)
+                Next
+                Dim declared As List(Of KeyValuePair(Of String, String)) = ProcedureParameters(name)
+                Dim values As New List(Of String)
+                For i As Integer = 0 To declared.Count - 1
+                    If i < positional.Count Then
+                        values.Add(positional(i))
+                    ElseIf named.ContainsKey(declared(i).Key) Then
+                        values.Add(named(declared(i).Key))
+                    Else
+                        values.Add(If(declared(i).Value = "IN", "NULL", "@" & declared(i).Key))
+                    End If
+                Next
+                If declared.Count = 0 Then values = positional
+                Return m.Groups(1).Value & "CALL " & name & "(" & String.Join(", ", values) & ")"
+            End Function)
+    End Function
+
     ''' <summary>SQL Server @@ variables and their MariaDB counterparts under another name.</summary>
     Private Shared ReadOnly VariableCounterparts As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase) From {
         {"servername", "@@hostname"}, {"spid", "CONNECTION_ID()"}, {"rowcount", "ROW_COUNT()"},
@@ -338,8 +471,9 @@ Public Class TdsSession
 
     ''' <summary>
     ''' Rewrites, outside string literals, what MariaDB cannot read as SQL Server text: the dbo
-    ''' schema, SET NOCOUNT, a USE ended by a line break, two-argument ISNULL, GETDATE, the catalog functions and the @@
-    ''' variables that have a MariaDB counterpart under another name.
+    ''' schema, SET NOCOUNT, a USE ended by a line break, two-argument ISNULL, GETDATE, Unicode
+    ''' text types and literals, the catalog functions and the @@ variables that have a MariaDB
+    ''' counterpart under another name.
     ''' </summary>
     Public Shared Function Rewrite(sql As String) As String
         Dim parts As String() = Regex.Split(sql, "('(?:[^']|'')*')")
@@ -351,6 +485,10 @@ Public Class TdsSession
             s = Regex.Replace(s, "(\[dbo\]|\bdbo)\s*\.\s*", "", RegexOptions.IgnoreCase)
             s = Regex.Replace(s, "\bISNULL\s*\(", "IFNULL(", RegexOptions.IgnoreCase)
             s = Regex.Replace(s, "\bGETDATE\s*\(\s*\)", "NOW()", RegexOptions.IgnoreCase)
+            ' SQL Server's Unicode text: new databases hold utf8mb4, N types take it and N'' literals are plain ones.
+            s = Regex.Replace(s, "\bCREATE\s+DATABASE\s+(IF\s+NOT\s+EXISTS\s+)?(?>\[[^\]]+\]|\w+)(?!\s*(DEFAULT\s+)?(CHARACTER|CHARSET|COLLATE))", "$0 CHARACTER SET utf8mb4", RegexOptions.IgnoreCase)
+            s = Regex.Replace(s, "\bN(VARCHAR|CHAR)(\s*\(\s*\d+\s*\))", "$1$2", RegexOptions.IgnoreCase)
+            If i < parts.Length - 1 Then s = Regex.Replace(s, "(?<![\w@#$])N$", "", RegexOptions.IgnoreCase)
             s = Regex.Replace(s, "(?<![.\w])OBJECT_ID\s*\(", "sys.OBJECT_ID(DATABASE(), ", RegexOptions.IgnoreCase)
             s = Regex.Replace(s, "(?<![.\w])SERVERPROPERTY\s*\(", "sys.SERVERPROPERTY(", RegexOptions.IgnoreCase)
             s = Regex.Replace(s, "@@(servername|spid|rowcount|trancount|language)\b",

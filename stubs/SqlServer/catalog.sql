@@ -36,7 +36,8 @@ RETURN (SELECT CRC32(CONCAT(t.s, '.', t.n)) FROM (
           UNION SELECT ROUTINE_SCHEMA, ROUTINE_NAME FROM information_schema.ROUTINES WHERE ROUTINE_SCHEMA = db) t
         WHERE t.n = REPLACE(REPLACE(SUBSTRING_INDEX(objectName, '.', -1), '[', ''), ']', '') LIMIT 1);
 
--- SERVERPROPERTY for the names MariaDB has a counterpart for; any other name is an error.
+-- SERVERPROPERTY for the names MariaDB has a counterpart for; any other name gives NULL, as SQL
+-- Server answers for a property it doesn't serve.
 CREATE OR REPLACE FUNCTION sys.SERVERPROPERTY(propertyName VARCHAR(128)) RETURNS VARCHAR(256) NO SQL
 BEGIN
   CASE propertyName
@@ -48,6 +49,6 @@ BEGIN
     WHEN 'InstanceName' THEN RETURN NULL;
     WHEN 'Collation' THEN RETURN @@collation_server;
     WHEN 'SqlCharSetName' THEN RETURN @@character_set_server;
-    ELSE SIGNAL SQLSTATE '42000' SET MESSAGE_TEXT = 'SERVERPROPERTY: this property has no counterpart here.';
+    ELSE RETURN NULL;
   END CASE;
 END;
