@@ -59,7 +59,7 @@ Partial Public Class clsTridentSQLServerSQL
             ' Debug: print the generated SQL
             Console.WriteLine("Generated SQL: " + sbSQL.ToString())
 
-            Return Await GetDataTableAsync(sbSQL.ToString(), SOLLEZA.CS)
+            Return Await prs_ExecuteDynamicSQLDT(sbSQL.ToString(), SOLLEZA.CS)
 
         Catch myException As SqlException
             Throw myException
@@ -129,7 +129,7 @@ Partial Public Class clsTridentSQLServerSQL
             ' Debug: print the generated SQL
             Console.WriteLine("Generated SQL: " + sbSQL.ToString())
 
-            Return Await GetDataTableAsync(sbSQL.ToString(), SOLLEZA.CS)
+            Return Await prs_ExecuteDynamicSQLDT(sbSQL.ToString(), SOLLEZA.CS)
 
         Catch myException As SqlException
             Throw myException

@@ -110,4 +110,24 @@ Public Class CloudTests
         Assert.StartsWith("Captured SMS ", answer)
         Assert.Equal("Order 42 & more: ready", sql.Scalar("SELECT SMSBody FROM CloudSmsCaptures WHERE Id = " & answer.Substring(13)))
     End Sub
+
+    <Fact>
+    Public Async Function J7_SqlThroughTheServiceClient() As Task
+        sql.Exec("CREATE TABLE IF NOT EXISTS Parcels (PK_Parcels CHAR(36) PRIMARY KEY, Label NVARCHAR(100), Weight INT, Sent DATETIME)")
+        sql.Exec("DELETE FROM Parcels")
+        Const first As String = "80000000-0000-0000-0000-000000000001", second As String = "80000000-0000-0000-0000-000000000002"
+        Dim columns As New List(Of String) From {"PK_Parcels", "Label", "Weight", "Sent"}
+        Await DataSync.prs_ExecuteDynamicInsert("Parcels", columns, New List(Of Object) From {first, "O'Neil box", 7, New Date(2025, 7, 4, 16, 5, 9)})
+        Await DataSync.prs_ExecuteDynamicInsert("Parcels", columns, New List(Of Object) From {second, "Crate", 3, Nothing})
+        Assert.Equal("O'Neil box", (Await DataSync.prs_ExecuteDynamicSelect("Parcels", "PK_Parcels", first)).Rows(0)("Label"))
+        Assert.Equal(New Date(2025, 7, 4, 16, 5, 9), (Await DataSync.prs_ExecuteDynamicSelectPRS("dbo.Parcels", "PK_Parcels", first)).Rows(0)("Sent"))
+        Assert.Equal(1, CInt(Await DataSync.prs_ExecuteDynamicScalar("SELECT COUNT(*) FROM Parcels WHERE Weight > @Weight", New Dictionary(Of String, Object) From {{"@Weight", 5}})))
+        Assert.Equal("3", Await DataSync.prs_ExecuteDynamicSQLSTR("SELECT Weight FROM Parcels WHERE Sent IS NULL"))
+        Assert.Equal(2, (Await DataSync.prs_ExecuteDynamicSQLDT("SELECT * FROM Parcels")).Rows.Count)
+        Assert.Equal(2, (Await DataSync.prs_ExecuteDynamicSQLDS("SELECT Label FROM Parcels; SELECT Weight FROM Parcels")).Tables.Count)
+        Assert.Equal("Crate", (Await DataSync.wer_ExecuteDynamicSQLDS("SELECT Label FROM Parcels WHERE Weight = 3")).Rows(0)("Label"))
+        Assert.Equal(1, Await DataSync.prs_ExecuteDynamicDeletePRS("Parcels", "PK_Parcels", first))
+        Assert.Equal(1, Await DataSync.prs_ExecuteDynamicDelete("Parcels", "PK_Parcels", second))
+        Assert.Equal(0L, sql.Scalar("SELECT COUNT(*) FROM Parcels"))
+    End Function
 End Class

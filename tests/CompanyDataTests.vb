@@ -7,6 +7,7 @@ Public Class CompanyDataTests
         sql = fixture
         modSOLLEZA.SOLLEZA = New clsSOLLEZA With {.CS = sql.ConnectionString}
         modSOLLEZA.SOLLEZA.RASSas.MxCmp = Company
+        modSOLLEZA.SOLLEZA.RASOnBoard.RASDATASYNC = sql.CloudUrl & "DataSync/"
         For Each table As String In {"aipsSerialsActiveCompany", "aipsSerialsActiveLocations", "aipsSerialsActiveDepartments", "aipsSerialsActiveCustomers",
                                      "aipsSerialsActiveSuppliers", "aipsSerialsActiveEmployees", "aipsSerialsActiveItems", "aipsSerials12SCS", "aipsSerials12Rep",
                                      "C_Profile", "aipsPQRRegisters", "aipsSerialsActiveRooms", "aipsSerialsActiveTables"}
