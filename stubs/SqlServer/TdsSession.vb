@@ -208,8 +208,7 @@ Public Class TdsSession
             Dim statement As String = Convert.ToString(parameters(0).Value)
             Execute(RewriteExec(Rewrite(statement)), parameters.Skip(2).ToList(), True, tokens, False)
         Else
-            Dim name As String = Rewrite(procedure).Replace("[", "").Replace("]", "")
-            Execute(name.Substring(name.LastIndexOf("."c) + 1), parameters, True, tokens, True)
+            Execute(BareName(Rewrite(procedure)), parameters, True, tokens, True)
         End If
     End Sub
 
@@ -433,6 +432,12 @@ Public Class TdsSession
     ''' <summary>One argument of EXEC: an optional @name =, then the value, then an optional OUTPUT.</summary>
     Private Shared ReadOnly ExecArgument As New Regex("\G\s*(?:@(\w+)\s*=\s*)?((?:N?'(?:[^']|'')*'|[^,'])+?)(?:\s+OUT(?:PUT)?)?\s*(?:,|$)", RegexOptions.IgnoreCase)
 
+    ''' <summary>A procedure's name without brackets, schema or database.</summary>
+    Private Shared Function BareName(name As String) As String
+        name = name.Replace("[", "").Replace("]", "")
+        Return name.Substring(name.LastIndexOf("."c) + 1)
+    End Function
+
     ''' <summary>
     ''' Writes each EXEC of a procedure as MariaDB's CALL with every declared parameter in order:
     ''' arguments given by position or by @name, NULL for an input left out, a session variable for
@@ -441,8 +446,7 @@ Public Class TdsSession
     Private Function RewriteExec(sql As String) As String
         Return ExecStatement.Replace(sql,
             Function(m)
-                Dim name As String = m.Groups(2).Value.Replace("[", "").Replace("]", "")
-                name = name.Substring(name.LastIndexOf("."c) + 1)
+                Dim name As String = BareName(m.Groups(2).Value)
                 Dim positional As New List(Of String)
                 Dim named As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
                 For Each argument As Match In ExecArgument.Matches(m.Groups(3).Value.Trim())
