@@ -11,11 +11,11 @@ Partial Public Class DateForClause
     Private _NextDayFirstAndLastDates As DateForClauseDaily
 
     ''' <summary>
-    ''' Week must be a number GetWeekPart returns for some date reached from 1 January in steps of
+    ''' Week must be a number GetWeekPart returns for some date reached from 4 January in steps of
     ''' seven days. Otherwise the first loop does not stop.
     ''' </summary>
     Public Sub GetWeekFirstAndLastDates(Year As Integer, Week As Integer, ByRef StartDate As Date, ByRef EndDate As Date)
-        Dim FirstDate As New Date(Year, 1, 1)
+        Dim FirstDate As New Date(Year, 1, 4)
         Dim CurrentWeekPart As Integer = GetWeekPart(FirstDate)
         While Not GetWeekPart(FirstDate) = Week
             FirstDate = FirstDate.AddDays(7)

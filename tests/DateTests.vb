@@ -11,6 +11,8 @@ Public Class DateTests
         Dim weekStart, weekEnd As Date
         dc.GetWeekFirstAndLastDates(2023, 1, weekStart, weekEnd)
         Assert.Equal(New Date(2023, 1, 2), weekStart)
+        dc.GetWeekFirstAndLastDates(2023, 52, weekStart, weekEnd)
+        Assert.Equal(New Date(2023, 12, 25), weekStart)
         Assert.Equal(9, dc.GetWeekPart(New Date(2024, 2, 29)))
         dc.Date_NW = New Date(2023, 6, 15)
         Assert.Equal(New Date(2023, 12, 25), dc.ThisYearWeekFirstAndLastDates.W52_First_Date)
