@@ -24,6 +24,8 @@ Public Class SqlTests
         Assert.Equal("2", mx.SelectStringExecuteScalar(sql.ConnectionString, "SELECT COUNT(*) FROM Customers"))
         Assert.Equal({"Ana Lima", "Bo Chen"}, mx.SelectListString(sql.ConnectionString, "SELECT Name FROM Customers ORDER BY Name", "Name"))
         Assert.Equal(2, mx.SelectDataSetStoredProcedure(sql.ConnectionString, "EXEC spx__SQLP__IfExistObjectAny 'Customers', 'U'; SELECT 1").Tables.Count)
+        Dim batch As DataSet = mx.SelectDataSetStoredProcedure(sql.ConnectionString, "SELECT 1; EXEC spx__SQLP__IfExistObjectAny 'Customers', 'U'" & vbCrLf & "EXEC spx__SQLP__IfExistObjectAny 'Orders', 'U'")
+        Assert.Equal({1, 1, 0}, batch.Tables.Cast(Of DataTable).Select(Function(t) CInt(t.Rows(0)(0))).ToArray())
         Assert.Equal(1, CInt(mx.SelectDataTableStoredProcedure(sql.ConnectionString, "EXECUTE [dbo].[spx__SQLP__IfExistObjectAny] @ppObjectType = N'U', @ppObjectsName = N'Customers'").Rows(0)(0)))
         mx.ThisConnection = New SqlConnection(sql.ConnectionString)
         mx.CreateCommandExecuteNonQuery("UPDATE Customers SET Credit = Credit + 1")

@@ -426,8 +426,11 @@ Public Class TdsSession
     ''' <summary>A closing FOR XML or FOR JSON clause: its kind and its options.</summary>
     Private Shared ReadOnly ForXmlOrJson As New Regex("\bFOR\s+(XML|JSON)\b([^;]*);?\s*$", RegexOptions.IgnoreCase)
 
-    ''' <summary>T-SQL's EXEC/EXECUTE of a procedure: its name and its arguments up to the end of the line or statement.</summary>
-    Private Shared ReadOnly ExecStatement As New Regex("^([ \t]*)EXEC(?:UTE)?\s+([\w.\[\]]+)[ \t]*((?:'(?:[^']|'')*'|[^;'\r\n])*)", RegexOptions.IgnoreCase Or RegexOptions.Multiline)
+    ''' <summary>
+    ''' T-SQL's EXEC/EXECUTE of a procedure at the start of a line or after a semicolon: its name,
+    ''' its arguments up to the end of the line or statement, and the semicolon that ends it, if any.
+    ''' </summary>
+    Private Shared ReadOnly ExecStatement As New Regex("(?<=^|;)([ \t]*)EXEC(?:UTE)?\s+([\w.\[\]]+)[ \t]*((?:'(?:[^']|'')*'|[^;'\r\n])*)(?:\s*;)?", RegexOptions.IgnoreCase Or RegexOptions.Multiline)
 
     ''' <summary>One argument of EXEC: an optional @name =, then the value, then an optional OUTPUT.</summary>
     Private Shared ReadOnly ExecArgument As New Regex("\G\s*(?:@(\w+)\s*=\s*)?((?:N?'(?:[^']|'')*'|[^,'])+?)(?:\s+OUT(?:PUT)?)?\s*(?:,|$)", RegexOptions.IgnoreCase)
@@ -439,9 +442,9 @@ Public Class TdsSession
     End Function
 
     ''' <summary>
-    ''' Writes each EXEC of a procedure as MariaDB's CALL with every declared parameter in order:
-    ''' arguments given by position or by @name, NULL for an input left out, a session variable for
-    ''' an output left out.
+    ''' Writes each EXEC of a procedure as MariaDB's CALL, ended by a semicolon, with every declared
+    ''' parameter in order: arguments given by position or by @name, NULL for an input left out, a
+    ''' session variable for an output left out.
     ''' </summary>
     Private Function RewriteExec(sql As String) As String
         Return ExecStatement.Replace(sql,
@@ -464,7 +467,7 @@ Public Class TdsSession
                     End If
                 Next
                 If declared.Count = 0 Then values = positional
-                Return m.Groups(1).Value & "CALL " & name & "(" & String.Join(", ", values) & ")"
+                Return m.Groups(1).Value & "CALL " & name & "(" & String.Join(", ", values) & ");"
             End Function)
     End Function
 
