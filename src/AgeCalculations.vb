@@ -180,8 +180,8 @@ Public Class AgeCalculations
         Dim d As DateTime = DateOfBirth
         Dim years, months, days As Integer
         ' After a For loop ends, its counter is one past the upper bound. Subtracting 1 below
-        ' therefore leaves the plain field difference, for example 2024 - 2000 = 24, with no
-        ' borrowing between fields.
+        ' therefore leaves the plain year difference, for example 2024 - 2000 = 24. Months and
+        ' days are then taken from the fields and borrowed as in the methods above.
         For years = 0 To DateCalcUpto.Year - d.Year
             For months = 0 To DateCalcUpto.Month - d.Month
                 For days = 0 To DateCalcUpto.Day - d.Day
@@ -189,21 +189,27 @@ Public Class AgeCalculations
             Next
         Next
         years -= 1
-        months -= 1
-        days -= 1
+        months = DateCalcUpto.Month - d.Month
+        days = DateCalcUpto.Day - d.Day
+        If (Math.Sign(days) = -1) Then
+            days = 30 - Math.Abs(days) : months = months - 1
+        End If
+        If (Math.Sign(months) = -1) Then
+            months = 12 - Math.Abs(months) : years = years - 1
+        End If
         Return String.Format("{0} Years, {1} Months, {2} Days", years, months, days)
     End Function
 
 
     Function CalculateAge(ByVal DateOfBirth As DateTime) As String
-        Dim Birthdate As Date = CDate(DOB.ToShortDateString())
+        Dim Birthdate As Date = CDate(DateOfBirth.ToShortDateString())
         Dim TodayDate As Date = CDate(Now.ToShortDateString())
         Dim years, months, days As Long
         Dim a As Boolean
 
         a = Date.Compare(Birthdate, TodayDate) >= 0
         If a Then
-
+            Return "Selected date must be less than current date"
         Else
             years = Year(Birthdate)
             months = Month(Birthdate)
@@ -225,6 +231,7 @@ Public Class AgeCalculations
             Me.MonthsAge = months.ToString
             Me.DaysAge = days.ToString
         End If
+        Return String.Format("{0} Years, {1} Months, {2} Days", years, months, days)
     End Function
 
     Public Shared Function CalculateAge1(ByVal DateOfBirth As DateTime, ByVal DateCalcUpto As DateTime, Optional ByVal Format As String = "YMDHIS") As String
@@ -284,7 +291,7 @@ Public Class AgeCalculations
             Case "YMDHIS"
                 Return String.Format("{0}y{1}m{2}d{3}h{4}i{5}s", years, months, days, hours, minuites, seconds)
             Case Else
-
+                Return String.Format("{0}y{1}m{2}d{3}h{4}i{5}s", years, months, days, hours, minuites, seconds)
         End Select
     End Function
 
@@ -320,7 +327,7 @@ Public Class AgeCalculations
     Public Shared Function CalculateAge3(ByVal DateOfBirth As DateTime, ByVal DateCalcUpto As DateTime) As String
         Dim d As DateTime = DateOfBirth
         Dim years, months, days As Integer
-        ' The nested loops only serve to leave each counter at its field difference plus one.
+        ' The nested loops only serve to leave the year counter at its field difference plus one.
         For years = 0 To DateCalcUpto.Year - d.Year
             For months = 0 To DateCalcUpto.Month - d.Month
                 For days = 0 To DateCalcUpto.Day - d.Day
@@ -328,8 +335,14 @@ Public Class AgeCalculations
             Next
         Next
         years -= 1
-        months -= 1
-        days -= 1
+        months = DateCalcUpto.Month - d.Month
+        days = DateCalcUpto.Day - d.Day
+        If (Math.Sign(days) = -1) Then
+            days = 30 - Math.Abs(days) : months = months - 1
+        End If
+        If (Math.Sign(months) = -1) Then
+            months = 12 - Math.Abs(months) : years = years - 1
+        End If
         Return String.Format("{0} Years, {1} Months, {2} Days", years, months, days)
     End Function
 

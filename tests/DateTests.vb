@@ -23,6 +23,7 @@ Public Class DateTests
     Public Sub B3_AgeInYearsMonthsDays()
         Assert.Equal("24 Years, 0 Months, 0 Days", AgeCalculations.GetAgeFromDateOfBirth2(New Date(2000, 2, 29), New Date(2024, 2, 29)))
         Assert.Equal("1y0m1d8808h528480i31708800s", AgeCalculations.CalculateAge1(New Date(2023, 5, 1), New Date(2024, 5, 2)))
+        Assert.Equal("23 Years, 0 Months, 25 Days", AgeCalculations.GetAgeFromDateOfBirth3(New Date(2000, 12, 15), New Date(2024, 1, 10)))
         Assert.Equal("Selected date must be less than current date", AgeCalculations.GetAgeFromDateOfBirth2(New Date(2025, 1, 1), New Date(2024, 1, 1)))
     End Sub
 
