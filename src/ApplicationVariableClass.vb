@@ -15,7 +15,7 @@ Public Class ApplicationVariableClass
         strBuilder.Append("Application.Variables.Counts :- " & This_HttpContext.Application.Contents.Count)
         strBuilder.Append("<br>")
         For Each Key As String In This_HttpContext.Application.Contents
-            If This_HttpContext.Application.Contents(Key).GetType().ToString = "System.Data.DataTable" Then
+            If This_HttpContext.Application.Contents(Key) IsNot Nothing AndAlso This_HttpContext.Application.Contents(Key).GetType().ToString = "System.Data.DataTable" Then
                 Dim dt As New DataTable
                 dt = This_HttpContext.Application.Contents(Key)
                 strBuilder.Append("<br>")

@@ -120,9 +120,8 @@ Public Class SessionVariableClass
         strOutput.Append("<br>")
         For Each key As String In This_HttpContext.Session.Contents
             ' Only values whose type is exactly System.Data.DataTable match, because the full type
-            ' name is compared; subclasses fall to the Else branch. A session value of Nothing
-            ' makes GetType throw here.
-            If This_HttpContext.Session.Contents.Item(key).GetType.ToString = "System.Data.DataTable" Then
+            ' name is compared; subclasses and Nothing fall to the Else branch.
+            If This_HttpContext.Session.Contents.Item(key) IsNot Nothing AndAlso This_HttpContext.Session.Contents.Item(key).GetType.ToString = "System.Data.DataTable" Then
                 Dim dt_Tmp As New DataTable
                 dt_Tmp = CType(This_HttpContext.Session(key), DataTable)
                 strOutput.Append("<br>")
@@ -132,7 +131,7 @@ Public Class SessionVariableClass
             Else
                 ' Names, values and type names are HTML-encoded so the report can go into a page;
                 ' only the literal <br> tags stay as markup.
-                strOutput.Append(String.Format("{0}:-{1} ({2})<br>", HttpUtility.HtmlEncode(key) + " ", HttpUtility.HtmlEncode(Convert.ToString(This_HttpContext.Session.Contents.Item(key))), HttpUtility.HtmlEncode(This_HttpContext.Session.Contents.Item(key).GetType.ToString)))
+                strOutput.Append(String.Format("{0}:-{1} ({2})<br>", HttpUtility.HtmlEncode(key) + " ", HttpUtility.HtmlEncode(Convert.ToString(This_HttpContext.Session.Contents.Item(key))), HttpUtility.HtmlEncode(This_HttpContext.Session.Contents.Item(key)?.GetType.ToString)))
             End If
         Next
         strOutput.Append("<br>")
