@@ -93,17 +93,18 @@ Public Class CallingAssemblyAttribute
 
 #Region "Constructors"
 
+    <System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.NoInlining)>
     Public Sub New()
+        ThisAssembly = System.Reflection.Assembly.GetCallingAssembly()
         GetCallingAssemblyAttributes()
     End Sub
 #End Region
 
 #Region "GetCallingAssemblyAttributes"
     Private Function GetCallingAssemblyAttributes() As String
-        ' GetCallingAssembly reports the assembly of the method that called
-        ' GetCallingAssemblyAttributes, which is this class's own constructor. Moving this
-        ' call into another method or assembly changes which assembly it reports.
-        ThisAssembly = System.Reflection.Assembly.GetCallingAssembly()
+        ' ThisAssembly is set by the constructor, where GetCallingAssembly reports the
+        ' assembly of the code that constructed this class. Moving that call into another
+        ' method or assembly changes which assembly it reports.
         Dim _LoadedAssembly As Assembly = ThisAssembly
 
         'Get the Attributes data
