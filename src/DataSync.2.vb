@@ -45,9 +45,11 @@ Partial Public Class DataSync
                     Try
                         Await sqlConnection1.OpenAsync
                         Using reader As SqlDataReader = Await cmd.ExecuteReaderAsync()
-                            Dim dtResult As New DataTable
-                            dtResult.Load(reader)
-                            dsResult.Tables.Add(dtResult)
+                            Do
+                                Dim dtResult As New DataTable
+                                dtResult.Load(reader)
+                                dsResult.Tables.Add(dtResult)
+                            Loop While Not reader.IsClosed
                         End Using
                     Catch ex As Exception
                         Throw

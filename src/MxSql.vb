@@ -1556,8 +1556,8 @@ Public Class MxSql
         End Try
     End Function
     Public Shared Function prs_ExecuteDynamicSQLDS(sqlCommand As String, Optional connectionString As String = Nothing) As DataSet
-        ' This is the DataSet form of prs_ExecuteDynamicSQLDT. The returned set always holds
-        ' exactly one table, built from the first result set only.
+        ' This is the DataSet form of prs_ExecuteDynamicSQLDT. The returned set holds one table
+        ' for each result set.
         Try
             Dim dataSet As New DataSet()
             Using connection As New SqlConnection(connectionString)
@@ -1568,11 +1568,13 @@ Public Class MxSql
                     Try
                         connection.Open()
                         Using reader As SqlDataReader = command.ExecuteReader()
-                            Dim dataTable As New DataTable()
-                            dataTable.Load(reader)
-                            ' The table is added without a name, so the DataSet assigns its
-                            ' default table name.
-                            dataSet.Tables.Add(dataTable)
+                            Do
+                                Dim dataTable As New DataTable()
+                                dataTable.Load(reader)
+                                ' The table is added without a name, so the DataSet assigns its
+                                ' default table name.
+                                dataSet.Tables.Add(dataTable)
+                            Loop While Not reader.IsClosed
                         End Using
                     Catch exc As Exception
                         Throw

@@ -42,11 +42,13 @@ Partial Public Class clsPQRSQLServerData
 
                         'get data from Reader
                         Using rdr = Await cmd.ExecuteReaderAsync
-                            DT = New DataTable
-                            ' Load reads the first result set; any later result sets from the
-                            ' procedure are not kept.
-                            DT.Load(rdr)
-                            DS.Tables.Add(DT)
+                            ' Load reads one result set and moves to the next, closing the reader
+                            ' after the last, so each result set becomes a table.
+                            Do
+                                DT = New DataTable
+                                DT.Load(rdr)
+                                DS.Tables.Add(DT)
+                            Loop While Not rdr.IsClosed
                         End Using
 
 
