@@ -1021,21 +1021,25 @@ Partial Public Class DateForClause
         dtNewYear = New DateTime(iYear, 1, 1)
         iWeekNumberInDate = GetWeekPart(dtNewYear)
 
-        ' Week 53 does not occur in every year. If no date in iYear reports it, this loop runs on
-        ' past the end of iYear. The stored pair is then a week 53 from a later year, or the loop
-        ' throws once AddDays passes DateTime.MaxValue.
-        While GetWeekPart(dtNewYear) <> 53
+        ' Week 53 does not occur in every year. This loop stops once it steps past the end of
+        ' iYear, and the pair is then left empty.
+        While GetWeekPart(dtNewYear) <> 53 AndAlso dtNewYear.Year = iYear
             dtNewYear = dtNewYear.AddDays(7)
         End While
 
-        While GetWeekPart(dtNewYear) = 53
-            dtNewYear = dtNewYear.AddDays(-1)
-        End While
+        If GetWeekPart(dtNewYear) = 53 Then
+            While GetWeekPart(dtNewYear) = 53
+                dtNewYear = dtNewYear.AddDays(-1)
+            End While
 
-        dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+            dtStartDate = dtNewYear.AddDays(1)
+            dtEndDate = dtStartDate.AddDays(+7)
+        Else
+            dtStartDate = Nothing
+            dtEndDate = Nothing
+        End If
 
-        ' Because of the search above, these two dates need not fall within iYear.
+        ' When iYear has no week 53, these two dates hold the empty Date value.
         LastYearWeekFirstAndLastDates.W53_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W53_Last_Date = dtEndDate
 
