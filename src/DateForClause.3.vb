@@ -37,10 +37,9 @@ Partial Public Class DateForClause
         ' Undoes the one step that left the week, giving the earliest date that reports this week
         ' number.
         Dim dtStartDate = dtNewYear.AddDays(1)
-        ' The end is the start plus seven days, not six. For example, a start of Monday 6 January
-        ' gives an end of Monday 13 January. When week numbers run in 7-day blocks, this end
-        ' equals the start of the following week.
-        Dim dtEndDate = dtStartDate.AddDays(+7)
+        ' The end is the start plus six days. For example, a start of Monday 6 January gives an
+        ' end of Sunday 12 January, the last day of the week.
+        Dim dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W1_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W1_Last_Date = dtEndDate
@@ -61,7 +60,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W2_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W2_Last_Date = dtEndDate
@@ -80,7 +79,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W3_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W3_Last_Date = dtEndDate
@@ -99,7 +98,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W4_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W4_Last_Date = dtEndDate
@@ -118,7 +117,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W5_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W5_Last_Date = dtEndDate
@@ -137,7 +136,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W6_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W6_Last_Date = dtEndDate
@@ -156,7 +155,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W7_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W7_Last_Date = dtEndDate
@@ -175,7 +174,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W8_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W8_Last_Date = dtEndDate
@@ -194,7 +193,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W9_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W9_Last_Date = dtEndDate
@@ -213,7 +212,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W10_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W10_Last_Date = dtEndDate
@@ -232,7 +231,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W11_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W11_Last_Date = dtEndDate
@@ -251,7 +250,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W12_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W12_Last_Date = dtEndDate
@@ -270,7 +269,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W13_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W13_Last_Date = dtEndDate
@@ -289,7 +288,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W14_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W14_Last_Date = dtEndDate
@@ -308,7 +307,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W15_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W15_Last_Date = dtEndDate
@@ -327,7 +326,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W16_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W16_Last_Date = dtEndDate
@@ -346,7 +345,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W17_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W17_Last_Date = dtEndDate
@@ -365,7 +364,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W18_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W18_Last_Date = dtEndDate
@@ -384,7 +383,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W19_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W19_Last_Date = dtEndDate
@@ -403,7 +402,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W20_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W20_Last_Date = dtEndDate
@@ -422,7 +421,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W21_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W21_Last_Date = dtEndDate
@@ -441,7 +440,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W22_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W22_Last_Date = dtEndDate
@@ -460,7 +459,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W23_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W23_Last_Date = dtEndDate
@@ -479,7 +478,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W24_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W24_Last_Date = dtEndDate
@@ -498,7 +497,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W25_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W25_Last_Date = dtEndDate
@@ -517,7 +516,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W26_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W26_Last_Date = dtEndDate
@@ -536,7 +535,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W27_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W27_Last_Date = dtEndDate
@@ -555,7 +554,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W28_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W28_Last_Date = dtEndDate
@@ -574,7 +573,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W29_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W29_Last_Date = dtEndDate
@@ -593,7 +592,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W30_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W30_Last_Date = dtEndDate
@@ -612,7 +611,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W31_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W31_Last_Date = dtEndDate
@@ -631,7 +630,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W32_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W32_Last_Date = dtEndDate
@@ -650,7 +649,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W33_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W33_Last_Date = dtEndDate
@@ -669,7 +668,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W34_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W34_Last_Date = dtEndDate
@@ -688,7 +687,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W35_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W35_Last_Date = dtEndDate
@@ -707,7 +706,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W36_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W36_Last_Date = dtEndDate
@@ -726,7 +725,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W37_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W37_Last_Date = dtEndDate
@@ -745,7 +744,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W38_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W38_Last_Date = dtEndDate
@@ -764,7 +763,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W39_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W39_Last_Date = dtEndDate
@@ -783,7 +782,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W40_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W40_Last_Date = dtEndDate
@@ -802,7 +801,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W41_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W41_Last_Date = dtEndDate
@@ -821,7 +820,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W42_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W42_Last_Date = dtEndDate
@@ -840,7 +839,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W43_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W43_Last_Date = dtEndDate
@@ -859,7 +858,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W44_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W44_Last_Date = dtEndDate
@@ -878,7 +877,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W45_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W45_Last_Date = dtEndDate
@@ -897,7 +896,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W46_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W46_Last_Date = dtEndDate
@@ -916,7 +915,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W47_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W47_Last_Date = dtEndDate
@@ -935,7 +934,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W48_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W48_Last_Date = dtEndDate
@@ -954,7 +953,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W49_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W49_Last_Date = dtEndDate
@@ -973,7 +972,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W50_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W50_Last_Date = dtEndDate
@@ -992,7 +991,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W51_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W51_Last_Date = dtEndDate
@@ -1011,7 +1010,7 @@ Partial Public Class DateForClause
         End While
 
         dtStartDate = dtNewYear.AddDays(1)
-        dtEndDate = dtStartDate.AddDays(+7)
+        dtEndDate = dtStartDate.AddDays(+6)
 
         LastYearWeekFirstAndLastDates.W52_First_Date = dtStartDate
         LastYearWeekFirstAndLastDates.W52_Last_Date = dtEndDate
@@ -1033,7 +1032,7 @@ Partial Public Class DateForClause
             End While
 
             dtStartDate = dtNewYear.AddDays(1)
-            dtEndDate = dtStartDate.AddDays(+7)
+            dtEndDate = dtStartDate.AddDays(+6)
         Else
             dtStartDate = Nothing
             dtEndDate = Nothing

@@ -38,9 +38,9 @@ Partial Public Class DateForClause
         ' week. For example, if week 1 held 30 December to 5 January and the search stopped on 1
         ' January, the walk stops on 29 December and the start is 30 December.
         Dim dtNewDate1_Start As DateTime = dtNewDate1.AddDays(1)
-        ' The end is exactly seven days after the start. With a start of 30 December, the stored
-        ' end is 6 January.
-        Dim dtNewDate1_End As DateTime = dtNewDate1_Start.AddDays(7)
+        ' The end is exactly six days after the start. With a start of 30 December, the stored
+        ' end is 5 January.
+        Dim dtNewDate1_End As DateTime = dtNewDate1_Start.AddDays(6)
 
         ' These two assignments are the only output for week 1. A caller reads the results from
         ' ThisYearWeekFirstAndLastDates after this method has run.
@@ -68,9 +68,9 @@ Partial Public Class DateForClause
         ' 12 January and the search stopped on 8 January, the walk stops on 5 January and the
         ' start is 6 January.
         Dim dtNewDate_Start As DateTime = dtNewDate2.AddDays(1)
-        ' The end is the start plus seven days, so a start of 6 January gives a stored end of 13
+        ' The end is the start plus six days, so a start of 6 January gives a stored end of 12
         ' January.
-        Dim dtNewDate2_End As DateTime = dtNewDate_Start.AddDays(7)
+        Dim dtNewDate2_End As DateTime = dtNewDate_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W2_First_Date = dtNewDate_Start
         ThisYearWeekFirstAndLastDates.W2_Last_Date = dtNewDate2_End
@@ -85,13 +85,13 @@ Partial Public Class DateForClause
         End While
 
         ' Continuing that example, if week 3 held 13 to 19 January, the walk from 15 January stops
-        ' on 12 January. The start is then 13 January and the stored end is 20 January.
+        ' on 12 January. The start is then 13 January and the stored end is 19 January.
         While GetWeekPart(dtNewDate3) = 3
             dtNewDate3 = dtNewDate3.AddDays(-1)
         End While
 
         Dim dtNewDate3_Start As DateTime = dtNewDate3.AddDays(1)
-        Dim dtNewDate3_End As DateTime = dtNewDate3_Start.AddDays(7)
+        Dim dtNewDate3_End As DateTime = dtNewDate3_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W3_First_Date = dtNewDate3_Start
         ThisYearWeekFirstAndLastDates.W3_Last_Date = dtNewDate3_End
@@ -108,7 +108,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate4_Start As DateTime = dtNewDate4.AddDays(1)
-        Dim dtNewDate4_End As DateTime = dtNewDate4_Start.AddDays(7)
+        Dim dtNewDate4_End As DateTime = dtNewDate4_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W4_First_Date = dtNewDate4_Start
         ThisYearWeekFirstAndLastDates.W4_Last_Date = dtNewDate4_End
@@ -125,7 +125,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate5_Start As DateTime = dtNewDate5.AddDays(1)
-        Dim dtNewDate5_End As DateTime = dtNewDate5_Start.AddDays(7)
+        Dim dtNewDate5_End As DateTime = dtNewDate5_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W5_First_Date = dtNewDate5_Start
         ThisYearWeekFirstAndLastDates.W5_Last_Date = dtNewDate5_End
@@ -142,7 +142,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate6_Start As DateTime = dtNewDate6.AddDays(1)
-        Dim dtNewDate6_End As DateTime = dtNewDate6_Start.AddDays(7)
+        Dim dtNewDate6_End As DateTime = dtNewDate6_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W6_First_Date = dtNewDate6_Start
         ThisYearWeekFirstAndLastDates.W6_Last_Date = dtNewDate6_End
@@ -162,7 +162,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate7_Start As DateTime = dtNewDate7.AddDays(1)
-        Dim dtNewDate7_End As DateTime = dtNewDate7_Start.AddDays(7)
+        Dim dtNewDate7_End As DateTime = dtNewDate7_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W7_First_Date = dtNewDate7_Start
         ThisYearWeekFirstAndLastDates.W7_Last_Date = dtNewDate7_End
@@ -179,7 +179,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate8_Start As DateTime = dtNewDate8.AddDays(1)
-        Dim dtNewDate8_End As DateTime = dtNewDate8_Start.AddDays(7)
+        Dim dtNewDate8_End As DateTime = dtNewDate8_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W8_First_Date = dtNewDate8_Start
         ThisYearWeekFirstAndLastDates.W8_Last_Date = dtNewDate8_End
@@ -196,7 +196,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate9_Start As DateTime = dtNewDate9.AddDays(1)
-        Dim dtNewDate9_End As DateTime = dtNewDate9_Start.AddDays(7)
+        Dim dtNewDate9_End As DateTime = dtNewDate9_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W9_First_Date = dtNewDate9_Start
         ThisYearWeekFirstAndLastDates.W9_Last_Date = dtNewDate9_End
@@ -213,7 +213,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate10_Start As DateTime = dtNewDate10.AddDays(1)
-        Dim dtNewDate10_End As DateTime = dtNewDate10_Start.AddDays(7)
+        Dim dtNewDate10_End As DateTime = dtNewDate10_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W10_First_Date = dtNewDate10_Start
         ThisYearWeekFirstAndLastDates.W10_Last_Date = dtNewDate10_End
@@ -230,7 +230,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate11_Start As DateTime = dtNewDate11.AddDays(1)
-        Dim dtNewDate11_End As DateTime = dtNewDate11_Start.AddDays(7)
+        Dim dtNewDate11_End As DateTime = dtNewDate11_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W11_First_Date = dtNewDate11_Start
         ThisYearWeekFirstAndLastDates.W11_Last_Date = dtNewDate11_End
@@ -247,7 +247,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate12_Start As DateTime = dtNewDate12.AddDays(1)
-        Dim dtNewDate12_End As DateTime = dtNewDate12_Start.AddDays(7)
+        Dim dtNewDate12_End As DateTime = dtNewDate12_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W12_First_Date = dtNewDate12_Start
         ThisYearWeekFirstAndLastDates.W12_Last_Date = dtNewDate12_End
@@ -264,7 +264,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate13_Start As DateTime = dtNewDate13.AddDays(1)
-        Dim dtNewDate13_End As DateTime = dtNewDate13_Start.AddDays(7)
+        Dim dtNewDate13_End As DateTime = dtNewDate13_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W13_First_Date = dtNewDate13_Start
         ThisYearWeekFirstAndLastDates.W13_Last_Date = dtNewDate13_End
@@ -281,7 +281,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate14_Start As DateTime = dtNewDate14.AddDays(1)
-        Dim dtNewDate14_End As DateTime = dtNewDate14_Start.AddDays(7)
+        Dim dtNewDate14_End As DateTime = dtNewDate14_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W14_First_Date = dtNewDate14_Start
         ThisYearWeekFirstAndLastDates.W14_Last_Date = dtNewDate14_End
@@ -298,7 +298,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate15_Start As DateTime = dtNewDate15.AddDays(1)
-        Dim dtNewDate15_End As DateTime = dtNewDate15_Start.AddDays(7)
+        Dim dtNewDate15_End As DateTime = dtNewDate15_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W15_First_Date = dtNewDate15_Start
         ThisYearWeekFirstAndLastDates.W15_Last_Date = dtNewDate15_End
@@ -315,7 +315,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate16_Start As DateTime = dtNewDate16.AddDays(1)
-        Dim dtNewDate16_End As DateTime = dtNewDate16_Start.AddDays(7)
+        Dim dtNewDate16_End As DateTime = dtNewDate16_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W16_First_Date = dtNewDate16_Start
         ThisYearWeekFirstAndLastDates.W16_Last_Date = dtNewDate16_End
@@ -332,7 +332,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate17_Start As DateTime = dtNewDate17.AddDays(1)
-        Dim dtNewDate17_End As DateTime = dtNewDate17_Start.AddDays(7)
+        Dim dtNewDate17_End As DateTime = dtNewDate17_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W17_First_Date = dtNewDate17_Start
         ThisYearWeekFirstAndLastDates.W17_Last_Date = dtNewDate17_End
@@ -349,7 +349,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate18_Start As DateTime = dtNewDate18.AddDays(1)
-        Dim dtNewDate18_End As DateTime = dtNewDate18_Start.AddDays(7)
+        Dim dtNewDate18_End As DateTime = dtNewDate18_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W18_First_Date = dtNewDate18_Start
         ThisYearWeekFirstAndLastDates.W18_Last_Date = dtNewDate18_End
@@ -366,7 +366,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate19_Start As DateTime = dtNewDate19.AddDays(1)
-        Dim dtNewDate19_End As DateTime = dtNewDate19_Start.AddDays(7)
+        Dim dtNewDate19_End As DateTime = dtNewDate19_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W19_First_Date = dtNewDate19_Start
         ThisYearWeekFirstAndLastDates.W19_Last_Date = dtNewDate19_End
@@ -383,7 +383,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate20_Start As DateTime = dtNewDate20.AddDays(1)
-        Dim dtNewDate20_End As DateTime = dtNewDate20_Start.AddDays(7)
+        Dim dtNewDate20_End As DateTime = dtNewDate20_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W20_First_Date = dtNewDate20_Start
         ThisYearWeekFirstAndLastDates.W20_Last_Date = dtNewDate20_End
@@ -400,7 +400,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate21_Start As DateTime = dtNewDate21.AddDays(1)
-        Dim dtNewDate21_End As DateTime = dtNewDate21_Start.AddDays(7)
+        Dim dtNewDate21_End As DateTime = dtNewDate21_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W21_First_Date = dtNewDate21_Start
         ThisYearWeekFirstAndLastDates.W21_Last_Date = dtNewDate21_End
@@ -417,7 +417,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate22_Start As DateTime = dtNewDate22.AddDays(1)
-        Dim dtNewDate22_End As DateTime = dtNewDate22_Start.AddDays(7)
+        Dim dtNewDate22_End As DateTime = dtNewDate22_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W22_First_Date = dtNewDate22_Start
         ThisYearWeekFirstAndLastDates.W22_Last_Date = dtNewDate22_End
@@ -434,7 +434,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate23_Start As DateTime = dtNewDate23.AddDays(1)
-        Dim dtNewDate23_End As DateTime = dtNewDate23_Start.AddDays(7)
+        Dim dtNewDate23_End As DateTime = dtNewDate23_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W23_First_Date = dtNewDate23_Start
         ThisYearWeekFirstAndLastDates.W23_Last_Date = dtNewDate23_End
@@ -451,7 +451,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate24_Start As DateTime = dtNewDate24.AddDays(1)
-        Dim dtNewDate24_End As DateTime = dtNewDate24_Start.AddDays(7)
+        Dim dtNewDate24_End As DateTime = dtNewDate24_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W24_First_Date = dtNewDate24_Start
         ThisYearWeekFirstAndLastDates.W24_Last_Date = dtNewDate24_End
@@ -468,7 +468,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate25_Start As DateTime = dtNewDate25.AddDays(1)
-        Dim dtNewDate25_End As DateTime = dtNewDate25_Start.AddDays(7)
+        Dim dtNewDate25_End As DateTime = dtNewDate25_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W25_First_Date = dtNewDate25_Start
         ThisYearWeekFirstAndLastDates.W25_Last_Date = dtNewDate25_End
@@ -487,7 +487,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate26_Start As DateTime = dtNewDate26.AddDays(1)
-        Dim dtNewDate26_End As DateTime = dtNewDate26_Start.AddDays(7)
+        Dim dtNewDate26_End As DateTime = dtNewDate26_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W26_First_Date = dtNewDate26_Start
         ThisYearWeekFirstAndLastDates.W26_Last_Date = dtNewDate26_End
@@ -504,7 +504,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate27_Start As DateTime = dtNewDate27.AddDays(1)
-        Dim dtNewDate27_End As DateTime = dtNewDate27_Start.AddDays(7)
+        Dim dtNewDate27_End As DateTime = dtNewDate27_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W27_First_Date = dtNewDate27_Start
         ThisYearWeekFirstAndLastDates.W27_Last_Date = dtNewDate27_End
@@ -521,7 +521,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate28_Start As DateTime = dtNewDate28.AddDays(1)
-        Dim dtNewDate28_End As DateTime = dtNewDate28_Start.AddDays(7)
+        Dim dtNewDate28_End As DateTime = dtNewDate28_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W28_First_Date = dtNewDate28_Start
         ThisYearWeekFirstAndLastDates.W28_Last_Date = dtNewDate28_End
@@ -538,7 +538,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate29_Start As DateTime = dtNewDate29.AddDays(1)
-        Dim dtNewDate29_End As DateTime = dtNewDate29_Start.AddDays(7)
+        Dim dtNewDate29_End As DateTime = dtNewDate29_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W29_First_Date = dtNewDate29_Start
         ThisYearWeekFirstAndLastDates.W29_Last_Date = dtNewDate29_End
@@ -555,7 +555,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate30_Start As DateTime = dtNewDate30.AddDays(1)
-        Dim dtNewDate30_End As DateTime = dtNewDate30_Start.AddDays(7)
+        Dim dtNewDate30_End As DateTime = dtNewDate30_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W30_First_Date = dtNewDate30_Start
         ThisYearWeekFirstAndLastDates.W30_Last_Date = dtNewDate30_End
@@ -572,7 +572,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate31_Start As DateTime = dtNewDate31.AddDays(1)
-        Dim dtNewDate31_End As DateTime = dtNewDate31_Start.AddDays(7)
+        Dim dtNewDate31_End As DateTime = dtNewDate31_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W31_First_Date = dtNewDate31_Start
         ThisYearWeekFirstAndLastDates.W31_Last_Date = dtNewDate31_End
@@ -589,7 +589,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate32_Start As DateTime = dtNewDate32.AddDays(1)
-        Dim dtNewDate32_End As DateTime = dtNewDate32_Start.AddDays(7)
+        Dim dtNewDate32_End As DateTime = dtNewDate32_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W32_First_Date = dtNewDate32_Start
         ThisYearWeekFirstAndLastDates.W32_Last_Date = dtNewDate32_End
@@ -606,7 +606,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate33_Start As DateTime = dtNewDate33.AddDays(1)
-        Dim dtNewDate33_End As DateTime = dtNewDate33_Start.AddDays(7)
+        Dim dtNewDate33_End As DateTime = dtNewDate33_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W33_First_Date = dtNewDate33_Start
         ThisYearWeekFirstAndLastDates.W33_Last_Date = dtNewDate33_End
@@ -623,7 +623,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate34_Start As DateTime = dtNewDate34.AddDays(1)
-        Dim dtNewDate34_End As DateTime = dtNewDate34_Start.AddDays(7)
+        Dim dtNewDate34_End As DateTime = dtNewDate34_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W34_First_Date = dtNewDate34_Start
         ThisYearWeekFirstAndLastDates.W34_Last_Date = dtNewDate34_End
@@ -640,7 +640,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate35_Start As DateTime = dtNewDate35.AddDays(1)
-        Dim dtNewDate35_End As DateTime = dtNewDate35_Start.AddDays(7)
+        Dim dtNewDate35_End As DateTime = dtNewDate35_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W35_First_Date = dtNewDate35_Start
         ThisYearWeekFirstAndLastDates.W35_Last_Date = dtNewDate35_End
@@ -657,7 +657,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate36_Start As DateTime = dtNewDate36.AddDays(1)
-        Dim dtNewDate36_End As DateTime = dtNewDate36_Start.AddDays(7)
+        Dim dtNewDate36_End As DateTime = dtNewDate36_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W36_First_Date = dtNewDate36_Start
         ThisYearWeekFirstAndLastDates.W36_Last_Date = dtNewDate36_End
@@ -674,7 +674,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate37_Start As DateTime = dtNewDate37.AddDays(1)
-        Dim dtNewDate37_End As DateTime = dtNewDate37_Start.AddDays(7)
+        Dim dtNewDate37_End As DateTime = dtNewDate37_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W37_First_Date = dtNewDate37_Start
         ThisYearWeekFirstAndLastDates.W37_Last_Date = dtNewDate37_End
@@ -691,7 +691,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate38_Start As DateTime = dtNewDate38.AddDays(1)
-        Dim dtNewDate38_End As DateTime = dtNewDate38_Start.AddDays(7)
+        Dim dtNewDate38_End As DateTime = dtNewDate38_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W38_First_Date = dtNewDate38_Start
         ThisYearWeekFirstAndLastDates.W38_Last_Date = dtNewDate38_End
@@ -708,7 +708,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate39_Start As DateTime = dtNewDate39.AddDays(1)
-        Dim dtNewDate39_End As DateTime = dtNewDate39_Start.AddDays(7)
+        Dim dtNewDate39_End As DateTime = dtNewDate39_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W39_First_Date = dtNewDate39_Start
         ThisYearWeekFirstAndLastDates.W39_Last_Date = dtNewDate39_End
@@ -725,7 +725,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate40_Start As DateTime = dtNewDate40.AddDays(1)
-        Dim dtNewDate40_End As DateTime = dtNewDate40_Start.AddDays(7)
+        Dim dtNewDate40_End As DateTime = dtNewDate40_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W40_First_Date = dtNewDate40_Start
         ThisYearWeekFirstAndLastDates.W40_Last_Date = dtNewDate40_End
@@ -742,7 +742,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate41_Start As DateTime = dtNewDate41.AddDays(1)
-        Dim dtNewDate41_End As DateTime = dtNewDate41_Start.AddDays(7)
+        Dim dtNewDate41_End As DateTime = dtNewDate41_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W41_First_Date = dtNewDate41_Start
         ThisYearWeekFirstAndLastDates.W41_Last_Date = dtNewDate41_End
@@ -759,7 +759,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate42_Start As DateTime = dtNewDate42.AddDays(1)
-        Dim dtNewDate42_End As DateTime = dtNewDate42_Start.AddDays(7)
+        Dim dtNewDate42_End As DateTime = dtNewDate42_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W42_First_Date = dtNewDate42_Start
         ThisYearWeekFirstAndLastDates.W42_Last_Date = dtNewDate42_End
@@ -776,7 +776,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate43_Start As DateTime = dtNewDate43.AddDays(1)
-        Dim dtNewDate43_End As DateTime = dtNewDate43_Start.AddDays(7)
+        Dim dtNewDate43_End As DateTime = dtNewDate43_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W43_First_Date = dtNewDate43_Start
         ThisYearWeekFirstAndLastDates.W43_Last_Date = dtNewDate43_End
@@ -793,7 +793,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate44_Start As DateTime = dtNewDate44.AddDays(1)
-        Dim dtNewDate44_End As DateTime = dtNewDate44_Start.AddDays(7)
+        Dim dtNewDate44_End As DateTime = dtNewDate44_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W44_First_Date = dtNewDate44_Start
         ThisYearWeekFirstAndLastDates.W44_Last_Date = dtNewDate44_End
@@ -810,7 +810,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate45_Start As DateTime = dtNewDate45.AddDays(1)
-        Dim dtNewDate45_End As DateTime = dtNewDate45_Start.AddDays(7)
+        Dim dtNewDate45_End As DateTime = dtNewDate45_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W45_First_Date = dtNewDate45_Start
         ThisYearWeekFirstAndLastDates.W45_Last_Date = dtNewDate45_End
@@ -827,7 +827,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate46_Start As DateTime = dtNewDate46.AddDays(1)
-        Dim dtNewDate46_End As DateTime = dtNewDate46_Start.AddDays(7)
+        Dim dtNewDate46_End As DateTime = dtNewDate46_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W46_First_Date = dtNewDate46_Start
         ThisYearWeekFirstAndLastDates.W46_Last_Date = dtNewDate46_End
@@ -844,7 +844,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate47_Start As DateTime = dtNewDate47.AddDays(1)
-        Dim dtNewDate47_End As DateTime = dtNewDate47_Start.AddDays(7)
+        Dim dtNewDate47_End As DateTime = dtNewDate47_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W47_First_Date = dtNewDate47_Start
         ThisYearWeekFirstAndLastDates.W47_Last_Date = dtNewDate47_End
@@ -861,7 +861,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate48_Start As DateTime = dtNewDate48.AddDays(1)
-        Dim dtNewDate48_End As DateTime = dtNewDate48_Start.AddDays(7)
+        Dim dtNewDate48_End As DateTime = dtNewDate48_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W48_First_Date = dtNewDate48_Start
         ThisYearWeekFirstAndLastDates.W48_Last_Date = dtNewDate48_End
@@ -878,7 +878,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate49_Start As DateTime = dtNewDate49.AddDays(1)
-        Dim dtNewDate49_End As DateTime = dtNewDate49_Start.AddDays(7)
+        Dim dtNewDate49_End As DateTime = dtNewDate49_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W49_First_Date = dtNewDate49_Start
         ThisYearWeekFirstAndLastDates.W49_Last_Date = dtNewDate49_End
@@ -895,7 +895,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate50_Start As DateTime = dtNewDate50.AddDays(1)
-        Dim dtNewDate50_End As DateTime = dtNewDate50_Start.AddDays(7)
+        Dim dtNewDate50_End As DateTime = dtNewDate50_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W50_First_Date = dtNewDate50_Start
         ThisYearWeekFirstAndLastDates.W50_Last_Date = dtNewDate50_End
@@ -912,7 +912,7 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate51_Start As DateTime = dtNewDate51.AddDays(1)
-        Dim dtNewDate51_End As DateTime = dtNewDate51_Start.AddDays(7)
+        Dim dtNewDate51_End As DateTime = dtNewDate51_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W51_First_Date = dtNewDate51_Start
         ThisYearWeekFirstAndLastDates.W51_Last_Date = dtNewDate51_End
@@ -931,21 +931,19 @@ Partial Public Class DateForClause
         End While
 
         Dim dtNewDate52_Start As DateTime = dtNewDate52.AddDays(1)
-        Dim dtNewDate52_End As DateTime = dtNewDate52_Start.AddDays(7)
+        Dim dtNewDate52_End As DateTime = dtNewDate52_Start.AddDays(6)
 
         ThisYearWeekFirstAndLastDates.W52_First_Date = dtNewDate52_Start
         ThisYearWeekFirstAndLastDates.W52_Last_Date = dtNewDate52_End
 
-        ' Week 53 is handled the same way as the other weeks, with no check that iYear has a date
+        ' Week 53 is handled the same way as the other weeks, but iYear need not have a date
         ' GetWeekPart reports as week 53.
         Dim dtNewDate53 As New DateTime(iYear, 1, 1)
         Dim NoOfWeek53 = GetWeekPart(dtNewDate53)
 
-        ' The forward search only stops when some seven-day step from 1 January reports week 53.
-        ' Until then, AddDays keeps moving forward past the end of iYear. If no such date is ever
-        ' reached, AddDays throws ArgumentOutOfRangeException once the date passes
-        ' DateTime.MaxValue.
-        While GetWeekPart(dtNewDate53) <> 53
+        ' The forward search stops when some seven-day step from 1 January reports week 53, or
+        ' once it steps past the end of iYear; the pair is then left empty.
+        While GetWeekPart(dtNewDate53) <> 53 AndAlso dtNewDate53.Year = iYear
             dtNewDate53 = dtNewDate53.AddDays(7)
         End While
 
@@ -958,8 +956,9 @@ Partial Public Class DateForClause
         ' The week 53 start follows the same rule as every other week: the day after the backward
         ' walk stops.
         Dim dtNewDate53_Start As DateTime = dtNewDate53.AddDays(1)
-        ' The week 53 end can fall in iYear + 1, because it is always seven days after the start.
-        Dim dtNewDate53_End As DateTime = dtNewDate53_Start.AddDays(7)
+        ' The week 53 end can fall in iYear + 1, because it is always six days after the start.
+        Dim dtNewDate53_End As DateTime = dtNewDate53_Start.AddDays(6)
+        If dtNewDate53_Start.Year > iYear Then dtNewDate53_Start = Nothing : dtNewDate53_End = Nothing
 
         ThisYearWeekFirstAndLastDates.W53_First_Date = dtNewDate53_Start
         ThisYearWeekFirstAndLastDates.W53_Last_Date = dtNewDate53_End

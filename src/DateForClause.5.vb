@@ -37,10 +37,9 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
         ' and this date is 7 March.
         Dim W1_First_Date = (dDate.AddDays(1))
 
-        ' Seven days after the first date, so it falls on the same weekday. With a first date of 7
-        ' March this is 14 March. A filter that treats it as an exclusive end covers seven days;
-        ' one that includes both ends covers eight.
-        Dim W1_Last_Date = (W1_First_Date.AddDays(7))
+        ' Six days after the first date, the last day of the week. With a first date of 7 March
+        ' this is 13 March.
+        Dim W1_Last_Date = (W1_First_Date.AddDays(6))
         NextYearWeekFirstAndLastDates.W1_First_Date = W1_First_Date
         NextYearWeekFirstAndLastDates.W1_Last_Date = W1_Last_Date
         '-
@@ -62,7 +61,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
         End While
         Dim W2_First_Date = (NextYearWeekDate2.AddDays(1))
 
-        Dim W2_Last_Date = (W2_First_Date.AddDays(7))
+        Dim W2_Last_Date = (W2_First_Date.AddDays(6))
         NextYearWeekFirstAndLastDates.W2_First_Date = W2_First_Date
         NextYearWeekFirstAndLastDates.W2_Last_Date = W2_Last_Date
         '------------------WEEK -3
@@ -87,7 +86,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate4 = NextYearWeekDate4.AddDays(-1)
         End While
         Dim W3_First_Date = (NextYearWeekDate4.AddDays(1))
-        Dim W3_Last_Date = (W3_First_Date.AddDays(7))
+        Dim W3_Last_Date = (W3_First_Date.AddDays(6))
         NextYearWeekFirstAndLastDates.W3_First_Date = W3_First_Date
         NextYearWeekFirstAndLastDates.W3_Last_Date = W3_Last_Date
         '--------------WEEK 4
@@ -104,7 +103,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate5 = NextYearWeekDate5.AddDays(-1)
         End While
         Dim W4_First_Date = (NextYearWeekDate5.AddDays(1))
-        Dim W4_Last_Date = (W4_First_Date.AddDays(7))
+        Dim W4_Last_Date = (W4_First_Date.AddDays(6))
         NextYearWeekFirstAndLastDates.W4_First_Date = W4_First_Date
         NextYearWeekFirstAndLastDates.W4_Last_Date = W4_Last_Date
         '----------------WEEK 5
@@ -121,7 +120,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate6 = NextYearWeekDate6.AddDays(-1)
         End While
         Dim W5_First_Date = (NextYearWeekDate6.AddDays(1))
-        Dim W5_Last_Date = (W5_First_Date.AddDays(7))
+        Dim W5_Last_Date = (W5_First_Date.AddDays(6))
         NextYearWeekFirstAndLastDates.W5_First_Date = W5_First_Date
         NextYearWeekFirstAndLastDates.W5_Last_Date = W5_Last_Date
         '-------------------WEEK 6
@@ -138,7 +137,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate7 = NextYearWeekDate7.AddDays(-1)
         End While
         Dim W6_First_Date = (NextYearWeekDate7.AddDays(1))
-        Dim W6_Last_Date = (W6_First_Date.AddDays(7))
+        Dim W6_Last_Date = (W6_First_Date.AddDays(6))
         NextYearWeekFirstAndLastDates.W6_First_Date = W6_First_Date
         NextYearWeekFirstAndLastDates.W6_Last_Date = W6_Last_Date
         '-------------------WEEK 7
@@ -155,7 +154,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate8 = NextYearWeekDate8.AddDays(-1)
         End While
         Dim W7_First_Date = (NextYearWeekDate8.AddDays(1))
-        Dim W7_Last_Date = (W7_First_Date.AddDays(7))
+        Dim W7_Last_Date = (W7_First_Date.AddDays(6))
         NextYearWeekFirstAndLastDates.W7_First_Date = W7_First_Date
         NextYearWeekFirstAndLastDates.W7_Last_Date = W7_Last_Date
         '-------------------WEEK 8
@@ -172,7 +171,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate9 = NextYearWeekDate9.AddDays(-1)
         End While
         Dim W8_First_Date = (NextYearWeekDate9.AddDays(1))
-        Dim W8_Last_Date = (W8_First_Date.AddDays(7))
+        Dim W8_Last_Date = (W8_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W8_First_Date = W8_First_Date
@@ -191,7 +190,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate10 = NextYearWeekDate10.AddDays(-1)
         End While
         Dim W9_First_Date = (NextYearWeekDate10.AddDays(1))
-        Dim W9_Last_Date = (W9_First_Date.AddDays(7))
+        Dim W9_Last_Date = (W9_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W9_First_Date = W9_First_Date
@@ -211,7 +210,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate11 = NextYearWeekDate11.AddDays(-1)
         End While
         Dim W10_First_Date = (NextYearWeekDate11.AddDays(1))
-        Dim W10_Last_Date = (W10_First_Date.AddDays(7))
+        Dim W10_Last_Date = (W10_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W10_First_Date = W10_First_Date
@@ -231,7 +230,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate12 = NextYearWeekDate12.AddDays(-1)
         End While
         Dim W11_First_Date = (NextYearWeekDate12.AddDays(1))
-        Dim W11_Last_Date = (W11_First_Date.AddDays(7))
+        Dim W11_Last_Date = (W11_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W11_First_Date = W11_First_Date
@@ -251,7 +250,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate13 = NextYearWeekDate13.AddDays(-1)
         End While
         Dim W12_First_Date = (NextYearWeekDate13.AddDays(1))
-        Dim W12_Last_Date = (W12_First_Date.AddDays(7))
+        Dim W12_Last_Date = (W12_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W12_First_Date = W12_First_Date
@@ -271,7 +270,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate14 = NextYearWeekDate14.AddDays(-1)
         End While
         Dim W13_First_Date = (NextYearWeekDate14.AddDays(1))
-        Dim W13_Last_Date = (W13_First_Date.AddDays(7))
+        Dim W13_Last_Date = (W13_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W13_First_Date = W13_First_Date
@@ -291,7 +290,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate15 = NextYearWeekDate15.AddDays(-1)
         End While
         Dim W14_First_Date = (NextYearWeekDate15.AddDays(1))
-        Dim W14_Last_Date = (W14_First_Date.AddDays(7))
+        Dim W14_Last_Date = (W14_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W14_First_Date = W14_First_Date
@@ -311,7 +310,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate16 = NextYearWeekDate16.AddDays(-1)
         End While
         Dim W15_First_Date = (NextYearWeekDate16.AddDays(1))
-        Dim W15_Last_Date = (W15_First_Date.AddDays(7))
+        Dim W15_Last_Date = (W15_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W15_First_Date = W15_First_Date
@@ -331,7 +330,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate17 = NextYearWeekDate17.AddDays(-1)
         End While
         Dim W16_First_Date = (NextYearWeekDate17.AddDays(1))
-        Dim W16_Last_Date = (W16_First_Date.AddDays(7))
+        Dim W16_Last_Date = (W16_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W16_First_Date = W16_First_Date
@@ -351,7 +350,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate18 = NextYearWeekDate18.AddDays(-1)
         End While
         Dim W17_First_Date = (NextYearWeekDate18.AddDays(1))
-        Dim W17_Last_Date = (W17_First_Date.AddDays(7))
+        Dim W17_Last_Date = (W17_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W17_First_Date = W17_First_Date
@@ -371,7 +370,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate19 = NextYearWeekDate19.AddDays(-1)
         End While
         Dim W18_First_Date = (NextYearWeekDate19.AddDays(1))
-        Dim W18_Last_Date = (W18_First_Date.AddDays(7))
+        Dim W18_Last_Date = (W18_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W18_First_Date = W18_First_Date
@@ -390,7 +389,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate20 = NextYearWeekDate20.AddDays(-1)
         End While
         Dim W19_First_Date = (NextYearWeekDate20.AddDays(1))
-        Dim W19_Last_Date = (W19_First_Date.AddDays(7))
+        Dim W19_Last_Date = (W19_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W19_First_Date = W19_First_Date
@@ -410,7 +409,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate21 = NextYearWeekDate21.AddDays(-1)
         End While
         Dim W20_First_Date = (NextYearWeekDate21.AddDays(1))
-        Dim W20_Last_Date = (W20_First_Date.AddDays(7))
+        Dim W20_Last_Date = (W20_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W20_First_Date = W20_First_Date
@@ -430,7 +429,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate22 = NextYearWeekDate22.AddDays(-1)
         End While
         Dim W21_First_Date = (NextYearWeekDate22.AddDays(1))
-        Dim W21_Last_Date = (W21_First_Date.AddDays(7))
+        Dim W21_Last_Date = (W21_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W21_First_Date = W21_First_Date
@@ -450,7 +449,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate23 = NextYearWeekDate23.AddDays(-1)
         End While
         Dim W22_First_Date = (NextYearWeekDate23.AddDays(1))
-        Dim W22_Last_Date = (W22_First_Date.AddDays(7))
+        Dim W22_Last_Date = (W22_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W22_First_Date = W22_First_Date
@@ -470,7 +469,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate24 = NextYearWeekDate24.AddDays(-1)
         End While
         Dim W23_First_Date = (NextYearWeekDate24.AddDays(1))
-        Dim W23_Last_Date = (W23_First_Date.AddDays(7))
+        Dim W23_Last_Date = (W23_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W23_First_Date = W23_First_Date
@@ -490,7 +489,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate25 = NextYearWeekDate25.AddDays(-1)
         End While
         Dim W24_First_Date = (NextYearWeekDate25.AddDays(1))
-        Dim W24_Last_Date = (W24_First_Date.AddDays(7))
+        Dim W24_Last_Date = (W24_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W24_First_Date = W24_First_Date
@@ -510,7 +509,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate26 = NextYearWeekDate26.AddDays(-1)
         End While
         Dim W25_First_Date = (NextYearWeekDate26.AddDays(1))
-        Dim W25_Last_Date = (W25_First_Date.AddDays(7))
+        Dim W25_Last_Date = (W25_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W25_First_Date = W25_First_Date
@@ -530,7 +529,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate27 = NextYearWeekDate27.AddDays(-1)
         End While
         Dim W26_First_Date = (NextYearWeekDate27.AddDays(1))
-        Dim W26_Last_Date = (W26_First_Date.AddDays(7))
+        Dim W26_Last_Date = (W26_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W26_First_Date = W26_First_Date
@@ -550,7 +549,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate28 = NextYearWeekDate28.AddDays(-1)
         End While
         Dim W27_First_Date = (NextYearWeekDate28.AddDays(1))
-        Dim W27_Last_Date = (W27_First_Date.AddDays(7))
+        Dim W27_Last_Date = (W27_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W27_First_Date = W27_First_Date
@@ -570,7 +569,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate29 = NextYearWeekDate29.AddDays(-1)
         End While
         Dim W28_First_Date = (NextYearWeekDate29.AddDays(1))
-        Dim W28_Last_Date = (W28_First_Date.AddDays(7))
+        Dim W28_Last_Date = (W28_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W28_First_Date = W28_First_Date
@@ -590,7 +589,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate30 = NextYearWeekDate30.AddDays(-1)
         End While
         Dim W29_First_Date = (NextYearWeekDate30.AddDays(1))
-        Dim W29_Last_Date = (W29_First_Date.AddDays(7))
+        Dim W29_Last_Date = (W29_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W29_First_Date = W29_First_Date
@@ -610,7 +609,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate31 = NextYearWeekDate31.AddDays(-1)
         End While
         Dim W30_First_Date = (NextYearWeekDate31.AddDays(1))
-        Dim W30_Last_Date = (W30_First_Date.AddDays(7))
+        Dim W30_Last_Date = (W30_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W30_First_Date = W30_First_Date
@@ -630,7 +629,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate32 = NextYearWeekDate32.AddDays(-1)
         End While
         Dim W31_First_Date = (NextYearWeekDate32.AddDays(1))
-        Dim W31_Last_Date = (W31_First_Date.AddDays(7))
+        Dim W31_Last_Date = (W31_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W31_First_Date = W31_First_Date
@@ -650,7 +649,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate33 = NextYearWeekDate33.AddDays(-1)
         End While
         Dim W32_First_Date = (NextYearWeekDate33.AddDays(1))
-        Dim W32_Last_Date = (W32_First_Date.AddDays(7))
+        Dim W32_Last_Date = (W32_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W32_First_Date = W32_First_Date
@@ -670,7 +669,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate34 = NextYearWeekDate34.AddDays(-1)
         End While
         Dim W33_First_Date = (NextYearWeekDate34.AddDays(1))
-        Dim W33_Last_Date = (W33_First_Date.AddDays(7))
+        Dim W33_Last_Date = (W33_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W33_First_Date = W33_First_Date
@@ -690,7 +689,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate35 = NextYearWeekDate35.AddDays(-1)
         End While
         Dim W34_First_Date = (NextYearWeekDate35.AddDays(1))
-        Dim W34_Last_Date = (W34_First_Date.AddDays(7))
+        Dim W34_Last_Date = (W34_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W34_First_Date = W34_First_Date
@@ -710,7 +709,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate36 = NextYearWeekDate36.AddDays(-1)
         End While
         Dim W35_First_Date = (NextYearWeekDate36.AddDays(1))
-        Dim W35_Last_Date = (W35_First_Date.AddDays(7))
+        Dim W35_Last_Date = (W35_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W35_First_Date = W35_First_Date
@@ -729,7 +728,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate37 = NextYearWeekDate37.AddDays(-1)
         End While
         Dim W36_First_Date = (NextYearWeekDate37.AddDays(1))
-        Dim W36_Last_Date = (W36_First_Date.AddDays(7))
+        Dim W36_Last_Date = (W36_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W36_First_Date = W36_First_Date
@@ -749,7 +748,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate38 = NextYearWeekDate38.AddDays(-1)
         End While
         Dim W37_First_Date = (NextYearWeekDate38.AddDays(1))
-        Dim W37_Last_Date = (W37_First_Date.AddDays(7))
+        Dim W37_Last_Date = (W37_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W37_First_Date = W37_First_Date
@@ -768,7 +767,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate39 = NextYearWeekDate39.AddDays(-1)
         End While
         Dim W38_First_Date = (NextYearWeekDate39.AddDays(1))
-        Dim W38_Last_Date = (W38_First_Date.AddDays(7))
+        Dim W38_Last_Date = (W38_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W38_First_Date = W38_First_Date
@@ -787,7 +786,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate40 = NextYearWeekDate40.AddDays(-1)
         End While
         Dim W39_First_Date = (NextYearWeekDate40.AddDays(1))
-        Dim W39_Last_Date = (W39_First_Date.AddDays(7))
+        Dim W39_Last_Date = (W39_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W39_First_Date = W39_First_Date
@@ -806,7 +805,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate41 = NextYearWeekDate41.AddDays(-1)
         End While
         Dim W40_First_Date = (NextYearWeekDate41.AddDays(1))
-        Dim W40_Last_Date = (W40_First_Date.AddDays(7))
+        Dim W40_Last_Date = (W40_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W40_First_Date = W40_First_Date
@@ -825,7 +824,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate42 = NextYearWeekDate42.AddDays(-1)
         End While
         Dim W41_First_Date = (NextYearWeekDate42.AddDays(1))
-        Dim W41_Last_Date = (W41_First_Date.AddDays(7))
+        Dim W41_Last_Date = (W41_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W41_First_Date = W41_First_Date
@@ -844,7 +843,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate43 = NextYearWeekDate43.AddDays(-1)
         End While
         Dim W42_First_Date = (NextYearWeekDate43.AddDays(1))
-        Dim W42_Last_Date = (W42_First_Date.AddDays(7))
+        Dim W42_Last_Date = (W42_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W42_First_Date = W42_First_Date
@@ -864,7 +863,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate44 = NextYearWeekDate44.AddDays(-1)
         End While
         Dim W43_First_Date = (NextYearWeekDate44.AddDays(1))
-        Dim W43_Last_Date = (W43_First_Date.AddDays(7))
+        Dim W43_Last_Date = (W43_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W43_First_Date = W43_First_Date
@@ -884,7 +883,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate45 = NextYearWeekDate45.AddDays(-1)
         End While
         Dim W44_First_Date = (NextYearWeekDate45.AddDays(1))
-        Dim W44_Last_Date = (W44_First_Date.AddDays(7))
+        Dim W44_Last_Date = (W44_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W44_First_Date = W44_First_Date
@@ -904,7 +903,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate46 = NextYearWeekDate46.AddDays(-1)
         End While
         Dim W45_First_Date = (NextYearWeekDate46.AddDays(1))
-        Dim W45_Last_Date = (W45_First_Date.AddDays(7))
+        Dim W45_Last_Date = (W45_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W45_First_Date = W45_First_Date
@@ -924,7 +923,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate47 = NextYearWeekDate47.AddDays(-1)
         End While
         Dim W46_First_Date = (NextYearWeekDate47.AddDays(1))
-        Dim W46_Last_Date = (W46_First_Date.AddDays(7))
+        Dim W46_Last_Date = (W46_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W46_First_Date = W46_First_Date
@@ -944,7 +943,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate48 = NextYearWeekDate48.AddDays(-1)
         End While
         Dim W47_First_Date = (NextYearWeekDate48.AddDays(1))
-        Dim W47_Last_Date = (W47_First_Date.AddDays(7))
+        Dim W47_Last_Date = (W47_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W47_First_Date = W47_First_Date
@@ -964,7 +963,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate49 = NextYearWeekDate49.AddDays(-1)
         End While
         Dim W48_First_Date = (NextYearWeekDate49.AddDays(1))
-        Dim W48_Last_Date = (W48_First_Date.AddDays(7))
+        Dim W48_Last_Date = (W48_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W48_First_Date = W48_First_Date
@@ -984,7 +983,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate50 = NextYearWeekDate50.AddDays(-1)
         End While
         Dim W49_First_Date = (NextYearWeekDate50.AddDays(1))
-        Dim W49_Last_Date = (W49_First_Date.AddDays(7))
+        Dim W49_Last_Date = (W49_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W49_First_Date = W49_First_Date
@@ -1004,7 +1003,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate51 = NextYearWeekDate51.AddDays(-1)
         End While
         Dim W50_First_Date = (NextYearWeekDate51.AddDays(1))
-        Dim W50_Last_Date = (W50_First_Date.AddDays(7))
+        Dim W50_Last_Date = (W50_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W50_First_Date = W50_First_Date
@@ -1024,7 +1023,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate52 = NextYearWeekDate52.AddDays(-1)
         End While
         Dim W51_First_Date = (NextYearWeekDate52.AddDays(1))
-        Dim W51_Last_Date = (W51_First_Date.AddDays(7))
+        Dim W51_Last_Date = (W51_First_Date.AddDays(6))
 
 
         NextYearWeekFirstAndLastDates.W51_First_Date = W51_First_Date
@@ -1045,7 +1044,7 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate53 = NextYearWeekDate53.AddDays(-1)
         End While
         Dim W52_First_Date = (NextYearWeekDate53.AddDays(1))
-        Dim W52_Last_Date = (W52_First_Date.AddDays(7))
+        Dim W52_Last_Date = (W52_First_Date.AddDays(6))
 
 
         ' The week 52 dates are stored before week 53 is searched. An exception in the week 53
@@ -1059,9 +1058,9 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
 
         ' The week 53 search walks about 52 weeks from 1 January, so the dates it reaches can fall
         ' in the following year. For iYear = 9999, stepping past 31 December throws
-        ' ArgumentOutOfRangeException. This loop also ends only when GetWeekPart reports 53 for
-        ' one of the dates it reaches.
-        While GetWeekPart(NextYearWeekDate54) <> 53
+        ' ArgumentOutOfRangeException. This loop ends when GetWeekPart reports 53 for one of the
+        ' dates it reaches, or once it steps past the end of iYear; the pair is then left empty.
+        While GetWeekPart(NextYearWeekDate54) <> 53 AndAlso NextYearWeekDate54.Year = iYear
             NextYearWeekDate54 = NextYearWeekDate54.AddDays(7)
         End While
 
@@ -1070,9 +1069,10 @@ Partial Public Class DateForClause : Inherits ZENVETRO.CALRATRO.MLClassInherit
             NextYearWeekDate54 = NextYearWeekDate54.AddDays(-1)
         End While
         Dim W53_First_Date = (NextYearWeekDate54.AddDays(1))
-        ' The last date of week 53 is again seven days after its first date. This can place it in
+        ' The last date of week 53 is again six days after its first date. This can place it in
         ' the year after iYear even when the first date is in iYear.
-        Dim W53_Last_Date = (W53_First_Date.AddDays(7))
+        Dim W53_Last_Date = (W53_First_Date.AddDays(6))
+        If W53_First_Date.Year > iYear Then W53_First_Date = Nothing : W53_Last_Date = Nothing
 
 
         ' After these two assignments, every W1 to W53 first and last field has been written for

@@ -26,8 +26,8 @@ Partial Public Class DateForClause
             FirstDate = FirstDate.AddDays(-1)
         End While
         StartDate = FirstDate.AddDays(1)
-        ' EndDate is the next week's first day, e.g. week 1 of 2024 gives 1 Jan to 8 Jan.
-        EndDate = StartDate.AddDays(7)
+        ' EndDate is the week's last day, e.g. week 1 of 2024 gives 1 Jan to 7 Jan.
+        EndDate = StartDate.AddDays(6)
     End Sub
 
     ''' <summary>

@@ -13,10 +13,13 @@ Public Class DateTests
         Assert.Equal(New Date(2023, 1, 2), weekStart)
         dc.GetWeekFirstAndLastDates(2023, 52, weekStart, weekEnd)
         Assert.Equal(New Date(2023, 12, 25), weekStart)
+        Assert.Equal(New Date(2023, 12, 31), weekEnd)
         Assert.Equal(9, dc.GetWeekPart(New Date(2024, 2, 29)))
         dc.Date_NW = New Date(2023, 6, 15)
         Assert.Equal(New Date(2023, 12, 25), dc.ThisYearWeekFirstAndLastDates.W52_First_Date)
         Assert.Equal(New Date(2022, 12, 26), dc.LastYearWeekFirstAndLastDates.W52_First_Date)
+        Assert.Equal(New Date(2023, 1, 8), dc.ThisYearWeekFirstAndLastDates.W1_Last_Date)
+        Assert.Equal(Date.MinValue, dc.ThisYearWeekFirstAndLastDates.W53_First_Date)
     End Sub
 
     <Fact>
