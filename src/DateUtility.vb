@@ -13,9 +13,9 @@ Public Class DateUtility
             If MinMaxValue = DateRange.MinDate Then
                 Return objDate
             Else
-                ' Midnight plus one day minus 1 ms gives 23:59:59.999 that day; a typed time
-                ' shifts the result too.
-                Return objDate.AddDays(+1).AddMilliseconds(-1)
+                ' Midnight plus one day minus 3 ms gives 23:59:59.997 that day, the last SQL
+                ' datetime tick; a typed time shifts the result too.
+                Return objDate.AddDays(+1).AddMilliseconds(-3)
             End If
         Else
             ' Blank or unreadable text gives the SQL datetime bounds, so open-ended ranges still

@@ -29,7 +29,7 @@ Public Class FoundationTests
     <Fact>
     Public Sub B2_TypedTextBecomesARangeBound()
         Assert.Equal(New Date(2024, 2, 29), DateUtility.GetDate("2024-02-29"))
-        Assert.Equal(New Date(2024, 2, 29, 23, 59, 59, 999), DateUtility.GetDate("2024-02-29", DateUtility.DateRange.MaxDate))
+        Assert.Equal(New Date(2024, 2, 29, 23, 59, 59, 997), DateUtility.GetDate("2024-02-29", DateUtility.DateRange.MaxDate))
         Assert.Equal(New Date(1753, 1, 1), DateUtility.GetDate("not a date"))
         Assert.Equal(Data.SqlTypes.SqlDateTime.MaxValue.Value, DateUtility.GetDate("", DateUtility.DateRange.MaxDate))
     End Sub
