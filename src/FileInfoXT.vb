@@ -7,9 +7,9 @@ Public Class FileInfoXT
     Inherits ZENVETRO.CALRATRO.MLClassInherit
 
     ''' <summary>
-    ''' Shared: each constructor call replaces the file for every instance.
+    ''' Per instance: each constructor call sets the file for its own instance.
     ''' </summary>
-    Private Shared _oFileSys As System.IO.FileInfo
+    Private _oFileSys As System.IO.FileInfo
 
     Public Sub New(ByVal oFileSys As System.IO.FileInfo)
         _oFileSys = oFileSys
