@@ -50,7 +50,7 @@ Public Class FormFieldsClass
 
         For Each fieldName In This_HttpContext.Request.Form
             sb.Append("<td>")
-            sb.Append(fieldName)
+            sb.Append(HttpUtility.HtmlEncode(fieldName))
             sb.Append("</td>")
         Next
         sb.Append("</tr>")
@@ -58,7 +58,7 @@ Public Class FormFieldsClass
         sb.Append("<tr>")
         For Each fieldName In This_HttpContext.Request.Form
             sb.Append("<td>")
-            sb.Append(This_HttpContext.Request.Form.Item(fieldName))
+            sb.Append(HttpUtility.HtmlEncode(This_HttpContext.Request.Form.Item(fieldName)))
             sb.Append("</td>")
         Next
 
