@@ -22,6 +22,7 @@ Public Class ImagingOperationsBestFit
             ResizeOption = New RectangleF(rectFrame.Left, rectFrame.Top, (rectFrame.Height * aspect), rectFrame.Height)
         End If
 
+        ResizeOption.X += (rectFrame.Width - ResizeOption.Width) / 2
         ResizeOption.Y += (rectFrame.Height - ResizeOption.Height) / 2
         Return ResizeOption
     End Function
@@ -30,12 +31,18 @@ Public Class ImagingOperationsBestFit
     Public Sub DrawImageBestFit(ByVal g As Graphics, ByVal rect As RectangleF, ByVal image As Image, Optional BestFitStyle As BestFitStyle = BestFitStyle.Zoom)
         ' The clip is saved and restored so the intersect affects only this draw, and Zoom's
         ' overflow is cut off at rect.
-        Dim clip As Region = g.Clip.Clone()
-        g.SetClip(rect, System.Drawing.Drawing2D.CombineMode.Intersect)
-        Dim ResizeOption As RectangleF = GetBestFitRect(rect, New RectangleF(0, 0, image.Width, image.Height), BestFitStyle)
+        Using current As Region = g.Clip
+            Using clip As Region = current.Clone()
+                Try
+                    g.SetClip(rect, System.Drawing.Drawing2D.CombineMode.Intersect)
+                    Dim ResizeOption As RectangleF = GetBestFitRect(rect, New RectangleF(0, 0, image.Width, image.Height), BestFitStyle)
 
-        g.DrawImage(image, ResizeOption)
-        g.Clip = clip
+                    g.DrawImage(image, ResizeOption)
+                Finally
+                    g.Clip = clip
+                End Try
+            End Using
+        End Using
     End Sub
 
 

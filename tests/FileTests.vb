@@ -34,7 +34,7 @@ Public Class FileTests
         End Using
         Dim bestFit As New ImagingOperationsBestFit()
         Assert.Equal(New RectangleF(0, 25, 100, 50), bestFit.GetBestFitRect(New RectangleF(0, 0, 100, 100), New RectangleF(0, 0, 200, 100), ImagingOperationsBestFit.BestFitStyle.Stretch))
-        Assert.Equal(New RectangleF(0, 0, 200, 100), bestFit.GetBestFitRect(New RectangleF(0, 0, 100, 100), New RectangleF(0, 0, 200, 100)))
+        Assert.Equal(New RectangleF(-50, 0, 200, 100), bestFit.GetBestFitRect(New RectangleF(0, 0, 100, 100), New RectangleF(0, 0, 200, 100)))
     End Sub
 
     <Fact>
