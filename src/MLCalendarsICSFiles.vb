@@ -107,7 +107,7 @@ Public Class MLCalendarsICSFiles
             If IncludeCalendarHeaders = True Then .Append("X-CALSTART" + ":" + X_CALSTART.ToUniversalTime.ToString(DATEFORMAT)) : .Append(Environment.NewLine)
             If IncludeCalendarHeaders = True Then .Append("X-CALEND" + ":" + X_CALEND.ToUniversalTime.ToString(DATEFORMAT)) : .Append(Environment.NewLine)
             If IncludeCalendarHeaders = True Then .Append("X-WR-RELCALID" + ":" + X_WR_RELCALID) : .Append(Environment.NewLine)
-            If IncludeCalendarHeaders = True Then .Append("X_WR_CALNAME" + ":" + X_WR_CALNAME) : .Append(Environment.NewLine)
+            If IncludeCalendarHeaders = True Then .Append("X-WR-CALNAME" + ":" + X_WR_CALNAME) : .Append(Environment.NewLine)
             ' Every line ends with Environment.NewLine, which is CRLF on Windows, where .NET
             ' Framework runs.
             .Append(BEGIN_VEVENT) : .Append(Environment.NewLine)
@@ -141,7 +141,7 @@ Public Class MLCalendarsICSFiles
             .Append(DTSTART.ToUniversalTime.ToString(DATEFORMAT)) : .Append(Environment.NewLine)
 
 
-            .Append("LAST_MODIFIED:")
+            .Append("LAST-MODIFIED:")
             .Append(LAST_MODIFIED.ToUniversalTime.ToString(DATEFORMAT)) : .Append(Environment.NewLine)
 
 
@@ -173,50 +173,50 @@ Public Class MLCalendarsICSFiles
             .Append("UID:")
             .Append(UID) : .Append(Environment.NewLine)
 
-            .Append("X_RECURRENCE_ID:")
+            .Append("X-RECURRENCE-ID:")
             .Append(X_RECURRENCE_ID) : .Append(Environment.NewLine)
 
-            .Append("X_EPOCAGENDAENTRYTYPE:")
+            .Append("X-EPOCAGENDAENTRYTYPE:")
             .Append(X_EPOCAGENDAENTRYTYPE) : .Append(Environment.NewLine)
 
-            .Append("X_FUNAMBOL_AALARMOPTIONS:")
+            .Append("X-FUNAMBOL-AALARMOPTIONS:")
             .Append(X_FUNAMBOL_AALARMOPTIONS) : .Append(Environment.NewLine)
 
-            .Append("X_FUNAMBOL_ALLDAY:")
+            .Append("X-FUNAMBOL-ALLDAY:")
             .Append(X_FUNAMBOL_ALLDAY) : .Append(Environment.NewLine)
 
-            .Append("X_MICROSOFT_CDO_ALLDAYEVENT:")
+            .Append("X-MICROSOFT-CDO-ALLDAYEVENT:")
             .Append(X_MICROSOFT_CDO_ALLDAYEVENT) : .Append(Environment.NewLine)
 
-            .Append("X_MICROSOFT_CDO_BUSYSTATUS:")
+            .Append("X-MICROSOFT-CDO-BUSYSTATUS:")
             .Append(X_MICROSOFT_CDO_BUSYSTATUS) : .Append(Environment.NewLine)
 
-            .Append("X_MICROSOFT_CDO_IMPORTANCE:")
+            .Append("X-MICROSOFT-CDO-IMPORTANCE:")
             .Append(X_MICROSOFT_CDO_IMPORTANCE) : .Append(Environment.NewLine)
 
-            .Append("X_MICROSOFT_CDO_INTENDEDSTATUS:")
+            .Append("X-MICROSOFT-CDO-INTENDEDSTATUS:")
             .Append(X_MICROSOFT_CDO_INTENDEDSTATUS) : .Append(Environment.NewLine)
 
-            .Append("X_WR_CALNAME:")
+            .Append("X-WR-CALNAME:")
             .Append(X_WR_CALNAME) : .Append(Environment.NewLine)
 
-            .Append("X_WR_CALDESC:")
+            .Append("X-WR-CALDESC:")
             .Append(X_WR_CALDESC) : .Append(Environment.NewLine)
 
-            .Append("X_WR_RELCALID:")
+            .Append("X-WR-RELCALID:")
             .Append(X_WR_RELCALID) : .Append(Environment.NewLine)
 
-            .Append("X_WR_TIMEZONE:")
+            .Append("X-WR-TIMEZONE:")
             .Append(X_WR_TIMEZONE) : .Append(Environment.NewLine)
 
 
-            .Append("X_PUBLISHED_TTL:")
+            .Append("X-PUBLISHED-TTL:")
             .Append(X_PUBLISHED_TTL) : .Append(Environment.NewLine)
 
-            .Append("X_ALT_DESC:")
+            .Append("X-ALT-DESC:")
             .Append(X_ALT_DESC) : .Append(Environment.NewLine)
 
-            .Append("X_WR_TIMEZONE:")
+            .Append("X-WR-TIMEZONE:")
             .Append(X_WR_TIMEZONE) : .Append(Environment.NewLine)
 
             .Append("CALSCALE:")

@@ -76,6 +76,8 @@ Public Class DateTests
         Assert.StartsWith("BEGIN:VCALENDAR", text)
         Assert.Contains("SUMMARY:Review", text)
         Assert.Contains("20240301T090000Z", text)
+        Assert.Contains(vbLf & "LAST-MODIFIED:", text)
+        Assert.Contains(vbLf & "X-WR-CALNAME:", text)
         ics.SaveICS()
         Assert.Equal(text, File.ReadAllText(ics.ICS_FileName))
     End Sub
