@@ -5,8 +5,8 @@ Partial Public Class MLClock
 #Region "Section_A: Zone Time_UtcDifference & Zone Time_UtcNow"
 
     ''' <summary>
-    ''' Parsed with the current culture on every call, so a new value must use that culture's
-    ''' number format. Nothing reads as 0, which gives plain UTC.
+    ''' Parsed with the invariant culture on every call, so a new value is written with a dot as
+    ''' the decimal separator. Nothing reads as 0, which gives plain UTC.
     ''' </summary>
     Public Shared Property Dateline_UtcDifference As String = "-12.0" 'Date Line (UTC-12:00) ********* do not use Dateline_Standard_Time use Dateline_UtcDifference 
     ''' <summary>
@@ -15,9 +15,9 @@ Partial Public Class MLClock
     ''' </summary>
     Public Shared Function Dateline_UtcNow_Date(Optional DaylightSaving As Boolean = False) As DateTime
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Dateline_UtcDifference))
+            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Dateline_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Dateline_UtcDifference) + 1)
+            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Dateline_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
         End If
     End Function
     Public Shared Function Dateline_UtcNow_String(Optional DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -29,9 +29,9 @@ Partial Public Class MLClock
     Public Shared Property Coordinated_Universal_Time_11_UtcDifference As String = "-11.0" 'Coordinated Universal Time-11 (UTC-11:00) ********* do not use Coordinated_Universal_Time_11_Standard_Time use Coordinated_Universal_Time_11_UtcDifference 
     Public Shared Function Coordinated_Universal_Time_11_UtcNow_Date(Optional DaylightSaving As Boolean = False) As DateTime
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Coordinated_Universal_Time_11_UtcDifference))
+            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Coordinated_Universal_Time_11_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Coordinated_Universal_Time_11_UtcDifference) + 1)
+            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Coordinated_Universal_Time_11_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
         End If
     End Function
     Public Shared Function Coordinated_Universal_Time_11_UtcNow_String(Optional DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -42,9 +42,9 @@ Partial Public Class MLClock
     Public Shared Property Hawaiian_UtcDifference As String = "-10.0" 'Hawaiian (UTC-10:00) ********* do not use Hawaiian_Standard_Time use Hawaiian_UtcDifference 
     Public Shared Function Hawaiian_UtcNow_Date(Optional DaylightSaving As Boolean = False) As DateTime
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Hawaiian_UtcDifference))
+            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Hawaiian_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Hawaiian_UtcDifference) + 1)
+            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Hawaiian_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
         End If
     End Function
 

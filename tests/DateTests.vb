@@ -36,6 +36,12 @@ Public Class DateTests
         Dim expected As Date = Date.UtcNow.AddHours(8)
         Assert.InRange(MLClock.China_UtcNow_Date(), expected.AddSeconds(-5), expected.AddSeconds(5))
         Assert.InRange(MLClock.China_UtcNow_Date(True), expected.AddMinutes(59), expected.AddMinutes(61))
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        MLClock.Caracas_UtcDifference = "-4.5"
+        Dim caracas As Date = MLClock.Caracas_UtcNow_Date()
+        Threading.Thread.CurrentThread.CurrentCulture = culture
+        Assert.InRange(caracas, Date.UtcNow.AddHours(-4.5).AddSeconds(-5), Date.UtcNow.AddHours(-4.5).AddSeconds(5))
     End Sub
 
     <Fact>
