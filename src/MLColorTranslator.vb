@@ -85,7 +85,7 @@ Public Class MLColorTranslator
         lTemp = iGreen
         iRed = lTemp2 - (lTemp * 256&)
     End Sub
-    Private Declare Function GetSysColor Lib "user32.dll" (ByVal nIndex As Long) As Long
+    Private Declare Function GetSysColor Lib "user32.dll" (ByVal nIndex As Integer) As Integer
     'Convert Long to RGB 
     Public Function GetRGBValue(ByVal Color As Long) As Long
         ' When the high bit is set, the low byte is taken as a system colour index and looked up
