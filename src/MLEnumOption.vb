@@ -101,7 +101,7 @@ Public Class EnumOption
         If ValueField.Trim = String.Empty Then ValueField = "VALUE"
         dt = New DataTable
         dc = New DataColumn(KeyField, GetType(Integer))
-        dt.Columns.Add(KeyField)
+        dt.Columns.Add(dc)
         dc = New DataColumn(ValueField, GetType(String))
         dt.Columns.Add(ValueField)
         For Each item As Object In System.Enum.GetValues(EnumObject)
