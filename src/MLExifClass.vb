@@ -254,7 +254,7 @@ Public Class MLGPSClass
     Public Function distance(ByVal lat1 As Double, ByVal lon1 As Double, ByVal lat2 As Double, ByVal lon2 As Double, ByVal unit As Char) As Double
         Dim theta As Double = lon1 - lon2
         Dim dist As Double = Math.Sin(deg2rad(lat1)) * Math.Sin(deg2rad(lat2)) + Math.Cos(deg2rad(lat1)) * Math.Cos(deg2rad(lat2)) * Math.Cos(deg2rad(theta))
-        dist = Math.Acos(dist)
+        dist = Math.Acos(Math.Max(-1.0, Math.Min(1.0, dist)))
         dist = rad2deg(dist)
         dist = dist * 60 * 1.1515
         If unit = "K" Then
