@@ -91,7 +91,7 @@ Public Class MLWebDisplayError
 
             End If
         Catch ex As Exception
-            Throw ex
+            Throw
         End Try
     End Function
 
@@ -149,7 +149,7 @@ Public Class MLWebDisplayError
 
             End If
         Catch ex As Exception
-            Throw ex
+            Throw
         End Try
     End Function
 
@@ -169,7 +169,7 @@ Public Class MLWebDisplayError
             DisplayError(ExtraInf)
 
         Catch ex As Exception
-            Throw ex
+            Throw
         End Try
     End Function
 
@@ -195,7 +195,7 @@ Public Class MLWebDisplayError
             ErrorHintComment = "Check column name in table or its setting must be present in [ML_FieldName] in [mbds_set].[SQL_Fields] it shall be * or column name must be present in delimited columns query.        or might be mdt Variable is wrong in statement in Data_Populate."
         ElseIf Exc.Message.ToString.Contains("could not load file or assembly") Then
             ErrorHintComment = "Check that all 3rd party components or frameworks class libraries present in application folder but try to load it in GAC via Zenvetro 3rdParty Runtime (Dx-13.2.7.0).msi installers "
-        ElseIf Exc.Message.ToString.Contains("Conversion from string "" to type 'Long' is not valid.") Then
+        ElseIf Exc.Message.ToString.Contains("Conversion from string """" to type 'Long' is not valid.") Then
             ErrorHintComment = "Check that you are putting string in long or vice versa e.g  .FKP_TypesData = Me.FKP_TypesData.EditValue shall be .FKP_TypesData = Convert.ToInt64(Me.FKP_TypesData.EditValue)"
         ElseIf Exc.Message.ToString.Contains("Input string was not in a correct format") Then
             ErrorHintComment = "Check that user control like LookUpEdit or  SearchLookUpEdit should contain data from DxControlSetStandards.SetControl_LookUpEdit_Advance_2Col"
@@ -314,7 +314,7 @@ Public Class MLWebDisplayError
             End With
             HttpContext.Current.Response.Write(sb.ToString())
         Catch ex As Exception
-            Throw ex
+            Throw
         End Try
     End Sub
 
