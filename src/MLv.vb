@@ -462,7 +462,7 @@ Public Class MLv
 
     Public Shared MLWS_Zenvetro_FollowUs_facebook As String = "https://www.facebook.com/vendorexample"
 
-    Public Shared MLWS_Zenvetro_FollowUs_youtube As String = "https://www.youtubecom/vendorexample"
+    Public Shared MLWS_Zenvetro_FollowUs_youtube As String = "https://www.youtube.com/vendorexample"
 
     Public Shared MLWS_Rottweiler_FollowUs_facebook As String = "https://www.facebook.com/productpageexample"
 
