@@ -43,9 +43,10 @@ Public Class MxSqlPRSDelete
     Public Function Delete() As String
         Try
             Cmd.ExecuteNonQuery()
-            _SqlConnection.Close()
         Catch ex As SqlException
             Throw ex
+        Finally
+            _SqlConnection.Close()
         End Try
     End Function
 End Class

@@ -36,9 +36,6 @@ Partial Public Class MxSqlPRSInsert
 
             End If
 
-            'close connection
-            _SqlConnection.Close()
-
             ' When there are no output parameters, this returns whatever sqlOutputParamValue1
             ' already held.
             Return sqlOutputParamValue1
@@ -46,6 +43,9 @@ Partial Public Class MxSqlPRSInsert
         Catch ex As SqlException
 
             Throw ex
+        Finally
+            'close connection
+            _SqlConnection.Close()
         End Try
 
     End Function

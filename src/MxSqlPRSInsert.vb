@@ -89,9 +89,10 @@ Public Class MxSqlPRSInsert
             Else
                 Await Cmd.ExecuteNonQueryAsync()
             End If
-            _SqlConnection.Close()
         Catch ex As SqlException
             Throw ex
+        Finally
+            _SqlConnection.Close()
         End Try
     End Function
 End Class

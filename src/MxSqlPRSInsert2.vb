@@ -88,9 +88,10 @@ Public Class MxSqlPRSInsert2
             Else
                 Await Cmd.ExecuteNonQueryAsync()
             End If
-            _SqlConnection.Close()
         Catch ex As SqlException
             Throw ex
+        Finally
+            _SqlConnection.Close()
         End Try
     End Function
     ''' <summary>
@@ -131,12 +132,12 @@ Public Class MxSqlPRSInsert2
                 ' Execute the command asynchronously
                 Await .ExecuteNonQueryAsync()
 
-                ' Close the connection
-                _SqlConnection.Close()
-
             End With
         Catch ex As SqlException
             Throw ex
+        Finally
+            ' Close the connection
+            _SqlConnection.Close()
         End Try
     End Function
     ''' <summary>

@@ -140,11 +140,12 @@ Public Class MxSqlPRSSelect
                 Using ds As New DataSet
                     da.Fill(ds)
                     SelectDS = ds
-                    _SqlConnection.Close()
                 End Using
             End Using
         Catch ex As SqlException
             Throw ex
+        Finally
+            _SqlConnection.Close()
         End Try
     End Function
     Public Function SelectDT() As DataTable
@@ -153,10 +154,11 @@ Public Class MxSqlPRSSelect
                 Dim dt As New DataTable
                 da.Fill(dt)
                 SelectDT = dt
-                _SqlConnection.Close()
             End Using
         Catch ex As SqlException
             Throw ex
+        Finally
+            _SqlConnection.Close()
         End Try
     End Function
     Public Function SelectFirstDR() As DataRow
@@ -187,9 +189,10 @@ Public Class MxSqlPRSSelect
             ' No rows gives Nothing, and ToString then throws NullReferenceException. A NULL value
             ' gives "".
             SelectScalar = Cmd.ExecuteScalar().ToString()
-            _SqlConnection.Close()
         Catch ex As SqlException
             Throw ex
+        Finally
+            _SqlConnection.Close()
         End Try
     End Function
     Public Function SelectScalarInt16() As Short
@@ -197,61 +200,68 @@ Public Class MxSqlPRSSelect
             ' No rows gives 0, a NULL throws InvalidCastException, and values outside -32768 to
             ' 32767 throw OverflowException.
             SelectScalarInt16 = Convert.ToInt16(Cmd.ExecuteScalar())
-            _SqlConnection.Close()
         Catch ex As SqlException
             Throw ex
+        Finally
+            _SqlConnection.Close()
         End Try
     End Function
     Public Function SelectScalarInt32() As Integer
         Try
             SelectScalarInt32 = Convert.ToInt32(Cmd.ExecuteScalar())
-            _SqlConnection.Close()
         Catch ex As SqlException
             Throw ex
+        Finally
+            _SqlConnection.Close()
         End Try
     End Function
     Public Function SelectScalarInt64() As Long
         Try
             SelectScalarInt64 = Convert.ToInt64(Cmd.ExecuteScalar())
-            _SqlConnection.Close()
         Catch ex As SqlException
             Throw ex
+        Finally
+            _SqlConnection.Close()
         End Try
     End Function
     Public Function SelectScalarBoolean() As Boolean
         Try
             ' No rows gives False. A NULL throws InvalidCastException.
             SelectScalarBoolean = Convert.ToBoolean(Cmd.ExecuteScalar())
-            _SqlConnection.Close()
         Catch ex As SqlException
             Throw ex
+        Finally
+            _SqlConnection.Close()
         End Try
     End Function
     Public Function SelectScalarDateTime() As Date
         Try
             ' No rows gives DateTime.MinValue. A NULL throws InvalidCastException.
             SelectScalarDateTime = Convert.ToDateTime(Cmd.ExecuteScalar())
-            _SqlConnection.Close()
         Catch ex As SqlException
             Throw ex
+        Finally
+            _SqlConnection.Close()
         End Try
     End Function
     Public Function SelectScalarDecimal() As Decimal
         Try
             ' No rows gives 0. A NULL throws InvalidCastException.
             SelectScalarDecimal = Convert.ToDecimal(Cmd.ExecuteScalar())
-            _SqlConnection.Close()
         Catch ex As SqlException
             Throw ex
+        Finally
+            _SqlConnection.Close()
         End Try
     End Function
     Public Function SelectScalarDouble() As Double
         Try
             ' No rows gives 0. A NULL throws InvalidCastException.
             SelectScalarDouble = Convert.ToDouble(Cmd.ExecuteScalar())
-            _SqlConnection.Close()
         Catch ex As SqlException
             Throw ex
+        Finally
+            _SqlConnection.Close()
         End Try
     End Function
     Public Function SelectScalarToBase64String() As String
@@ -259,9 +269,10 @@ Public Class MxSqlPRSSelect
             ' Example: the bytes 1, 2, 3 give "AQID". No rows gives Nothing, and ToBase64String
             ' then throws ArgumentNullException.
             SelectScalarToBase64String = Convert.ToBase64String(CType(Cmd.ExecuteScalar(), Byte()))
-            _SqlConnection.Close()
         Catch ex As SqlException
             Throw ex
+        Finally
+            _SqlConnection.Close()
         End Try
     End Function
     Public Function RecordExits() As Boolean
@@ -269,13 +280,13 @@ Public Class MxSqlPRSSelect
             ' Late-bound comparison: no rows (Nothing) counts as 0 and returns False. Any non-zero
             ' scalar returns True.
             If Cmd.ExecuteScalar <> 0 Then
-                _SqlConnection.Close()
                 Return True
             End If
-            _SqlConnection.Close()
             Return False
         Catch ex As SqlException
             Throw ex
+        Finally
+            _SqlConnection.Close()
         End Try
     End Function
     Public Function SelectScalarToByte() As String
@@ -283,9 +294,10 @@ Public Class MxSqlPRSSelect
             ' The byte is returned as text, so 200 gives "200". Values above 255 or below 0 throw
             ' OverflowException.
             SelectScalarToByte = Convert.ToByte(Cmd.ExecuteScalar())
-            _SqlConnection.Close()
         Catch ex As SqlException
             Throw ex
+        Finally
+            _SqlConnection.Close()
         End Try
     End Function
 End Class
