@@ -75,6 +75,11 @@ Public Class MxSqlPRSInsertDetail
             _SqlTransaction.Commit()
             _SqlConnection.Close()
         Catch ex As SqlException
+            Try
+                If _SqlTransaction.Connection IsNot Nothing Then _SqlTransaction.Rollback()
+            Finally
+                _SqlConnection.Close()
+            End Try
             Throw ex
         End Try
     End Function
