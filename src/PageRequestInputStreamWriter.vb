@@ -13,8 +13,11 @@ Public Class PageRequestInputStreamWriter
         Dim str As String = objReader.ReadToEnd
         Dim objFileWriter As System.IO.StreamWriter
         objFileWriter = System.IO.File.CreateText(MapPathInsideRoot(FileName))
-        objFileWriter.WriteLine(str)
-        objFileWriter.Close()
+        Try
+            objFileWriter.WriteLine(str)
+        Finally
+            objFileWriter.Close()
+        End Try
     End Function
     Private Function MapPathInsideRoot(relativeName As String) As String
         Dim rootPath As String = Path.GetFullPath(HttpContext.Current.Server.MapPath("~/"))
