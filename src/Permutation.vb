@@ -19,7 +19,7 @@ Public NotInheritable Class Permutation
         End If
         ' Each arrangement is one list entry, so the list ends with n! strings; 12 characters
         ' already give 479001600. Repeated characters give repeated strings.
-        If array.Length < 0 OrElse array.Length > 13 Then
+        If array.Length < 0 OrElse array.Length > 12 Then
             Throw New ArgumentOutOfRangeException("array")
         End If
         Dim list As New List(Of String)()
