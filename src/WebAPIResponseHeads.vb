@@ -67,6 +67,7 @@ Public Class WebAPIResponseHeads : Inherits MLClassInherit
             PostWebRsp = PostWebReq.GetResponse() ' do post form
             PostStreamR = New StreamReader(PostWebRsp.GetResponseStream()) 'put response into a string stream
             PageResponses = PostStreamR.ReadToEnd() 'read the stream
+            PostStreamR.Close()
             PostWebRsp.Close()
             ' The files are saved before the reply is parsed, so a reply that is not XML is still
             ' written to disk before the parse throws.
@@ -99,8 +100,9 @@ Public Class WebAPIResponseHeads : Inherits MLClassInherit
     Private Function MLHttpWebReq_XML() As String
         Try
             ResponseSR = New StringReader(PageResponses)
-            ' XmlReadMode.Auto infers a schema from the reply. The tables are added to the shared
-            ' ResponseDS, so a second call merges into what the first call loaded.
+            ' XmlReadMode.Auto infers a schema from the reply. Each call loads into a fresh
+            ' ResponseDS, so nothing from an earlier call is kept.
+            ResponseDS = New DataSet
             ResponseDS.ReadXml(ResponseSR, XmlReadMode.Auto)
             ' This throws if the reply produced no table.
             ResponseDT = ResponseDS.Tables(0)
