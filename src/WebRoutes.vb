@@ -259,12 +259,12 @@ Public Class WebRoutes
 
             ' The "AloneParamsPaths" route value is passed as a route name. A name that is not in
             ' the route table throws. If no route produces a path, the result is Nothing and
-            ' reading VirtualPath below throws, which reaches the caller.
+            ' VirtualPath is set to Nothing.
             Dim myNewVirtualPathData As System.Web.Routing.VirtualPathData =
                 System.Web.Routing.RouteTable.Routes.GetVirtualPath(Nothing, CStr(
                 HttpContext.Current.Request.RequestContext.RouteData.Values("AloneParamsPaths")), Nothing)
 
-            If myNewVirtualPathData.VirtualPath.ToString.TrimStart.TrimEnd IsNot Nothing Then
+            If myNewVirtualPathData IsNot Nothing AndAlso myNewVirtualPathData.VirtualPath.ToString.TrimStart.TrimEnd IsNot Nothing Then
                 VirtualPath() = myNewVirtualPathData.VirtualPath.ToString.TrimStart.TrimEnd
             Else
                 VirtualPath() = Nothing
