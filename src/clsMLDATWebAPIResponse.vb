@@ -4,7 +4,7 @@ Public Class clsMLDATWebAPIResponse
         Try
             Dim sbQueryString As New System.Text.StringBuilder
             With sbQueryString
-                .Append("TableName=" & TableName.ToString.Trim)
+                .Append("TableName=" & System.Uri.EscapeDataString(TableName.ToString.Trim))
                 .Append("&")
                 .Append("APIResponse=" & APIResponse.ToString.Trim)
             End With
@@ -32,7 +32,7 @@ Public Class clsMLDATWebAPIResponse
         Try
             Dim sbQueryString As New System.Text.StringBuilder
             With sbQueryString
-                .Append("CommandText=" & CommandText.ToString.Trim)
+                .Append("CommandText=" & System.Uri.EscapeDataString(CommandText.ToString.Trim))
                 .Append("&")
                 .Append("APIResponse=" & APIResponse.ToString.Trim)
             End With
@@ -60,9 +60,9 @@ Public Class clsMLDATWebAPIResponse
         Try
             Dim sbQueryString As New System.Text.StringBuilder
             With sbQueryString
-                .Append("Category=" & Category.ToString.Trim)
+                .Append("Category=" & System.Uri.EscapeDataString(Category.ToString.Trim))
                 .Append("&")
-                .Append("Selected_Culture=" & Selected_Culture.ToString.Trim)
+                .Append("Selected_Culture=" & System.Uri.EscapeDataString(Selected_Culture.ToString.Trim))
                 .Append("&")
                 .Append("APIResponse=" & APIResponse.ToString.Trim)
             End With
@@ -90,7 +90,7 @@ Public Class clsMLDATWebAPIResponse
         Try
             Dim sbQueryString As New System.Text.StringBuilder
             With sbQueryString
-                .Append("Selected_Culture=" & Selected_Culture.ToString.Trim)
+                .Append("Selected_Culture=" & System.Uri.EscapeDataString(Selected_Culture.ToString.Trim))
                 .Append("&")
                 .Append("APIResponse=" & APIResponse.ToString.Trim)
             End With
@@ -177,7 +177,7 @@ Public Class clsMLDATWebAPIResponse
         Try
             Dim sbQueryString As New System.Text.StringBuilder
             With sbQueryString
-                .Append("Country=" & Country.ToString.Trim)
+                .Append("Country=" & System.Uri.EscapeDataString(Country.ToString.Trim))
                 .Append("&")
                 .Append("APIResponse=" & APIResponse.ToString.Trim)
             End With
@@ -209,9 +209,9 @@ Public Class clsMLDATWebAPIResponse
         Try
             Dim sbQueryString As New System.Text.StringBuilder
             With sbQueryString
-                .Append("Country=" & Country.ToString.Trim)
+                .Append("Country=" & System.Uri.EscapeDataString(Country.ToString.Trim))
                 .Append("&")
-                .Append("State=" & State.ToString.Trim)
+                .Append("State=" & System.Uri.EscapeDataString(State.ToString.Trim))
                 .Append("&")
                 .Append("APIResponse=" & APIResponse.ToString.Trim)
             End With
@@ -243,11 +243,11 @@ Public Class clsMLDATWebAPIResponse
         Try
             Dim sbQueryString As New System.Text.StringBuilder
             With sbQueryString
-                .Append("Country=" & Country.ToString.Trim)
+                .Append("Country=" & System.Uri.EscapeDataString(Country.ToString.Trim))
                 .Append("&")
-                .Append("State=" & State.ToString.Trim)
+                .Append("State=" & System.Uri.EscapeDataString(State.ToString.Trim))
                 .Append("&")
-                .Append("City=" & City.ToString.Trim)
+                .Append("City=" & System.Uri.EscapeDataString(City.ToString.Trim))
                 .Append("&")
                 .Append("APIResponse=" & APIResponse.ToString.Trim)
             End With
@@ -308,7 +308,7 @@ Public Class clsMLDATWebAPIResponse
         Try
             Dim sbQueryString As New System.Text.StringBuilder
             With sbQueryString
-                .Append("Make=" & Make.ToString.Trim)
+                .Append("Make=" & System.Uri.EscapeDataString(Make.ToString.Trim))
                 .Append("&")
                 .Append("APIResponse=" & APIResponse.ToString.Trim)
             End With

@@ -55,6 +55,7 @@ Public Class CloudTests
         Assert.Equal(2, mldat.wer_aipsSerials12_Category_SelectRecordsDistinct().Rows.Count)
         Assert.Equal(2, mldat.wer_AnyTable_SelectRecords("aipsSerials12").Rows.Count)
         Assert.Equal("B1", mldat.wer_AnyCommand_SelectRecords("SELECT Code FROM aipsSerials12 WHERE Title = 'Novel'").Rows(0)("Code"))
+        Assert.Equal("2", mldat.wer_AnyCommand_SelectRecords("SELECT 1+1 AS Two").Rows(0)("Two").ToString())
         Assert.Equal("India", mldat.wer_WorldCitiesCountry().Rows(0)("Country"))
         Assert.Equal("Goa", mldat.wer_WorldCitiesState("India").Rows(0)("State"))
         Assert.Equal("Panaji", mldat.wer_WorldCitiesCity("India", "Goa").Rows(0)("City"))
