@@ -36,7 +36,7 @@ Public Class clsRASOnBoard
     End Property
     Private Property _RASCloudServer As String
 
-    Public Property RASCloudURL As String = True
+    Public Property RASCloudURL As String = String.Empty
     Public Property RASFilesA As String = String.Empty
     Public Property RASServer As String = String.Empty
     Public Property RASXMLDATA As String = String.Empty
