@@ -346,9 +346,9 @@ Public Class clsRASSas
             End If
 
             SOLLEZA.RASSas.QTY3Enabled = Convert.ToBoolean(SOLLEZA.RASSas.MxCmpDR("QTY3Enabled"))
-            ' Unlike QTY1 and QTY2, "0" is not accepted here, so a QTY3FORMAT of "0" keeps the
+            ' As for QTY1 and QTY2, accepts "0" to "0.0000". Anything else keeps the
             ' current format and masks.
-            If SOLLEZA.RASSas.MxCmpDR("QTY3FORMAT").ToString.Trim = "0.0" Or SOLLEZA.RASSas.MxCmpDR("QTY3FORMAT").ToString.Trim = "0.00" Or SOLLEZA.RASSas.MxCmpDR("QTY3FORMAT").ToString.Trim = "0.000" Or SOLLEZA.RASSas.MxCmpDR("QTY3FORMAT").ToString.Trim = "0.0000" Then
+            If SOLLEZA.RASSas.MxCmpDR("QTY3FORMAT").ToString.Trim = "0" Or SOLLEZA.RASSas.MxCmpDR("QTY3FORMAT").ToString.Trim = "0.0" Or SOLLEZA.RASSas.MxCmpDR("QTY3FORMAT").ToString.Trim = "0.00" Or SOLLEZA.RASSas.MxCmpDR("QTY3FORMAT").ToString.Trim = "0.000" Or SOLLEZA.RASSas.MxCmpDR("QTY3FORMAT").ToString.Trim = "0.0000" Then
                 SOLLEZA.RASSas.QTY3FORMAT = SOLLEZA.RASSas.MxCmpDR("QTY3FORMAT").ToString.Trim
                 SOLLEZA.RASSas.QTY3MASKF = RunTimeClass.Format2EditMaskF(SOLLEZA.RASSas.QTY3FORMAT)
                 SOLLEZA.RASSas.QTY3MASKN = RunTimeClass.Format2EditMaskN(SOLLEZA.RASSas.QTY3FORMAT)
