@@ -21,7 +21,7 @@ Public Class clsSOLLEZA
     Public Enum SOLLEZAContextConstEnum
         Desktop = 1
         Web = 2
-        Mobile = 2
+        Mobile = 3
     End Enum
 
     Public Enum SOLLEZAEditModeConstEnum
