@@ -610,7 +610,7 @@ Partial Public Class clsTridentSQLServerData : Inherits MLClassInherit
                     ' New Guid throws FormatException for a malformed MxCmpPK after the connection
                     ' is already open. The Using blocks still close the connection.
                     cmd.Parameters.Add("@MxCmp", SqlDbType.UniqueIdentifier).Value = New Guid(MxCmpPK)
-                    cmd.Parameters.Add("@ReportName", SqlDbType.NVarChar, 50).Value = ReportName
+                    cmd.Parameters.Add("@ReportName", SqlDbType.NVarChar, 100).Value = ReportName
                     cmd.Parameters.Add("@PK_aipsSerials12Rep", SqlDbType.UniqueIdentifier)
                     cmd.Parameters("@PK_aipsSerials12Rep").Direction = ParameterDirection.Output
                     cmd.ExecuteNonQuery()
@@ -632,12 +632,10 @@ Partial Public Class clsTridentSQLServerData : Inherits MLClassInherit
                     ' A new GUID is generated on every call, so each insert carries its own
                     ' TransUI.
                     cmd.Parameters.Add("@TransUI", SqlDbType.UniqueIdentifier).Value = New Guid(Guid.NewGuid.ToString)
-                    ' The explicit size of 50 makes SqlClient cut longer values to 50 characters,
-                    ' while Update, Rename and Select size report names at 100. A 60-character
-                    ' name is stored here as its first 50 characters, but a later Select sends all
-                    ' 60.
-                    cmd.Parameters.Add("@ReportGroup", SqlDbType.NVarChar, 50).Value = ReportGroup
-                    cmd.Parameters.Add("@ReportName", SqlDbType.NVarChar, 50).Value = ReportName
+                    ' The size of 100 matches Update, Rename and Select, so a saved name is
+                    ' sent the same way it is later looked up.
+                    cmd.Parameters.Add("@ReportGroup", SqlDbType.NVarChar, 100).Value = ReportGroup
+                    cmd.Parameters.Add("@ReportName", SqlDbType.NVarChar, 100).Value = ReportName
                     ' A size of -1 maps to nvarchar(max), so the layout content is sent whole
                     ' without truncation.
                     cmd.Parameters.Add("@ReportContent", SqlDbType.NVarChar, -1).Value = ReportContent

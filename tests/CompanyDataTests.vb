@@ -75,6 +75,8 @@ Public Class CompanyDataTests
         Assert.Equal("<layout>v2</layout>", Await trident.prs_aipsSerials12RepReportSelect(Company, "Receipt"))
         trident.prs_aipsSerials12RepReportDelete(Company, "Invoice")
         Assert.Single((Await trident.prs_aipsSerials12RepReportList(Company, "Sales")).Rows)
+        trident.prs_aipsSerials12RepReportInsert(Company, "Sales", New String("L"c, 60), "<layout>long</layout>")
+        Assert.Equal("<layout>long</layout>", Await trident.prs_aipsSerials12RepReportSelect(Company, New String("L"c, 60)))
     End Function
 
     <Fact>

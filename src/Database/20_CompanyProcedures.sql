@@ -127,7 +127,7 @@ CREATE OR REPLACE PROCEDURE prs_mxTable_RecordSearch_MxCmp_BIT(IN MxCmp CHAR(36)
 CALL spx__SQLP__RowsByTwoColumns('SELECT *', mxTable, 'MxCmp', MxCmp, mxColumn, CAST(mxValue AS UNSIGNED))$$
 
 -- Report layouts --------------------------------------------------------------------------------
-CREATE OR REPLACE PROCEDURE prs_aipsSerials12RepReportInsert(IN MxCmp CHAR(36), IN TransUI CHAR(36), IN ReportGroup VARCHAR(50), IN ReportName VARCHAR(50),
+CREATE OR REPLACE PROCEDURE prs_aipsSerials12RepReportInsert(IN MxCmp CHAR(36), IN TransUI CHAR(36), IN ReportGroup VARCHAR(100), IN ReportName VARCHAR(100),
                                                              IN ReportContent LONGTEXT, OUT PK_aipsSerials12Rep CHAR(36))
 BEGIN
   SET PK_aipsSerials12Rep = UUID();
@@ -136,7 +136,7 @@ BEGIN
 END$$
 
 -- Copies a layout under the name "<ReportName> - Copy" and gives the copy's key.
-CREATE OR REPLACE PROCEDURE prs_aipsSerials12RepReportDuplicate(IN MxCmp CHAR(36), IN ReportName VARCHAR(50), OUT PK_aipsSerials12Rep CHAR(36))
+CREATE OR REPLACE PROCEDURE prs_aipsSerials12RepReportDuplicate(IN MxCmp CHAR(36), IN ReportName VARCHAR(100), OUT PK_aipsSerials12Rep CHAR(36))
 BEGIN
   SET PK_aipsSerials12Rep = UUID();
   INSERT INTO aipsSerials12Rep (PK_aipsSerials12Rep, MxCmp, TransUI, ReportGroup, ReportName, ReportContent)
