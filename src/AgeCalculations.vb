@@ -227,9 +227,9 @@ Public Class AgeCalculations
                 months = 12 - Math.Abs(months) : years = years - 1
             End If
 
-            Me.YearsAge = years.ToString
-            Me.MonthsAge = months.ToString
-            Me.DaysAge = days.ToString
+            Me.YearsAge = years
+            Me.MonthsAge = months
+            Me.DaysAge = days
         End If
         Return String.Format("{0} Years, {1} Months, {2} Days", years, months, days)
     End Function
@@ -237,8 +237,8 @@ Public Class AgeCalculations
     Public Shared Function CalculateAge1(ByVal DateOfBirth As DateTime, ByVal DateCalcUpto As DateTime, Optional ByVal Format As String = "YMDHIS") As String
         ' Unlike the other methods, the time of day is kept here. The hour, minute and second
         ' values depend on it, and so does the order check.
-        Dim Birthdate As Date = CDate(DateOfBirth)
-        Dim TodayDate As Date = CDate(DateCalcUpto)
+        Dim Birthdate As Date = DateOfBirth
+        Dim TodayDate As Date = DateCalcUpto
         Dim years, months, days, hours, minuites, seconds As Long
         Dim a As Boolean
 

@@ -16,8 +16,7 @@ Public Class ApplicationVariableClass
         strBuilder.Append("<br>")
         For Each Key As String In This_HttpContext.Application.Contents
             If This_HttpContext.Application.Contents(Key) IsNot Nothing AndAlso This_HttpContext.Application.Contents(Key).GetType().ToString = "System.Data.DataTable" Then
-                Dim dt As New DataTable
-                dt = This_HttpContext.Application.Contents(Key)
+                Dim dt As DataTable = This_HttpContext.Application.Contents(Key)
                 strBuilder.Append("<br>")
                 strBuilder.Append(" Application System.Data.DataTable Rows  : " & dt.Rows.Count)
                 strBuilder.Append("<br>")

@@ -122,8 +122,7 @@ Public Class SessionVariableClass
             ' Only values whose type is exactly System.Data.DataTable match, because the full type
             ' name is compared; subclasses and Nothing fall to the Else branch.
             If This_HttpContext.Session.Contents.Item(key) IsNot Nothing AndAlso This_HttpContext.Session.Contents.Item(key).GetType.ToString = "System.Data.DataTable" Then
-                Dim dt_Tmp As New DataTable
-                dt_Tmp = CType(This_HttpContext.Session(key), DataTable)
+                Dim dt_Tmp As DataTable = CType(This_HttpContext.Session(key), DataTable)
                 strOutput.Append("<br>")
                 ' Only the row count of a stored table is reported, not its contents.
                 strOutput.Append(" Session System.Data.DataTable Rows  : " & dt_Tmp.Rows.Count)

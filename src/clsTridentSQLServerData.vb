@@ -631,7 +631,7 @@ Partial Public Class clsTridentSQLServerData : Inherits MLClassInherit
                     cmd.Parameters.Add("@MxCmp", SqlDbType.UniqueIdentifier).Value = New Guid(MxCmpPK)
                     ' A new GUID is generated on every call, so each insert carries its own
                     ' TransUI.
-                    cmd.Parameters.Add("@TransUI", SqlDbType.UniqueIdentifier).Value = New Guid(Guid.NewGuid.ToString)
+                    cmd.Parameters.Add("@TransUI", SqlDbType.UniqueIdentifier).Value = Guid.NewGuid
                     ' The size of 100 matches Update, Rename and Select, so a saved name is
                     ' sent the same way it is later looked up.
                     cmd.Parameters.Add("@ReportGroup", SqlDbType.NVarChar, 100).Value = ReportGroup
