@@ -30,13 +30,13 @@ Public Class AgeCalculations
         Dim Birthdate As Date = CDate(DOB.ToShortDateString())
         Dim TodayDate As Date = CDate(DCU.ToShortDateString())
         Dim years, months, days As Long
-        Dim a As Boolean
+        Dim NotBeforeEnd As Boolean
         Dim AgeString As String
 
         ' Equal dates are rejected too, so a same-day calculation returns this message rather than
         ' a zero age. Callers get message text back in place of an age string.
-        a = Date.Compare(Birthdate, TodayDate) >= 0
-        If a Then
+        NotBeforeEnd = Date.Compare(Birthdate, TodayDate) >= 0
+        If NotBeforeEnd Then
             Return "Selected date must be less than current date"
         End If
 
@@ -83,11 +83,11 @@ Public Class AgeCalculations
         Dim Birthdate As Date = CDate(DOB.ToShortDateString())
         Dim TodayDate As Date = CDate(DCU.ToShortDateString())
         Dim years, months, days As Long
-        Dim a As Boolean
+        Dim NotBeforeEnd As Boolean
         Dim AgeString As String
 
-        a = Date.Compare(Birthdate, TodayDate) >= 0
-        If a Then
+        NotBeforeEnd = Date.Compare(Birthdate, TodayDate) >= 0
+        If NotBeforeEnd Then
             Return "Selected date must be less than current date"
         End If
 
@@ -122,10 +122,10 @@ Public Class AgeCalculations
         ' runs.
         Dim TodayDate As Date = CDate(Now.ToShortDateString())
         Dim years, months, days As Long
-        Dim a As Boolean
+        Dim NotBeforeEnd As Boolean
 
-        a = Date.Compare(Birthdate, TodayDate) >= 0
-        If a Then
+        NotBeforeEnd = Date.Compare(Birthdate, TodayDate) >= 0
+        If NotBeforeEnd Then
             Return "Selected date must be less than current date"
         End If
 
@@ -151,10 +151,10 @@ Public Class AgeCalculations
         Dim Birthdate As Date = CDate(DateOfBirth.ToShortDateString())
         Dim TodayDate As Date = CDate(DateCalcUpto.ToShortDateString())
         Dim years, months, days As Long
-        Dim a As Boolean
+        Dim NotBeforeEnd As Boolean
 
-        a = Date.Compare(Birthdate, TodayDate) >= 0
-        If a Then
+        NotBeforeEnd = Date.Compare(Birthdate, TodayDate) >= 0
+        If NotBeforeEnd Then
             Return "Selected date must be less than current date"
         End If
 
@@ -205,10 +205,10 @@ Public Class AgeCalculations
         Dim Birthdate As Date = CDate(DateOfBirth.ToShortDateString())
         Dim TodayDate As Date = CDate(Now.ToShortDateString())
         Dim years, months, days As Long
-        Dim a As Boolean
+        Dim NotBeforeEnd As Boolean
 
-        a = Date.Compare(Birthdate, TodayDate) >= 0
-        If a Then
+        NotBeforeEnd = Date.Compare(Birthdate, TodayDate) >= 0
+        If NotBeforeEnd Then
             Return "Selected date must be less than current date"
         Else
             years = Year(Birthdate)
@@ -240,10 +240,10 @@ Public Class AgeCalculations
         Dim Birthdate As Date = DateOfBirth
         Dim TodayDate As Date = DateCalcUpto
         Dim years, months, days, hours, minuites, seconds As Long
-        Dim a As Boolean
+        Dim NotBeforeEnd As Boolean
 
-        a = Date.Compare(Birthdate, TodayDate) >= 0
-        If a Then
+        NotBeforeEnd = Date.Compare(Birthdate, TodayDate) >= 0
+        If NotBeforeEnd Then
             Return "Selected date must be less than current date"
         End If
 
@@ -299,10 +299,10 @@ Public Class AgeCalculations
         Dim Birthdate As Date = CDate(DateOfBirth.ToShortDateString())
         Dim TodayDate As Date = CDate(Now.ToShortDateString())
         Dim years, months, days As Long
-        Dim a As Boolean
+        Dim NotBeforeEnd As Boolean
 
-        a = Date.Compare(Birthdate, TodayDate) >= 0
-        If a Then
+        NotBeforeEnd = Date.Compare(Birthdate, TodayDate) >= 0
+        If NotBeforeEnd Then
             Return "Selected date must be less than current date"
         End If
 
