@@ -27,11 +27,11 @@ Partial Public Class MLClock
         ' DaylightSaving defaults to Nothing, which for a Boolean is False. A call with no
         ' argument therefore uses the offset exactly as set, with no extra hour.
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Alaskan_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Alaskan_UtcDifference))
         Else
             ' The extra hour is added to the parsed offset before the shift. For example, "-9"
             ' with daylight saving gives -8, so 12:00 UTC becomes 04:00 instead of 03:00.
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Alaskan_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Alaskan_UtcDifference) + 1)
         End If
 
     End Function
@@ -57,9 +57,9 @@ Partial Public Class MLClock
     Public Shared Function Baja_California_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = Nothing) As Date
 
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Baja_California_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Baja_California_UtcDifference))
         Else
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Baja_California_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Baja_California_UtcDifference) + 1)
         End If
 
     End Function
@@ -73,9 +73,9 @@ Partial Public Class MLClock
     Public Shared Function Pacific_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = Nothing) As Date
 
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Pacific_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Pacific_UtcDifference))
         Else
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Pacific_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Pacific_UtcDifference) + 1)
         End If
 
     End Function
@@ -93,9 +93,9 @@ Partial Public Class MLClock
     Public Shared Function US_Mountain_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = Nothing) As Date
 
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(US_Mountain_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(US_Mountain_UtcDifference))
         Else
-            Return Date.UtcNow.AddHours(Convert.ToDouble(US_Mountain_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(US_Mountain_UtcDifference) + 1)
         End If
 
     End Function
@@ -109,9 +109,9 @@ Partial Public Class MLClock
     Public Shared Function Mountain_Mexico_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = Nothing) As Date
 
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Mountain_Mexico_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Mountain_Mexico_UtcDifference))
         Else
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Mountain_Mexico_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Mountain_Mexico_UtcDifference) + 1)
         End If
 
     End Function
@@ -125,9 +125,9 @@ Partial Public Class MLClock
     Public Shared Function Mountain_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = Nothing) As Date
 
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Mountain_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Mountain_UtcDifference))
         Else
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Mountain_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Mountain_UtcDifference) + 1)
         End If
 
     End Function
@@ -141,9 +141,9 @@ Partial Public Class MLClock
     Public Shared Function Central_America_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = Nothing) As Date
 
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Central_America_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Central_America_UtcDifference))
         Else
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Central_America_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Central_America_UtcDifference) + 1)
         End If
 
     End Function
@@ -157,9 +157,9 @@ Partial Public Class MLClock
     Public Shared Function Central_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = Nothing) As Date
 
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Central_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Central_UtcDifference))
         Else
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Central_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Central_UtcDifference) + 1)
         End If
 
     End Function
@@ -173,9 +173,9 @@ Partial Public Class MLClock
     Public Shared Function Central_Mexico_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = Nothing) As Date
 
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Central_Mexico_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Central_Mexico_UtcDifference))
         Else
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Central_Mexico_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Central_Mexico_UtcDifference) + 1)
         End If
 
     End Function
@@ -189,9 +189,9 @@ Partial Public Class MLClock
     Public Shared Function Canada_Central_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = Nothing) As Date
 
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Canada_Central_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Canada_Central_UtcDifference))
         Else
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Canada_Central_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Canada_Central_UtcDifference) + 1)
         End If
 
     End Function
@@ -205,9 +205,9 @@ Partial Public Class MLClock
     Public Shared Function SA_Pacific_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = Nothing) As Date
 
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(SA_Pacific_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(SA_Pacific_UtcDifference))
         Else
-            Return Date.UtcNow.AddHours(Convert.ToDouble(SA_Pacific_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(SA_Pacific_UtcDifference) + 1)
         End If
 
     End Function
@@ -221,9 +221,9 @@ Partial Public Class MLClock
     Public Shared Function Eastern_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = Nothing) As Date
 
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Eastern_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Eastern_UtcDifference))
         Else
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Eastern_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Eastern_UtcDifference) + 1)
         End If
 
     End Function
@@ -241,9 +241,9 @@ Partial Public Class MLClock
     Public Shared Function US_Eastern_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = Nothing) As Date
 
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(US_Eastern_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(US_Eastern_UtcDifference))
         Else
-            Return Date.UtcNow.AddHours(Convert.ToDouble(US_Eastern_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(US_Eastern_UtcDifference) + 1)
         End If
 
     End Function
@@ -256,9 +256,9 @@ Partial Public Class MLClock
     Public Shared Function Caracas_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = Nothing) As Date
 
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Caracas_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Caracas_UtcDifference))
         Else
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Caracas_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Caracas_UtcDifference) + 1)
         End If
 
     End Function
@@ -272,9 +272,9 @@ Partial Public Class MLClock
     Public Shared Function Asuncion_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = Nothing) As Date
 
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Asuncion_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Asuncion_UtcDifference))
         Else
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Asuncion_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Asuncion_UtcDifference) + 1)
         End If
 
     End Function
@@ -288,9 +288,9 @@ Partial Public Class MLClock
     Public Shared Function Atlantic_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = Nothing) As Date
 
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Atlantic_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Atlantic_UtcDifference))
         Else
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Atlantic_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Atlantic_UtcDifference) + 1)
         End If
 
     End Function
@@ -304,9 +304,9 @@ Partial Public Class MLClock
     Public Shared Function Cuiaba_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = Nothing) As Date
 
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Cuiaba_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Cuiaba_UtcDifference))
         Else
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Cuiaba_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Cuiaba_UtcDifference) + 1)
         End If
 
     End Function
@@ -320,9 +320,9 @@ Partial Public Class MLClock
     Public Shared Function SA_Western_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = Nothing) As Date
 
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(SA_Western_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(SA_Western_UtcDifference))
         Else
-            Return Date.UtcNow.AddHours(Convert.ToDouble(SA_Western_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(SA_Western_UtcDifference) + 1)
         End If
 
     End Function
@@ -336,9 +336,9 @@ Partial Public Class MLClock
     Public Shared Function Pacific_SA_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = Nothing) As Date
 
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Pacific_SA_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Pacific_SA_UtcDifference))
         Else
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Pacific_SA_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Pacific_SA_UtcDifference) + 1)
         End If
 
     End Function
@@ -352,9 +352,9 @@ Partial Public Class MLClock
     Public Shared Function Newfoundland_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = Nothing) As Date
 
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Newfoundland_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Newfoundland_UtcDifference))
         Else
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Newfoundland_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Newfoundland_UtcDifference) + 1)
         End If
 
     End Function
@@ -368,9 +368,9 @@ Partial Public Class MLClock
     Public Shared Function E_South_America_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = Nothing) As Date
 
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(E_South_America_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(E_South_America_UtcDifference))
         Else
-            Return Date.UtcNow.AddHours(Convert.ToDouble(E_South_America_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(E_South_America_UtcDifference) + 1)
         End If
 
     End Function
@@ -384,9 +384,9 @@ Partial Public Class MLClock
     Public Shared Function Buenos_Aires_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = Nothing) As Date
 
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Buenos_Aires_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Buenos_Aires_UtcDifference))
         Else
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Buenos_Aires_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Buenos_Aires_UtcDifference) + 1)
         End If
 
     End Function
@@ -400,9 +400,9 @@ Partial Public Class MLClock
     Public Shared Function Cayenne_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = Nothing) As Date
 
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Cayenne_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Cayenne_UtcDifference))
         Else
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Cayenne_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Cayenne_UtcDifference) + 1)
         End If
 
     End Function
@@ -416,9 +416,9 @@ Partial Public Class MLClock
     Public Shared Function Greenland_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = Nothing) As Date
 
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Greenland_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Greenland_UtcDifference))
         Else
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Greenland_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Greenland_UtcDifference) + 1)
         End If
 
     End Function
@@ -432,9 +432,9 @@ Partial Public Class MLClock
     Public Shared Function Montevideo_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = Nothing) As Date
 
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Montevideo_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Montevideo_UtcDifference))
         Else
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Montevideo_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Montevideo_UtcDifference) + 1)
         End If
 
     End Function
@@ -448,9 +448,9 @@ Partial Public Class MLClock
     Public Shared Function Salvador_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = Nothing) As Date
 
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Salvador_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Salvador_UtcDifference))
         Else
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Salvador_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Salvador_UtcDifference) + 1)
         End If
 
     End Function
@@ -468,9 +468,9 @@ Partial Public Class MLClock
     Public Shared Function Coordinated_Universal_Time_02_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = Nothing) As Date
 
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Coordinated_Universal_Time_02_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Coordinated_Universal_Time_02_UtcDifference))
         Else
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Coordinated_Universal_Time_02_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Coordinated_Universal_Time_02_UtcDifference) + 1)
         End If
 
     End Function
@@ -484,9 +484,9 @@ Partial Public Class MLClock
     Public Shared Function Mid_Atlantic_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = Nothing) As Date
 
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Mid_Atlantic_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Mid_Atlantic_UtcDifference))
         Else
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Mid_Atlantic_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Mid_Atlantic_UtcDifference) + 1)
         End If
 
     End Function
@@ -504,9 +504,9 @@ Partial Public Class MLClock
     Public Shared Function Azores_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = Nothing) As Date
 
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Azores_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Azores_UtcDifference))
         Else
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Azores_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Azores_UtcDifference) + 1)
         End If
 
     End Function
@@ -520,9 +520,9 @@ Partial Public Class MLClock
     Public Shared Function Cape_Verde_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = Nothing) As Date
 
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Cape_Verde_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Cape_Verde_UtcDifference))
         Else
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Cape_Verde_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Cape_Verde_UtcDifference) + 1)
         End If
 
     End Function
@@ -540,9 +540,9 @@ Partial Public Class MLClock
     Public Shared Function Casablanca_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = Nothing) As Date
 
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Casablanca_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Casablanca_UtcDifference))
         Else
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Casablanca_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Casablanca_UtcDifference) + 1)
         End If
 
     End Function
@@ -560,9 +560,9 @@ Partial Public Class MLClock
     Public Shared Function Coordinated_Universal_Time_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = Nothing) As Date
 
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Coordinated_Universal_Time_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Coordinated_Universal_Time_UtcDifference))
         Else
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Coordinated_Universal_Time_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Coordinated_Universal_Time_UtcDifference) + 1)
         End If
 
     End Function
@@ -580,9 +580,9 @@ Partial Public Class MLClock
     Public Shared Function GMT_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = Nothing) As Date
 
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(GMT_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(GMT_UtcDifference))
         Else
-            Return Date.UtcNow.AddHours(Convert.ToDouble(GMT_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(GMT_UtcDifference) + 1)
         End If
 
     End Function
@@ -596,9 +596,9 @@ Partial Public Class MLClock
     Public Shared Function Greenwich_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = Nothing) As Date
 
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Greenwich_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Greenwich_UtcDifference))
         Else
-            Return Date.UtcNow.AddHours(Convert.ToDouble(Greenwich_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(Greenwich_UtcDifference) + 1)
         End If
 
     End Function
@@ -616,9 +616,9 @@ Partial Public Class MLClock
     Public Shared Function W_Europe_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = Nothing) As Date
 
         If DaylightSaving = False Then
-            Return Date.UtcNow.AddHours(Convert.ToDouble(W_Europe_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(W_Europe_UtcDifference))
         Else
-            Return Date.UtcNow.AddHours(Convert.ToDouble(W_Europe_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return Date.UtcNow.AddHours(UtcDifferenceHours(W_Europe_UtcDifference) + 1)
         End If
 
     End Function

@@ -10,11 +10,11 @@ Partial Public Class MLClock
         ' Reads Central_Europe_UtcDifference again on every call. A change to that offset
         ' therefore shows up on the next call, and no value is cached here.
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Central_Europe_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Central_Europe_UtcDifference))
         Else
             ' The daylight-saving hour is added to the parsed offset before AddHours. An
             ' offset of "-3.5" becomes -2.5, which gives UTC minus 2 hours 30 minutes.
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Central_Europe_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Central_Europe_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function Central_Europe_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -36,12 +36,12 @@ Partial Public Class MLClock
         ' is therefore only detected when a time is requested, and it fails every call until
         ' it is replaced.
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Romance_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Romance_UtcDifference))
         Else
             ' Daylight saving is always exactly one hour added on top of the stored offset.
             ' Whether it applies today is never worked out here; the caller decides through
             ' the flag.
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Romance_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Romance_UtcDifference) + 1)
         End If
     End Function
     ''' <summary>
@@ -64,9 +64,9 @@ Partial Public Class MLClock
     ''' </summary>
     Public Shared Function Central_European_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = False) As Date
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Central_European_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Central_European_UtcDifference))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Central_European_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Central_European_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function Central_European_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -80,9 +80,9 @@ Partial Public Class MLClock
     Public Shared Property W_Central_Africa_UtcDifference As String
     Public Shared Function W_Central_Africa_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = False) As Date
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(W_Central_Africa_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(W_Central_Africa_UtcDifference))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(W_Central_Africa_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(W_Central_Africa_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function W_Central_Africa_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -93,9 +93,9 @@ Partial Public Class MLClock
     Public Shared Property Namibia_UtcDifference As String
     Public Shared Function Namibia_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = False) As Date
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Namibia_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Namibia_UtcDifference))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Namibia_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Namibia_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function Namibia_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -106,9 +106,9 @@ Partial Public Class MLClock
     Public Shared Property GTB_UtcDifference As String
     Public Shared Function GTB_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = False) As Date
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(GTB_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(GTB_UtcDifference))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(GTB_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(GTB_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function GTB_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -119,9 +119,9 @@ Partial Public Class MLClock
     Public Shared Property Beirut_UtcDifference As String
     Public Shared Function Beirut_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = False) As Date
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Beirut_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Beirut_UtcDifference))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Beirut_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Beirut_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function Beirut_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -132,9 +132,9 @@ Partial Public Class MLClock
     Public Shared Property Egypt_UtcDifference As String
     Public Shared Function Egypt_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = False) As Date
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Egypt_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Egypt_UtcDifference))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Egypt_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Egypt_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function Egypt_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -145,9 +145,9 @@ Partial Public Class MLClock
     Public Shared Property Damascus_UtcDifference As String
     Public Shared Function Damascus_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = False) As Date
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Damascus_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Damascus_UtcDifference))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Damascus_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Damascus_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function Damascus_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -159,9 +159,9 @@ Partial Public Class MLClock
     Public Shared Property E_Europe_UtcDifference As String
     Public Shared Function E_Europe_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = False) As Date
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(E_Europe_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(E_Europe_UtcDifference))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(E_Europe_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(E_Europe_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function E_Europe_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -172,9 +172,9 @@ Partial Public Class MLClock
     Public Shared Property South_Africa_UtcDifference As String
     Public Shared Function South_Africa_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = False) As Date
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(South_Africa_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(South_Africa_UtcDifference))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(South_Africa_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(South_Africa_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function South_Africa_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -185,9 +185,9 @@ Partial Public Class MLClock
     Public Shared Property FLE_UtcDifference As String
     Public Shared Function FLE_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = False) As Date
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(FLE_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(FLE_UtcDifference))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(FLE_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(FLE_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function FLE_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -198,9 +198,9 @@ Partial Public Class MLClock
     Public Shared Property Istanbul_UtcDifference As String
     Public Shared Function Istanbul_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = False) As Date
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Istanbul_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Istanbul_UtcDifference))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Istanbul_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Istanbul_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function Istanbul_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -211,9 +211,9 @@ Partial Public Class MLClock
     Public Shared Property Israel_UtcDifference As String
     Public Shared Function Israel_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = False) As Date
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Israel_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Israel_UtcDifference))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Israel_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Israel_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function Israel_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -224,9 +224,9 @@ Partial Public Class MLClock
     Public Shared Property Amman_UtcDifference As String
     Public Shared Function Amman_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = False) As Date
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Amman_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Amman_UtcDifference))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Amman_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Amman_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function Amman_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -241,9 +241,9 @@ Partial Public Class MLClock
     ''' </summary>
     Public Shared Function Arabic_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = False) As Date
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Arabic_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Arabic_UtcDifference))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Arabic_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Arabic_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function Arabic_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -254,9 +254,9 @@ Partial Public Class MLClock
     Public Shared Property Kaliningrad_UtcDifference As String
     Public Shared Function Kaliningrad_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = False) As Date
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Kaliningrad_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Kaliningrad_UtcDifference))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Kaliningrad_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Kaliningrad_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function Kaliningrad_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -271,9 +271,9 @@ Partial Public Class MLClock
     ''' </summary>
     Public Shared Function Arab_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = False) As Date
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Arab_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Arab_UtcDifference))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Arab_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Arab_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function Arab_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -284,9 +284,9 @@ Partial Public Class MLClock
     Public Shared Property E_Africa_UtcDifference As String
     Public Shared Function E_Africa_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = False) As Date
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(E_Africa_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(E_Africa_UtcDifference))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(E_Africa_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(E_Africa_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function E_Africa_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -297,9 +297,9 @@ Partial Public Class MLClock
     Public Shared Property Iran_UtcDifference As String
     Public Shared Function Iran_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = False) As Date
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Iran_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Iran_UtcDifference))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Iran_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Iran_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function Iran_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -310,9 +310,9 @@ Partial Public Class MLClock
     Public Shared Property Arabian_UtcDifference As String
     Public Shared Function Arabian_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = False) As Date
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Arabian_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Arabian_UtcDifference))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Arabian_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Arabian_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function Arabian_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -323,9 +323,9 @@ Partial Public Class MLClock
     Public Shared Property Azerbaijan_UtcDifference As String
     Public Shared Function Azerbaijan_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = False) As Date
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Azerbaijan_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Azerbaijan_UtcDifference))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Azerbaijan_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Azerbaijan_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function Azerbaijan_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -336,9 +336,9 @@ Partial Public Class MLClock
     Public Shared Property Russian_UtcDifference As String
     Public Shared Function Russian_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = False) As Date
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Russian_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Russian_UtcDifference))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Russian_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Russian_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function Russian_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -349,9 +349,9 @@ Partial Public Class MLClock
     Public Shared Property Port_Louis_UtcDifference As String
     Public Shared Function Port_Louis_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = False) As Date
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Port_Louis_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Port_Louis_UtcDifference))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Port_Louis_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Port_Louis_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function Port_Louis_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -362,9 +362,9 @@ Partial Public Class MLClock
     Public Shared Property Georgian_UtcDifference As String
     Public Shared Function Georgian_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = False) As Date
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Georgian_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Georgian_UtcDifference))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Georgian_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Georgian_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function Georgian_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -379,9 +379,9 @@ Partial Public Class MLClock
     ''' </summary>
     Public Shared Function Caucasus_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = False) As Date
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Caucasus_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Caucasus_UtcDifference))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Caucasus_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Caucasus_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function Caucasus_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -396,9 +396,9 @@ Partial Public Class MLClock
     ''' </summary>
     Public Shared Function Afghanistan_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = False) As Date
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Afghanistan_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Afghanistan_UtcDifference))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Afghanistan_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Afghanistan_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function Afghanistan_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -409,9 +409,9 @@ Partial Public Class MLClock
     Public Shared Property Pakistan_UtcDifference As String
     Public Shared Function Pakistan_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = False) As Date
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Pakistan_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Pakistan_UtcDifference))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Pakistan_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Pakistan_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function Pakistan_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -422,9 +422,9 @@ Partial Public Class MLClock
     Public Shared Property Tashkent_UtcDifference As String
     Public Shared Function Tashkent_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = False) As Date
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Tashkent_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Tashkent_UtcDifference))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Tashkent_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Tashkent_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function Tashkent_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -440,9 +440,9 @@ Partial Public Class MLClock
     ''' </summary>
     Public Shared Function India_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = False) As Date
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(India_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(India_UtcDifference))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(India_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(India_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function India_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -453,9 +453,9 @@ Partial Public Class MLClock
     Public Shared Property Sri_Lanka_UtcDifference As String
     Public Shared Function Sri_Lanka_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = False) As Date
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Sri_Lanka_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Sri_Lanka_UtcDifference))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Sri_Lanka_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Sri_Lanka_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function Sri_Lanka_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -470,9 +470,9 @@ Partial Public Class MLClock
     ''' </summary>
     Public Shared Function Nepal_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = False) As Date
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Nepal_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Nepal_UtcDifference))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Nepal_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Nepal_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function Nepal_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -483,9 +483,9 @@ Partial Public Class MLClock
     Public Shared Property Central_Asia_UtcDifference As String
     Public Shared Function Central_Asia_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = False) As Date
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Central_Asia_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Central_Asia_UtcDifference))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Central_Asia_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Central_Asia_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function Central_Asia_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -496,9 +496,9 @@ Partial Public Class MLClock
     Public Shared Property Dhaka_UtcDifference As String
     Public Shared Function Dhaka_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = False) As Date
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Dhaka_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Dhaka_UtcDifference))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Dhaka_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Dhaka_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function Dhaka_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -509,9 +509,9 @@ Partial Public Class MLClock
     Public Shared Property Ekaterinburg_UtcDifference As String
     Public Shared Function Ekaterinburg_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = False) As Date
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Ekaterinburg_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Ekaterinburg_UtcDifference))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Ekaterinburg_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Ekaterinburg_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function Ekaterinburg_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String
@@ -526,9 +526,9 @@ Partial Public Class MLClock
     ''' </summary>
     Public Shared Function Myanmar_UtcNow_Date(Optional ByVal DaylightSaving As Boolean = False) As Date
         If DaylightSaving = False Then
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Myanmar_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Myanmar_UtcDifference))
         Else
-            Return DateTime.UtcNow.AddHours(Convert.ToDouble(Myanmar_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            Return DateTime.UtcNow.AddHours(UtcDifferenceHours(Myanmar_UtcDifference) + 1)
         End If
     End Function
     Public Shared Function Myanmar_UtcNow_String(Optional ByVal DateFormat As String = "ddd, dd-MMM-yyyy , hh:mm:ss tt") As String

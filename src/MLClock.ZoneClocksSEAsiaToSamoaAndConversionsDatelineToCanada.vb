@@ -12,11 +12,11 @@ Partial Public Class MLClock
         ' The daylight hour is added only when the caller asks for it. Nothing here checks the
         ' calendar to see whether daylight time is in force.
         If DaylightSaving = False Then
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(SE_Asia_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(SE_Asia_UtcDifference))
         Else
             ' One extra hour on top of the offset: with "7" and UtcNow at 10:00 the result is
             ' 18:00 instead of 17:00.
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(SE_Asia_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(SE_Asia_UtcDifference) + 1)
         End If
         ' AddHours keeps the Kind of DateTime.UtcNow, so this shifted wall-clock value still
         ' reports DateTimeKind.Utc. Converting it again as if it were UTC moves it a second time.
@@ -49,9 +49,9 @@ Partial Public Class MLClock
         ' every call, so a change to the property takes effect on the next call.
         Dim DateTimeUtcNow As DateTime
         If DaylightSaving = False Then
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(N_Central_Asia_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(N_Central_Asia_UtcDifference))
         Else
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(N_Central_Asia_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(N_Central_Asia_UtcDifference) + 1)
         End If
         Return DateTimeUtcNow
     End Function
@@ -77,9 +77,9 @@ Partial Public Class MLClock
     Public Shared Function China_UtcNow_Date(Optional DaylightSaving As Boolean = False) As DateTime
         Dim DateTimeUtcNow As DateTime
         If DaylightSaving = False Then
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(China_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(China_UtcDifference))
         Else
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(China_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(China_UtcDifference) + 1)
         End If
         Return DateTimeUtcNow
     End Function
@@ -105,9 +105,9 @@ Partial Public Class MLClock
         ' Same parsing and daylight rules as the SE_Asia clock, using North_Asia_UtcDifference.
         Dim DateTimeUtcNow As DateTime
         If DaylightSaving = False Then
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(North_Asia_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(North_Asia_UtcDifference))
         Else
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(North_Asia_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(North_Asia_UtcDifference) + 1)
         End If
         Return DateTimeUtcNow
     End Function
@@ -135,9 +135,9 @@ Partial Public Class MLClock
         ' and UtcNow at 23:00, the date rolls to the next day at 07:00.
         Dim DateTimeUtcNow As DateTime
         If DaylightSaving = False Then
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(Singapore_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(Singapore_UtcDifference))
         Else
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(Singapore_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(Singapore_UtcDifference) + 1)
         End If
         Return DateTimeUtcNow
     End Function
@@ -164,9 +164,9 @@ Partial Public Class MLClock
         ' Same parsing and daylight rules as the SE_Asia clock, using W_Australia_UtcDifference.
         Dim DateTimeUtcNow As DateTime
         If DaylightSaving = False Then
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(W_Australia_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(W_Australia_UtcDifference))
         Else
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(W_Australia_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(W_Australia_UtcDifference) + 1)
         End If
         Return DateTimeUtcNow
     End Function
@@ -193,9 +193,9 @@ Partial Public Class MLClock
         ' Same parsing and daylight rules as the SE_Asia clock, using Taipei_UtcDifference.
         Dim DateTimeUtcNow As DateTime
         If DaylightSaving = False Then
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(Taipei_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(Taipei_UtcDifference))
         Else
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(Taipei_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(Taipei_UtcDifference) + 1)
         End If
         Return DateTimeUtcNow
     End Function
@@ -221,9 +221,9 @@ Partial Public Class MLClock
         ' Same parsing and daylight rules as the SE_Asia clock, using Ulaanbaatar_UtcDifference.
         Dim DateTimeUtcNow As DateTime
         If DaylightSaving = False Then
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(Ulaanbaatar_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(Ulaanbaatar_UtcDifference))
         Else
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(Ulaanbaatar_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(Ulaanbaatar_UtcDifference) + 1)
         End If
         Return DateTimeUtcNow
     End Function
@@ -250,9 +250,9 @@ Partial Public Class MLClock
         ' North_Asia_East_UtcDifference.
         Dim DateTimeUtcNow As DateTime
         If DaylightSaving = False Then
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(North_Asia_East_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(North_Asia_East_UtcDifference))
         Else
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(North_Asia_East_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(North_Asia_East_UtcDifference) + 1)
         End If
         Return DateTimeUtcNow
     End Function
@@ -278,9 +278,9 @@ Partial Public Class MLClock
         ' Same parsing and daylight rules as the SE_Asia clock, using Japan_UtcDifference.
         Dim DateTimeUtcNow As DateTime
         If DaylightSaving = False Then
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(Japan_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(Japan_UtcDifference))
         Else
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(Japan_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(Japan_UtcDifference) + 1)
         End If
         Return DateTimeUtcNow
     End Function
@@ -306,9 +306,9 @@ Partial Public Class MLClock
         ' Same parsing and daylight rules as the SE_Asia clock, using Korea_UtcDifference.
         Dim DateTimeUtcNow As DateTime
         If DaylightSaving = False Then
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(Korea_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(Korea_UtcDifference))
         Else
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(Korea_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(Korea_UtcDifference) + 1)
         End If
         Return DateTimeUtcNow
     End Function
@@ -335,9 +335,9 @@ Partial Public Class MLClock
         ' 02:00 gives 11:30, or 12:30 with the daylight hour.
         Dim DateTimeUtcNow As DateTime
         If DaylightSaving = False Then
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(Cen_Australia_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(Cen_Australia_UtcDifference))
         Else
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(Cen_Australia_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(Cen_Australia_UtcDifference) + 1)
         End If
         Return DateTimeUtcNow
     End Function
@@ -363,9 +363,9 @@ Partial Public Class MLClock
         ' Same parsing and daylight rules as the SE_Asia clock, using AUS_Central_UtcDifference.
         Dim DateTimeUtcNow As DateTime
         If DaylightSaving = False Then
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(AUS_Central_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(AUS_Central_UtcDifference))
         Else
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(AUS_Central_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(AUS_Central_UtcDifference) + 1)
         End If
         Return DateTimeUtcNow
     End Function
@@ -391,9 +391,9 @@ Partial Public Class MLClock
         ' Same parsing and daylight rules as the SE_Asia clock, using E_Australia_UtcDifference.
         Dim DateTimeUtcNow As DateTime
         If DaylightSaving = False Then
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(E_Australia_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(E_Australia_UtcDifference))
         Else
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(E_Australia_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(E_Australia_UtcDifference) + 1)
         End If
         Return DateTimeUtcNow
     End Function
@@ -419,9 +419,9 @@ Partial Public Class MLClock
         ' Same parsing and daylight rules as the SE_Asia clock, using AUS_Eastern_UtcDifference.
         Dim DateTimeUtcNow As DateTime
         If DaylightSaving = False Then
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(AUS_Eastern_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(AUS_Eastern_UtcDifference))
         Else
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(AUS_Eastern_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(AUS_Eastern_UtcDifference) + 1)
         End If
         Return DateTimeUtcNow
     End Function
@@ -447,9 +447,9 @@ Partial Public Class MLClock
         ' Same parsing and daylight rules as the SE_Asia clock, using West_Pacific_UtcDifference.
         Dim DateTimeUtcNow As DateTime
         If DaylightSaving = False Then
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(West_Pacific_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(West_Pacific_UtcDifference))
         Else
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(West_Pacific_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(West_Pacific_UtcDifference) + 1)
         End If
         Return DateTimeUtcNow
     End Function
@@ -475,9 +475,9 @@ Partial Public Class MLClock
         ' Same parsing and daylight rules as the SE_Asia clock, using Tasmania_UtcDifference.
         Dim DateTimeUtcNow As DateTime
         If DaylightSaving = False Then
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(Tasmania_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(Tasmania_UtcDifference))
         Else
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(Tasmania_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(Tasmania_UtcDifference) + 1)
         End If
         Return DateTimeUtcNow
     End Function
@@ -503,9 +503,9 @@ Partial Public Class MLClock
         ' Same parsing and daylight rules as the SE_Asia clock, using Yakutsk_UtcDifference.
         Dim DateTimeUtcNow As DateTime
         If DaylightSaving = False Then
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(Yakutsk_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(Yakutsk_UtcDifference))
         Else
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(Yakutsk_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(Yakutsk_UtcDifference) + 1)
         End If
         Return DateTimeUtcNow
     End Function
@@ -532,9 +532,9 @@ Partial Public Class MLClock
         ' Central_Pacific_UtcDifference.
         Dim DateTimeUtcNow As DateTime
         If DaylightSaving = False Then
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(Central_Pacific_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(Central_Pacific_UtcDifference))
         Else
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(Central_Pacific_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(Central_Pacific_UtcDifference) + 1)
         End If
         Return DateTimeUtcNow
     End Function
@@ -560,9 +560,9 @@ Partial Public Class MLClock
         ' Same parsing and daylight rules as the SE_Asia clock, using Vladivostok_UtcDifference.
         Dim DateTimeUtcNow As DateTime
         If DaylightSaving = False Then
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(Vladivostok_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(Vladivostok_UtcDifference))
         Else
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(Vladivostok_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(Vladivostok_UtcDifference) + 1)
         End If
         Return DateTimeUtcNow
     End Function
@@ -588,9 +588,9 @@ Partial Public Class MLClock
         ' Same parsing and daylight rules as the SE_Asia clock, using New_Zealand_UtcDifference.
         Dim DateTimeUtcNow As DateTime
         If DaylightSaving = False Then
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(New_Zealand_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(New_Zealand_UtcDifference))
         Else
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(New_Zealand_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(New_Zealand_UtcDifference) + 1)
         End If
         Return DateTimeUtcNow
     End Function
@@ -617,9 +617,9 @@ Partial Public Class MLClock
         ' back: "-12" with UtcNow at 05:00 gives 17:00 on the previous day.
         Dim DateTimeUtcNow As DateTime
         If DaylightSaving = False Then
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(Coordinated_Universal_Time_12_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(Coordinated_Universal_Time_12_UtcDifference))
         Else
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(Coordinated_Universal_Time_12_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(Coordinated_Universal_Time_12_UtcDifference) + 1)
         End If
         Return DateTimeUtcNow
     End Function
@@ -645,9 +645,9 @@ Partial Public Class MLClock
         ' Same parsing and daylight rules as the SE_Asia clock, using Fiji_UtcDifference.
         Dim DateTimeUtcNow As DateTime
         If DaylightSaving = False Then
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(Fiji_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(Fiji_UtcDifference))
         Else
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(Fiji_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(Fiji_UtcDifference) + 1)
         End If
         Return DateTimeUtcNow
     End Function
@@ -673,9 +673,9 @@ Partial Public Class MLClock
         ' Same parsing and daylight rules as the SE_Asia clock, using Magadan_UtcDifference.
         Dim DateTimeUtcNow As DateTime
         If DaylightSaving = False Then
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(Magadan_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(Magadan_UtcDifference))
         Else
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(Magadan_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(Magadan_UtcDifference) + 1)
         End If
         Return DateTimeUtcNow
     End Function
@@ -702,9 +702,9 @@ Partial Public Class MLClock
         ' given: "13" with UtcNow at 12:00 gives 01:00 the next day.
         Dim DateTimeUtcNow As DateTime
         If DaylightSaving = False Then
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(Tonga_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(Tonga_UtcDifference))
         Else
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(Tonga_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(Tonga_UtcDifference) + 1)
         End If
         Return DateTimeUtcNow
     End Function
@@ -730,9 +730,9 @@ Partial Public Class MLClock
         ' Same parsing and daylight rules as the SE_Asia clock, using Samoa_UtcDifference.
         Dim DateTimeUtcNow As DateTime
         If DaylightSaving = False Then
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(Samoa_UtcDifference, System.Globalization.CultureInfo.InvariantCulture))
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(Samoa_UtcDifference))
         Else
-            DateTimeUtcNow = DateTime.UtcNow.AddHours(Convert.ToDouble(Samoa_UtcDifference, System.Globalization.CultureInfo.InvariantCulture) + 1)
+            DateTimeUtcNow = DateTime.UtcNow.AddHours(UtcDifferenceHours(Samoa_UtcDifference) + 1)
         End If
         Return DateTimeUtcNow
     End Function
