@@ -706,7 +706,7 @@ Public Class ImagingOperations
 
             Using responseStream As Stream = response.GetResponseStream()
 
-                Using stream As FileStream = File.OpenWrite(saveFilename)
+                Using stream As FileStream = File.Create(saveFilename)
                     Dim buffer As Byte() = New Byte(4095) {}
                     Dim bytesRead As Integer = 0
 
