@@ -41,8 +41,10 @@ Partial Public Class DateForClause
         Dim jan1 As New DateTime(year, 1, 1)
 
         ' Can be negative, e.g. 1 Jan 2025 is a Wednesday, so a Monday first day gives -2, which
-        ' is 30 Dec 2024. This uses the current culture, so results vary with thread culture.
+        ' is 30 Dec 2024. A positive offset steps back a week, so firstMonday starts the week that
+        ' holds 1 January. This uses the current culture, so results vary with thread culture.
         Dim daysOffset As Integer = CultureInfo.CurrentCulture.DateTimeFormat.FirstDayOfWeek - jan1.DayOfWeek
+        If daysOffset > 0 Then daysOffset -= 7
 
         Dim firstMonday As DateTime = jan1.AddDays(daysOffset)
 

@@ -20,6 +20,11 @@ Public Class DateTests
         Assert.Equal(New Date(2022, 12, 26), dc.LastYearWeekFirstAndLastDates.W52_First_Date)
         Assert.Equal(New Date(2023, 1, 8), dc.ThisYearWeekFirstAndLastDates.W1_Last_Date)
         Assert.Equal(Date.MinValue, dc.ThisYearWeekFirstAndLastDates.W53_First_Date)
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Dim firstMonday As Date = dc.FirstDateOfWeek(2023, 1)
+        Threading.Thread.CurrentThread.CurrentCulture = culture
+        Assert.Equal(New Date(2023, 1, 2), firstMonday)
     End Sub
 
     <Fact>
