@@ -66,10 +66,10 @@ Public Class MLDateTimeAndClass
     Public Function GetLastQuarterStart() As Date
         ' Moves back three calendar months and keeps the first of that month, so 15 Aug gives 1
         ' May.
-        Return CDate(DateAdd(DateInterval.Quarter, -1, ActiveDate).ToString("MM/01/yyyy"))
+        Return Date.Parse(DateAdd(DateInterval.Quarter, -1, ActiveDate).ToString("MM/01/yyyy", CultureInfo.InvariantCulture), CultureInfo.InvariantCulture)
     End Function
     Public Function GetLastQuarterEnd() As Date
-        Dim ldt As Date = CDate(DateAdd(DateInterval.Quarter, -1, ActiveDate).ToString("MM/01/yyyy"))
+        Dim ldt As Date = Date.Parse(DateAdd(DateInterval.Quarter, -1, ActiveDate).ToString("MM/01/yyyy", CultureInfo.InvariantCulture), CultureInfo.InvariantCulture)
         Dim mo As String = ldt.AddMonths(2).ToString("MM")
         Dim mowd As Integer = 0 'The day of the last day of the selected month
         Dim ye As String = ldt.AddMonths(2).Year
@@ -89,7 +89,7 @@ Public Class MLDateTimeAndClass
         Dim dt As DateTime = DateAdd(DateInterval.Month, 2, ldt)
         mo = dt.Month
         ye = dt.Year
-        Return CDate(String.Format("{0}/{1}/{2}", mo, mowd, ye))
+        Return Date.Parse(String.Format("{0}/{1}/{2}", mo, mowd, ye), CultureInfo.InvariantCulture)
     End Function
 
     Private Sub DateCalculate()

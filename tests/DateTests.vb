@@ -76,7 +76,11 @@ Public Class DateTests
         ml.ActiveDate = New Date(2024, 3, 15)
         Assert.Equal(New Date(2024, 2, 29), ml.GetLastQuarterEnd())
         ml.ActiveDate = New Date(2024, 8, 15)
-        Assert.Equal(New Date(2024, 7, 31), ml.GetLastQuarterEnd())
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Dim lastQuarterEnd As Date = ml.GetLastQuarterEnd()
+        Threading.Thread.CurrentThread.CurrentCulture = culture
+        Assert.Equal(New Date(2024, 7, 31), lastQuarterEnd)
         Assert.Equal(New Date(2024, 9, 30), ml.LastDayOfQuarter())
     End Sub
 
