@@ -671,12 +671,14 @@ Public Class MxSql
                     .Parameters.Add(New SqlClient.SqlParameter("@ppSQL", SqlDbType.VarChar))
                     .Parameters("@ppSQL").Value = sSQL
                 End With
+                Dim result As Object = cmd.ExecuteScalar()
+                transaction.Commit()
                 ' A Guid result is turned into its "D" text form: 32 hex digits in 8-4-4-4-12
                 ' groups separated by hyphens.
-                If cmd.ExecuteScalar().GetType().ToString().ToLower() = "system.guid" Then
-                    Return CType(cmd.ExecuteScalar(), Guid).ToString("D")
+                If result.GetType().ToString().ToLower() = "system.guid" Then
+                    Return CType(result, Guid).ToString("D")
                 End If
-                Return cmd.ExecuteScalar()
+                Return result
             Catch SqlEx As SqlClient.SqlException
                 Try
                     transaction.Rollback()
@@ -705,10 +707,12 @@ Public Class MxSql
                 .Parameters.Add(New SqlClient.SqlParameter("@ppSQL", SqlDbType.VarChar))
                 .Parameters("@ppSQL").Value = sSQL
             End With
-            If cmd.ExecuteScalar().GetType().ToString().ToLower() = "system.guid" Then
-                Return CType(cmd.ExecuteScalar(), Guid).ToString("D")
+            Dim result As Object = cmd.ExecuteScalar()
+            transaction.Commit()
+            If result.GetType().ToString().ToLower() = "system.guid" Then
+                Return CType(result, Guid).ToString("D")
             End If
-            Return cmd.ExecuteScalar()
+            Return result
         Catch SqlEx As SqlClient.SqlException
             Try
                 transaction.Rollback()

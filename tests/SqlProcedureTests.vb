@@ -31,7 +31,9 @@ Public Class SqlProcedureTests
         Assert.Equal(20L, sql.Scalar("SELECT SUM(Qty) FROM Stock"))
         mx = OpenMx()
         Assert.Throws(Of SqlException)(Function() mx.SP_SQLExecute_Command("UPDATE Stock SET Missing = 1"))
+        Assert.Equal("9", mx.SP_SQLExecute_Scalar("DELETE FROM Stock WHERE Item = 'ink' RETURNING Qty"))
         mx.ThisConnection.Close()
+        Assert.Equal(2L, sql.Scalar("SELECT COUNT(*) FROM Stock"))
     End Sub
 
     <Fact>
