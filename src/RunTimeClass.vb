@@ -700,7 +700,8 @@ Public Class RunTimeClass
             Dim sb As StringBuilder
 
             nRowID = 1
-            v = t.GetProperties
+            ' A type has values only for its shared properties, so the instance ones are not listed.
+            v = t.GetProperties(BindingFlags.Public Or BindingFlags.Static)
             For Each mPropertyInfo In v
                 '
                 '  http://www.dotnetperls.com/getproperties
@@ -724,7 +725,7 @@ Public Class RunTimeClass
                         .Append(String.Format("{0}|{1}|{2}|{3}|{4}|{5}|{6}", nRowID, My.Application.Info.Title, t.Name, System.Reflection.MethodBase.GetCurrentMethod().Name, mPropertyInfo.PropertyType.ToString, mPropertyInfo.Module.FullyQualifiedName, mPropertyInfo.DeclaringType.Name(), mPropertyInfo.Name))
                         .Append(Environment.NewLine)
 
-                        .Append(String.Format("{0} = {1}", mPropertyInfo.Name, mPropertyInfo.GetValue(mPropertyInfo, Nothing)))
+                        .Append(String.Format("{0} = {1}", mPropertyInfo.Name, mPropertyInfo.GetValue(Nothing, Nothing)))
                     End With
 
                     '

@@ -110,6 +110,7 @@ Public Class TextTests
         Assert.Contains("MethodName :C9_RuntimeHelpers", RunTimeClass.MC("note", Reflection.MethodBase.GetCurrentMethod()))
         Dim log As String = Path.GetTempFileName()
         RunTimeClass.GetPropertyValue(GetType(MLv), log)
+        RunTimeClass.GetPropertyValue(GetType(MLFTPClass), log)
         Assert.Contains("Date20991231 = ", File.ReadAllText(log))
     End Sub
 End Class
