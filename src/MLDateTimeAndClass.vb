@@ -69,7 +69,7 @@ Public Class MLDateTimeAndClass
         Return Date.Parse(DateAdd(DateInterval.Quarter, -1, ActiveDate).ToString("MM/01/yyyy", CultureInfo.InvariantCulture), CultureInfo.InvariantCulture)
     End Function
     Public Function GetLastQuarterEnd() As Date
-        Dim ldt As Date = Date.Parse(DateAdd(DateInterval.Quarter, -1, ActiveDate).ToString("MM/01/yyyy", CultureInfo.InvariantCulture), CultureInfo.InvariantCulture)
+        Dim ldt As Date = GetLastQuarterStart()
         Dim mo As String = ldt.AddMonths(2).ToString("MM")
         Dim mowd As Integer = 0 'The day of the last day of the selected month
         Dim ye As String = ldt.AddMonths(2).Year
