@@ -1,4 +1,15 @@
 Public Class DateTests
+    ''' <summary>Runs read under de-DE, then puts the thread's culture back.</summary>
+    Private Shared Function InGermanCulture(Of T)(read As Func(Of T)) As T
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Return read()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+    End Function
+
     <Fact>
     Public Sub B1_SettingTheDateFillsEveryTable()
         Dim dc As New DateForClause()
@@ -20,11 +31,7 @@ Public Class DateTests
         Assert.Equal(New Date(2022, 12, 26), dc.LastYearWeekFirstAndLastDates.W52_First_Date)
         Assert.Equal(New Date(2023, 1, 8), dc.ThisYearWeekFirstAndLastDates.W1_Last_Date)
         Assert.Equal(Date.MinValue, dc.ThisYearWeekFirstAndLastDates.W53_First_Date)
-        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
-        Dim firstMonday As Date = dc.FirstDateOfWeek(2023, 1)
-        Threading.Thread.CurrentThread.CurrentCulture = culture
-        Assert.Equal(New Date(2023, 1, 2), firstMonday)
+        Assert.Equal(New Date(2023, 1, 2), InGermanCulture(Function() dc.FirstDateOfWeek(2023, 1)))
     End Sub
 
     <Fact>
@@ -41,11 +48,8 @@ Public Class DateTests
         Dim expected As Date = Date.UtcNow.AddHours(8)
         Assert.InRange(MLClock.China_UtcNow_Date(), expected.AddSeconds(-5), expected.AddSeconds(5))
         Assert.InRange(MLClock.China_UtcNow_Date(True), expected.AddMinutes(59), expected.AddMinutes(61))
-        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
         MLClock.Caracas_UtcDifference = "-4.5"
-        Dim caracas As Date = MLClock.Caracas_UtcNow_Date()
-        Threading.Thread.CurrentThread.CurrentCulture = culture
+        Dim caracas As Date = InGermanCulture(Function() MLClock.Caracas_UtcNow_Date())
         Assert.InRange(caracas, Date.UtcNow.AddHours(-4.5).AddSeconds(-5), Date.UtcNow.AddHours(-4.5).AddSeconds(5))
     End Sub
 
@@ -76,11 +80,7 @@ Public Class DateTests
         ml.ActiveDate = New Date(2024, 3, 15)
         Assert.Equal(New Date(2024, 2, 29), ml.GetLastQuarterEnd())
         ml.ActiveDate = New Date(2024, 8, 15)
-        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
-        Dim lastQuarterEnd As Date = ml.GetLastQuarterEnd()
-        Threading.Thread.CurrentThread.CurrentCulture = culture
-        Assert.Equal(New Date(2024, 7, 31), lastQuarterEnd)
+        Assert.Equal(New Date(2024, 7, 31), InGermanCulture(Function() ml.GetLastQuarterEnd()))
         Assert.Equal(New Date(2024, 9, 30), ml.LastDayOfQuarter())
     End Sub
 
