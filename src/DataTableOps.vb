@@ -321,6 +321,7 @@ Public Class DataTableOps
                     writer.WriteLine(lines.ToString())
                 Next
             Catch ex As Exception
+                Return False
             Finally
                 If (writer IsNot Nothing) Then
                     writer.Close()
@@ -344,6 +345,7 @@ Public Class DataTableOps
                 If writer IsNot Nothing Then
                     writer.Close()
                 End If
+                Return False
             End Try
             Return (True)
         Catch ex As Exception
@@ -363,6 +365,7 @@ Public Class DataTableOps
                 If writer IsNot Nothing Then
                     writer.Close()
                 End If
+                Return False
             End Try
             Return (True)
         Catch ex As Exception
@@ -469,7 +472,7 @@ Public Class DataTableOps
             reader.Dispose()
             Dim rows() As String = content.Split(New [Char]() {Chr(10)})
             Dim dt As New DataTable(mTablename)
-            Dim cols() As String = rows(0).Split(New [Char]() {","c})
+            Dim cols() As String = rows(0).Replace(Convert.ToString(Chr(13)), "").Split(New [Char]() {","c})
             For Each col As String In cols
                 If Header = True Then
                     dt.Columns.Add(New DataColumn(col))
@@ -480,10 +483,9 @@ Public Class DataTableOps
             Dim vals As String = ""
             Dim tcounter As Integer = 0
             For Each row As String In rows
-                ' Row 0 is skipped whether or not Header is True, so with Header False the first
-                ' line is lost. VB treats "" = Nothing as equal, so the empty piece after a
-                ' trailing newline is skipped.
-                If tcounter >= 1 And row <> Nothing Then
+                ' Row 0 is skipped only when it is the header. VB treats "" = Nothing as equal, so
+                ' the empty piece after a trailing newline is skipped.
+                If (tcounter >= 1 Or Not Header) And row <> Nothing Then
                     Dim dr As DataRow = dt.NewRow
                     vals = row.Replace(Convert.ToString(Chr(13)), "")
                     ' The column count is fixed by the first line. A line with more fields than

@@ -239,7 +239,7 @@ Public Class FilesMgtCSV
 
         dt = New DataTable(mTablename)
 
-        lineArr = alllines(0).Split(","c)
+        lineArr = alllines(0).Replace(Convert.ToString(ControlChars.Cr), "").Split(","c)
 
         For Each vData In lineArr
             If Header Then
@@ -253,7 +253,7 @@ Public Class FilesMgtCSV
 
         Dim i As Integer = 0
         For Each Line As String In alllines
-            If i >= 1 And Line <> Nothing Then
+            If (i >= 1 Or Not Header) And Line <> Nothing Then
                 Dim rWR As DataRow = dt.NewRow()
                 currentline = Line.Replace(Convert.ToString(ControlChars.Cr), "")
                 rWR.ItemArray = currentline.Split(","c)
@@ -298,6 +298,7 @@ Public Class FilesMgtCSV
                 sw.WriteLine(s.ToString())
             Next
         Catch ex As Exception
+            Return False
         Finally
             ' This runs on every exit, so the writer is closed even after an exception.
             If Not sw Is Nothing Then sw.Close()

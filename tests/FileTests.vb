@@ -65,6 +65,14 @@ Public Class FileTests
         Dim xml As String = Path.Combine(folder, "w.xml")
         DataTableOps.WriteToDTToXMLFile(table, xml)
         Assert.Equal("pen", DataTableOps.ReadDataTableFromXMLString1(File.ReadAllText(xml)).Rows(0)("Name"))
+        Dim nowhere As String = Path.Combine(folder, "none", "w")
+        Assert.Equal({False, False, False, False}, {DataTableOps.WriteToDTToCSVFile(table, nowhere, ","), DataTableOps.WriteToDTToXMLFile(table, nowhere),
+            DataTableOps.WriteToDTToHTMLFile(table, nowhere), FilesMgtCSV.WriteToDTToCSVFile(table, nowhere, ",")})
+        File.WriteAllText(written, "Name,Qty" & vbCrLf & "pen,2" & vbCrLf)
+        Assert.Equal("2", FilesMgtCSV.ReadDataTableFromCSVFile3(written, "T").Rows(0)("Qty"))
+        Assert.Equal("Name", FilesMgtCSV.ReadDataTableFromCSVFile3(written, "T", False).Rows(0)(0))
+        Assert.Equal("2", DataTableOps.ReadDataTableFromCSVFile3(written, "T").Rows(0)("Qty"))
+        Assert.Equal("Name", DataTableOps.ReadDataTableFromCSVFile3(written, "T", False).Rows(0)(0))
     End Sub
 
     <Fact>
