@@ -264,9 +264,18 @@ Public Class WMail
                 ' The body is always marked as HTML on this route.
                 .IsBodyHtml = True
                 .Body = sBodyText
+                ' Paths are split on commas and passed as they are, as in SendMail_easm.
+                If Not String.IsNullOrEmpty(Attachments) Then
+                    For Each sAttachment As String In Split(Attachments, ",")
+                        .Attachments.Add(New System.Net.Mail.Attachment(sAttachment))
+                    Next
+                End If
             End With
 
             client = New System.Net.Mail.SmtpClient(sServer, iPortOutgoing)
+            If Not String.IsNullOrEmpty(sUserName) And Not String.IsNullOrEmpty(sPassword) Then
+                client.Credentials = New NetworkCredential(sUserName, sPassword)
+            End If
             client.Send(mail)
             sResult = ResXUI.easm_messagesentsuccessfully
 

@@ -50,8 +50,13 @@ Public Class MailTests
 
     <Fact>
     Public Sub H1_RelayAndSendEmailDeliver()
-        Assert.Equal(ResXUI.easm_messagesentsuccessfully, Mail("godaddyrelay", "Relay order").SendMail())
+        Dim order As String = Path.Combine(smtp.MailDir, "relay-order.txt")
+        File.WriteAllText(order, "two pens")
+        Dim relay As WMail = Mail("godaddyrelay", "Relay order")
+        relay.MailAttachments = order
+        Assert.Equal(ResXUI.easm_messagesentsuccessfully, relay.SendMail())
         Assert.Contains("To: ana@example.com", smtp.Received("Relay order"))
+        Assert.Contains("relay-order.txt", smtp.Received("Relay order"))
         Assert.True(WMail.SendEmail("shop@example.com", "bob@example.com", "Plain note", "text", "", "", Port:=25, EnableSsl:=False, Host:="127.0.0.1"))
         Assert.Contains("bob@example.com", smtp.Received("Plain note"))
         Assert.InRange(New WMail().GenerateOTP(100000, 1000000), 100000, 999999)
