@@ -130,9 +130,8 @@ Public Class WebAPIResponseHeads : Inherits MLClassInherit
     Public Function ReadFileXMLDataSet() As DataSet
         Try
             Dim ReaderDS As New DataSet
-            ' This loads XML from the PostURI address itself, not from the reply held in
-            ' PageResponses, so it makes its own fetch of that URI.
-            ReaderDS.ReadXml(PostURI)
+            ' This loads the reply held in PageResponses, so MLHttpWebReq must have run.
+            ReaderDS.ReadXml(New StringReader(PageResponses))
             Return ReaderDS
         Catch ex As Exception : Throw ex : End Try
     End Function
@@ -140,8 +139,8 @@ Public Class WebAPIResponseHeads : Inherits MLClassInherit
     Public Function ReadFileXMLDataTable() As DataTable
         Try
             Dim ReaderDS As New DataSet
-            ' Like ReadFileXMLDataSet, this reads PostURI rather than PageResponses.
-            ReaderDS.ReadXml(PostURI)
+            ' Like ReadFileXMLDataSet, this reads PageResponses.
+            ReaderDS.ReadXml(New StringReader(PageResponses))
             Return ReaderDS.Tables(0)
         Catch ex As Exception : Throw ex : End Try
     End Function

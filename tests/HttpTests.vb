@@ -48,6 +48,7 @@ Public Class LocalWebServer
                 Case "/data.json" : body = System.Text.Encoding.UTF8.GetBytes("[{""Name"":""pen"",""Qty"":2}]") : type = "application/json"
                 Case "/img.png" : body = Png : type = "image/png"
                 Case "/empty" : body = New Byte() {} : ctx.Response.StatusCode = 204
+                Case "/posted.xml" : body = System.Text.Encoding.UTF8.GetBytes("<Posted><Form><Body>" & New StreamReader(ctx.Request.InputStream).ReadToEnd() & "</Body></Form></Posted>") : type = "text/xml"
                 Case "/echo"
                     Dim posted As String = New StreamReader(ctx.Request.InputStream).ReadToEnd()
                     Dim heads As String = String.Join(vbLf, ctx.Request.Headers.AllKeys.Select(Function(k) k & "=" & ctx.Request.Headers(k)))
@@ -116,6 +117,9 @@ Public Class HttpTests
         Assert.StartsWith("POST q=1", answer)
         Assert.Contains("Zenvetro_Application_AssemblyName=ZENVETRO.CALRATRO", answer)
         Assert.Contains("Zenvetro_Computer_ComputerName=" & Environment.MachineName, answer)
+        req.PostURI = web.Url & "posted.xml"
+        req.MLHttpWebReq()
+        Assert.Equal({"q=1", "q=1"}, {req.ReadFileXMLDataSet().Tables(0).Rows(0)("Body"), req.ReadFileXMLDataTable().Rows(0)("Body")})
     End Sub
 
     <Fact>
