@@ -795,9 +795,9 @@ Public Class RunTimeClass
             sModuleName = String.Empty
             sMethodName = String.Empty
             'all Methods are hosted in a Class '
-            t = MethodB.DeclaringType
-            ' DeclaringType is Nothing for module-level global methods. In that case the three
-            ' fields stay empty.
+            If MethodB IsNot Nothing Then t = MethodB.DeclaringType
+            ' DeclaringType is Nothing for module-level global methods, and t stays Nothing when
+            ' no method is given. In both cases the three fields stay empty.
             If t IsNot Nothing Then
                 sModuleFullyQualifiedName = t.FullName
                 sModuleName = MethodB.Module.Name

@@ -1374,7 +1374,7 @@ Public Class WebRuntime
 
     Public Shared Function GetRandomPassword(ByVal iLength As Integer) As String
         If (iLength < 1) Then iLength = 1
-        If (iLength > 40) Then iLength = 40
+        If (iLength > 32) Then iLength = 32
         Return Guid.NewGuid().ToString().Replace("-", "").Substring(0, iLength)
     End Function
 

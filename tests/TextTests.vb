@@ -108,6 +108,8 @@ Public Class TextTests
         Assert.False(RunTimeClass.IsValidGuid("nope"))
         Assert.True(RunTimeClass.HasMethod("text", "Trim"))
         Assert.Contains("MethodName :C9_RuntimeHelpers", RunTimeClass.MC("note", Reflection.MethodBase.GetCurrentMethod()))
+        Assert.StartsWith("note", RunTimeClass.MC("note"))
+        Assert.Equal(32, WebRuntime.GetRandomPassword(36).Length)
         Dim log As String = Path.GetTempFileName()
         RunTimeClass.GetPropertyValue(GetType(MLv), log)
         RunTimeClass.GetPropertyValue(GetType(MLFTPClass), log)
