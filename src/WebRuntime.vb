@@ -1157,11 +1157,11 @@ Public Class WebRuntime
                     Dim recip As MailAddress = New MailAddress(EmailRecipientCC1)
                     message.CC.Add(recip)
                 End If
-                If EmailRecipientCC2.Length Then
+                If Len(EmailRecipientCC2) Then
                     Dim recip As MailAddress = New MailAddress(EmailRecipientCC2)
                     message.CC.Add(recip)
                 End If
-                If EmailRecipientCC3.Length Then
+                If Len(EmailRecipientCC3) Then
                     Dim recip As MailAddress = New MailAddress(EmailRecipientCC3)
                     message.CC.Add(recip)
                 End If

@@ -78,5 +78,7 @@ Public Class MailTests
         web.EmailSubject = "Runtime two"
         Assert.Equal("Success", web.SendMail_2())
         Assert.Contains("dee@example.com", smtp.Received("Runtime two"))
+        web.EmailRecipientCC2 = Nothing : web.EmailRecipientCC3 = Nothing : web.EmailSubject = "Runtime three"
+        Assert.Equal("Success", web.SendMail_2())
     End Sub
 End Class
