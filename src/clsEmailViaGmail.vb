@@ -131,7 +131,12 @@ Public Class clsEmailViaGmail
         If Not String.IsNullOrEmpty(EmailRecipientCC) Then
             msg.CC.Add(EmailRecipientCC)
         End If
-        msg.ReplyTo = New MailAddress(EmailReplyTo)
+        If Not String.IsNullOrEmpty(EmailRecipientBCC) Then
+            msg.Bcc.Add(EmailRecipientBCC)
+        End If
+        If Not String.IsNullOrEmpty(EmailReplyTo) Then
+            msg.ReplyTo = New MailAddress(EmailReplyTo)
+        End If
         msg.Subject = EmailSubject
         msg.Body = EmailBody
         msg.IsBodyHtml = EmailBodyHTML
