@@ -105,12 +105,11 @@ Public Class ImagingOperations
             Dim BaseImage As System.Drawing.Image
             ' Spaces are turned back into '+' before decoding. Text that is not valid Base64
             ' raises FormatException.
-            Using MS As New MemoryStream(Convert.FromBase64String(Base64RemoveSpaceAdd(Base64StringData)))
+            ' The stream stays open, because the image reads from it for as long as it lives.
+            Dim MS As New MemoryStream(Convert.FromBase64String(Base64RemoveSpaceAdd(Base64StringData)))
 
-                BaseImage = System.Drawing.Image.FromStream(MS)
-                MS.Close()
-                Return BaseImage
-            End Using
+            BaseImage = System.Drawing.Image.FromStream(MS)
+            Return BaseImage
 
 
         Catch ex As Exception
@@ -145,9 +144,9 @@ Public Class ImagingOperations
 
         Try
             Dim NewImage As Image
+            ' The stream stays open, because the image reads from it for as long as it lives.
             Dim MS As New MemoryStream(BytesData)
             NewImage = System.Drawing.Image.FromStream(MS)
-            MS.Close()
             Return NewImage
 
         Catch ex As Exception
