@@ -222,8 +222,10 @@ Public Class MLFTPClass : Inherits MLClassInherit
                 FileDT.Rows.Add(dtRow)
                 line = strreader.ReadLine()
             End While
-            '//remove last vbLf
-            result.Remove(result.ToString().LastIndexOf(ChrW(10)), 1)
+            '//remove last vbLf; an empty folder has none
+            If result.Length > 0 Then result.Remove(result.ToString().LastIndexOf(ChrW(10)), 1)
+            strreader.Close()
+            reponse.Close()
 
             Me.FileDT = FileDT
             Me.FileStrArr = result.ToString().Split(vbLf)
@@ -238,6 +240,9 @@ Public Class MLFTPClass : Inherits MLClassInherit
             If reponse IsNot Nothing Then
                 reponse.Close()
             End If
+            ' The last listing is cleared, so it is not taken for this folder's.
+            Me.FileStrArr = Nothing
+            If Me.FileDT IsNot Nothing Then Me.FileDT.Clear()
             GetFileList = Nothing
         End Try
 
@@ -270,8 +275,8 @@ Public Class MLFTPClass : Inherits MLClassInherit
                 result.Append(vbLf)
                 line = strreader.ReadLine()
             End While
-            '//remove last vbLf
-            result.Remove(result.ToString().LastIndexOf(vbLf), 1)
+            '//remove last vbLf; an empty folder has none
+            If result.Length > 0 Then result.Remove(result.ToString().LastIndexOf(vbLf), 1)
             '//close stream reader and response
             strreader.Close()
             reponse.Close()
@@ -290,6 +295,9 @@ Public Class MLFTPClass : Inherits MLClassInherit
             If reponse IsNot Nothing Then
                 reponse.Close()
             End If
+            ' The last listing is cleared, so it is not taken for this folder's.
+            Me.FileStrDetailsArr = Nothing
+            FileStrDetails = Nothing
             GetFileListDetails = Nothing
         End Try
 
