@@ -498,7 +498,7 @@ Public Class MxSql
                 .CommandType = CommandType.StoredProcedure
                 .CommandTimeout = 0
                 .Parameters.Add(New SqlClient.SqlParameter("@ppSQL", SqlDbType.VarChar))
-                .Parameters("@ppSQL").Value = " SELECT * FROM " + ThisSchemaTableNames
+                .Parameters("@ppSQL").Value = sSQL
             End With
             ' The result table is named with the ThisSchemaTableNames text itself, brackets
             ' included.
