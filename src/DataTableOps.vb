@@ -605,6 +605,7 @@ Public Class DataTableOps
                 Dim items As String() = r.Split(delimiter.ToCharArray())
                 ds.Tables(Tablename).Rows.Add(items)
             Next
+            sr.Close()
 
             Return ds.Tables(0)
         Catch ex As Exception

@@ -55,6 +55,7 @@ Public Class FileTests
             Assert.Equal("5", dt.Rows(1)("Qty"))
             Assert.Equal(2, DataTableOps.ReadDataTableFromCSVFile2(csv, "T", ",").Rows.Count)
             Assert.Equal("ink", DataTableOps.ReadDataTableFromTXTFile1(csv, "T", ",").Rows(1)("Name"))
+            File.AppendAllText(csv, "cap,1")
         Next
         Dim table As New DataTable("Items")
         table.Columns.Add("Name") : table.Columns.Add("Qty", GetType(Integer))
