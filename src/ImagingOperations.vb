@@ -75,8 +75,9 @@ Public Class ImagingOperations
     Public Shared Function ImageFileToBase64(ByVal FileName As String, ByVal ImageFormat As System.Drawing.Imaging.ImageFormat) As String
         ' The file is decoded and then re-encoded in ImageFormat, so the result can differ from
         ' the file's own bytes.
-        Dim sourceImage As System.Drawing.Image = System.Drawing.Image.FromFile(FileName)
-        Return ImageToBase64(sourceImage, ImageFormat)
+        Using sourceImage As System.Drawing.Image = System.Drawing.Image.FromFile(FileName)
+            Return ImageToBase64(sourceImage, ImageFormat)
+        End Using
     End Function
 
     ''' <summary>
@@ -364,9 +365,10 @@ Public Class ImagingOperations
     ''' <returns>Bytes when must to use Imagebyte</returns>
     ''' <remarks></remarks>
     Public Shared Function ResizeImageFromFileToBytes(ByVal FileName As String, ByVal DestinationWidth As Integer, ByVal DestinationHeight As Integer) As Byte()
-        Dim SourceImage As Image = System.Drawing.Image.FromFile(FileName)
-        ' The output is always JPEG, whatever format the file has.
-        Return ResizeImageFromImageToBytes(SourceImage, DestinationWidth, DestinationHeight)
+        Using SourceImage As Image = System.Drawing.Image.FromFile(FileName)
+            ' The output is always JPEG, whatever format the file has.
+            Return ResizeImageFromImageToBytes(SourceImage, DestinationWidth, DestinationHeight)
+        End Using
     End Function
 
     ''' <summary>
@@ -412,6 +414,7 @@ Public Class ImagingOperations
         DestinationFileName = Path.ChangeExtension(Path.GetTempFileName, OriginalExtension)
 
         Dim NewImage As Image = ImagingOperations.ResizeImage(SourceImage, New Size(DestinationWidth, DestinationHeight), True)
+        SourceImage.Dispose()
         Return NewImage
 
 
@@ -653,9 +656,10 @@ Public Class ImagingOperations
     End Function
 
     Public Shared Function ImageDimensions(ByVal Filename As String) As String
-        Dim SourceImage As Image = Image.FromFile(Filename)
-        ' The result reads like "800x600", width first.
-        Return [String].Format("{0}x{1}", SourceImage.Width, SourceImage.Height)
+        Using SourceImage As Image = Image.FromFile(Filename)
+            ' The result reads like "800x600", width first.
+            Return [String].Format("{0}x{1}", SourceImage.Width, SourceImage.Height)
+        End Using
     End Function
 
 
@@ -800,7 +804,7 @@ Public Class ImagingOperations
         Try
             ' Only OutOfMemoryException is caught. A missing file raises FileNotFoundException to
             ' the caller.
-            Image.FromFile(filename)
+            Image.FromFile(filename).Dispose()
         Catch ex As OutOfMemoryException
             ' Image.FromFile throws an OutOfMemoryException  
             ' if the file does not have a valid image format or  

@@ -324,6 +324,7 @@ Public Class FilesMgtImaging
             ' Image.FromFile throws OutOfMemoryException for data it cannot decode. Other
             ' exceptions, such as a missing file, are not caught here.
             Dim img As Image = Image.FromFile(FileName)
+            img.Dispose()
 
         Catch oOutOfMemoryException As OutOfMemoryException
             Return False
