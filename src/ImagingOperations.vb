@@ -725,6 +725,7 @@ Public Class ImagingOperations
                 End Using
             End Using
         End If
+        response.Close()
     End Sub
 
     ''' <summary>

@@ -1141,8 +1141,8 @@ Public Class WebAPIResponse
             ' recognizes and re-encoded as JPEG, so transparency is not kept.
             Dim imx As System.Drawing.Image = System.Drawing.Image.FromStream(responseStream)
             ' The output name is the input plus ".jpg": "C:\img\a.png" is saved as
-            ' "C:\img\a.png.jpg".
-            imx.Save(aUrl & ".jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
+            ' "C:\img\a.png.jpg", and "http://site/img/a.png" as "a.png.jpg" in the current folder.
+            imx.Save(If(request.RequestUri.IsFile, aUrl, Path.GetFileName(request.RequestUri.LocalPath)) & ".jpg", System.Drawing.Imaging.ImageFormat.Jpeg)
             response.Close()
             responseStream.Close()
             sr.Close()

@@ -150,7 +150,12 @@ Public Class HttpTests
         File.WriteAllBytes(local, LocalWebServer.Png)
         WebAPIResponse.SaveUrlImg(local)
         Assert.Equal(4, Image.FromFile(local & ".jpg").Width)
+        WebAPIResponse.SaveUrlImg(web.Url & "img.png")
+        Assert.Equal(4, Image.FromFile("img.png.jpg").Width)
         File.WriteAllBytes(local, New Byte(9999) {})
+        For Each attempt As Integer In {1, 2, 3}
+            ImagingOperations.DownloadImage(web.Url & "text", local)
+        Next
         ImagingOperations.DownloadImage(web.Url & "img.png", local)
         Assert.Equal(LocalWebServer.Png, File.ReadAllBytes(local))
         Dim onboard As New clsRASOnBoard()
