@@ -747,7 +747,7 @@ Public Class WebAPIResponse
             HttpContext.Current.Response.Clear()
 
             ' Set up the Response properties
-            HttpContext.Current.Response.ContentType = "text/plain"
+            HttpContext.Current.Response.ContentType = "text/html"
             HttpContext.Current.Response.Charset = "utf-8"
 
             ' Write to the Response Object

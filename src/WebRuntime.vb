@@ -321,6 +321,8 @@ Public Class WebRuntime
 
     Public Shared Function IPAddressToCountry() As Long
         Dim strIPAddress As String = GetIPAddress()
+        ' An IPv6 address has no IPv4 number.
+        If InStr(strIPAddress, ".") = 0 Then Return 0
         Dim iPosA, iPosB, iNum1, iVal As Double
 
         Dim iCount As Integer = 1

@@ -90,6 +90,10 @@ Public Class TestWorkerRequest
         Return MyBase.GetKnownRequestHeader(index)
     End Function
 
+    Public Overrides Function GetRemoteAddress() As String
+        Return If(HttpUtility.ParseQueryString(GetQueryString())("remote"), MyBase.GetRemoteAddress())
+    End Function
+
     Public Overrides Function GetPreloadedEntityBody() As Byte()
         Return body
     End Function

@@ -49,6 +49,7 @@ Public Class JobHandler
                 r.Write(WebRuntime.GetIPAddress() & "|" & WebRuntime.GetVirtualPath(context.Server.MapPath("~/App_Data/files/a.txt")) & "|" &
                         WebRuntime.ResolveServerUrl("/shop", True) & "|" & WebRuntime.GetFilesDataTable(context.Server.MapPath("~/App_Data/files")).Rows(0)("FullName") &
                         "|" & WebRuntime.WebBrowser_Information())
+            Case "country" : r.Write(WebRuntime.IPAddressToCountry())
             Case "text"
                 r.Write(WebRuntime.ConvertTextToHyperlink("http://example.com/?a=1&b=2", "Shop") & "|" & WebRuntime.GetIFrameText("map?q=1") & "|" &
                         WebRuntime.GetYouTubeEmbedURL("http://video/x", False) & "|" & clsGMAP.GetIFrameText_Lat_Lon2("15.49", "73.82", True))

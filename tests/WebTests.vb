@@ -20,7 +20,9 @@ Public Class WebTests
         Assert.StartsWith("[", json.Body.Trim())
         Assert.Equal("application/json", json.ContentType.Split(";"c)(0))
         Assert.Contains("""pen"",""2""", site.Request("job.axd", "job=csv").Body)
-        Assert.Contains("<td align='left' valign='top'>ink</td>", site.Request("job.axd", "job=html").Body)
+        Dim html As WebAnswer = site.Request("job.axd", "job=html")
+        Assert.Contains("<td align='left' valign='top'>ink</td>", html.Body)
+        Assert.Equal("text/html", html.ContentType.Split(";"c)(0))
         Dim excel As WebAnswer = site.Request("job.axd", "job=excel")
         Assert.Equal("application/vnd.ms-excel", excel.ContentType.Split(";"c)(0))
         Assert.Contains("<td>pen</td>", excel.Body)
@@ -46,6 +48,7 @@ Public Class WebTests
         Assert.EndsWith("/shop", facts(2))
         Assert.Equal("~/App_Data/files/a.txt", facts(3))
         Assert.Contains("CalratroTests/1.0", facts(4))
+        Assert.Equal({"2130706433", "0"}, {site.Request("job.axd", "job=country").Body, site.Request("job.axd", "job=country&remote=::1").Body})
     End Sub
 
     <Fact>
