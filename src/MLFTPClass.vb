@@ -114,6 +114,7 @@ Public Class MLFTPClass : Inherits MLClassInherit
                 ' Response defined here
 
                 Dim response As FtpWebResponse = request.GetResponse
+                response.Close()
 
             Catch ex As System.Net.WebException
 
@@ -159,8 +160,9 @@ Public Class MLFTPClass : Inherits MLClassInherit
 
             ' Response defined here
 
-            Dim response As FtpWebResponse = request.GetResponse
-            Return response.ContentLength
+            Using response As FtpWebResponse = request.GetResponse
+                Return response.ContentLength
+            End Using
 
         Catch ex As System.Net.WebException
 
