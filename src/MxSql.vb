@@ -811,6 +811,8 @@ Public Class MxSql
             Return CType(sCommand.ExecuteScalar(), String)
         Catch exSql As SqlClient.SqlException
             Throw exSql
+        Finally
+            If sconnection IsNot Nothing Then sconnection.Close()
         End Try
     End Function
     ' ---------------- INPUT HANDLED -------------------------------------------------
